@@ -191,7 +191,7 @@ Partial Public Class Mainform
 
         light_curtain_settings_processed.Set_value_to_force_PWM_output_3.byte_index_from_settings_base_address = 14
         light_curtain_settings_processed.Set_value_to_force_PWM_output_3.data_type = data_type.UINT16
-        light_curtain_settings_processed.Set_value_to_force_PWM_output_3.MODBUS_address = 8
+        light_curtain_settings_processed.Set_value_to_force_PWM_output_3.MODBUS_address = 7
         light_curtain_settings_processed.Set_value_to_force_PWM_output_3.Modbus_number_of_bytes = 2
         light_curtain_settings_array_data(Node_counter).address = light_curtain_settings_processed.Set_value_to_force_PWM_output_3.byte_index_from_settings_base_address
         light_curtain_settings_array_data(Node_counter).number_of_bytes = CByte(light_curtain_settings_processed.Set_value_to_force_PWM_output_3.data_type)

@@ -591,7 +591,7 @@ Partial Public Class Mainform
     ''' path. Scan mode defaults to parallel.
     ''' </summary>
     Private Sub backgroundworker_varables_for_light_curtain_initialise()
-        background_work_data_pump_read_light_curtain = New backgroundworker_varables_for_light_curtain_class
+        If background_work_data_pump_read_light_curtain Is Nothing Then background_work_data_pump_read_light_curtain = New backgroundworker_varables_for_light_curtain_class
         background_work_data_pump_read_light_curtain.curtain_running = False
         background_work_data_pump_read_light_curtain.shut_down = False
         background_work_data_pump_read_light_curtain.pause_for_rs485_comms = False
@@ -608,8 +608,8 @@ Partial Public Class Mainform
     ''' All fields are copied under one lock, so the returned values come from the same moment.
     ''' The beam count, address and analogue port mode are not part of the copy.
     ''' </summary>
-    Public Function read_forground_work_data_pump_read_light_curtain() As backgroundworker_varables_for_light_curtain
-        Dim functions_varables_for_light_curtain_read_instance As backgroundworker_varables_for_light_curtain
+    Public Function read_forground_work_data_pump_read_light_curtain() As backgroundworker_varables_for_light_curtain_class
+        Dim functions_varables_for_light_curtain_read_instance As New backgroundworker_varables_for_light_curtain_class
         SyncLock background_work_data_pump_read_light_curtain
             functions_varables_for_light_curtain_read_instance.curtain_running = background_work_data_pump_read_light_curtain.curtain_running
             functions_varables_for_light_curtain_read_instance.shut_down = background_work_data_pump_read_light_curtain.shut_down
@@ -628,8 +628,8 @@ Partial Public Class Mainform
     ''' This is the same copy as the function above. It logs pause states to the debug output
     ''' window instead of Trace.
     ''' </summary>
-    Public Function read_background_work_data_pump_read_light_curtain() As backgroundworker_varables_for_light_curtain
-        Dim functions_varables_for_light_curtain_read_instance As backgroundworker_varables_for_light_curtain
+    Public Function read_background_work_data_pump_read_light_curtain() As backgroundworker_varables_for_light_curtain_class
+        Dim functions_varables_for_light_curtain_read_instance As New backgroundworker_varables_for_light_curtain_class
         SyncLock background_work_data_pump_read_light_curtain
             functions_varables_for_light_curtain_read_instance.curtain_running = background_work_data_pump_read_light_curtain.curtain_running
             functions_varables_for_light_curtain_read_instance.shut_down = background_work_data_pump_read_light_curtain.shut_down

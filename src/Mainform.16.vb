@@ -108,11 +108,11 @@ Partial Public Class Mainform
                 ' Up to number_of_bytes bytes are copied, so the destination array must hold
                 ' at least that many.
                 For k = 0 To j - 1
-                    light_curtain_Firmware_details_Light_curtain_module_16bytes(k) = setting_data_array(k)
+                    light_curtain_Firmware_details_COMS_module_16bytes(k) = setting_data_array(k)
                 Next
             Case util_bit_setting_description.Firmware_details_Light_curtain_module_16bytes
                 For k = 0 To j - 1
-                    light_curtain_Firmware_details_COMS_module_16bytes(k) = setting_data_array(k)
+                    light_curtain_Firmware_details_Light_curtain_module_16bytes(k) = setting_data_array(k)
                 Next
             Case util_bit_setting_description.RS485_address_setting_changed
                 light_curtain_configuration.RS485_address_setting = setting_data_array(0) * 256 + setting_data_array(1)

@@ -373,7 +373,7 @@ Partial Public Class Mainform
     End Sub
     Private Sub demo_mode()
 
-        If MNU_Connect_Disconnect.Text Is zalbefen_langauge.ButtonTextOpenPort Then
+        If MNU_Connect_Disconnect.Text = zalbefen_langauge.ButtonTextOpenPort Then
             MNU_Connect_Disconnect.Text = zalbefen_langauge.ButtonTextClosePort
 
 

@@ -6,10 +6,6 @@ Imports System.Drawing.Color
 Partial Public Class Mainform
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' This is the Win32 extended window style value 0x80.
-    ''' </summary>
-    Private Const WS_EX_TOOLWINDOW As Integer = 128
 
 
 
@@ -180,7 +176,7 @@ Partial Public Class Mainform
                             Do
                                 pos_s = pos_s + 1
                                 If n_byte > -1 Then n_byte = file_stream.ReadByte()
-                                If value > -1 And value < 256 Then
+                                If n_byte > -1 And n_byte < 256 Then
                                     line_string &= Chr(n_byte)
                                 End If
                             Loop Until pos_s >= CInt(file_size) Or n_byte < 0

@@ -388,7 +388,7 @@ Partial Public Class Mainform
                     ' error_code from the reply.
                     If data_out.RX_buffer_bytes(1) = function_code + &H80 And modbus_read_direct.CRC_approved = True Then
                         modbus_read_direct.error_ = True
-                        modbus_read_direct.error_code = data_out.RX_buffer_bytes(3)
+                        modbus_read_direct.error_code = data_out.RX_buffer_bytes(2)
                     End If
                     If debug_crc Then
                         RX_buffer_Marshal(data_out)

@@ -192,12 +192,12 @@ Partial Public Class Mainform
             'check the port speed
             If UserPort1.SelectedPort.BaudRate <> Serial_communication_baud_rate Then
                 ' A baud rate mismatch only warns; the write still goes ahead.
-                MsgBox(comms_text_5 & vbLf & comms_text_6 & Str(UserPort1.SelectedPort.BaudRate))
-                Debug.Print(comms_text_5 & vbLf & comms_text_6 & Str(UserPort1.SelectedPort.BaudRate))
+                MsgBox(zalbefen_langauge.comms_text_5 & vbLf & zalbefen_langauge.comms_text_6 & Str(UserPort1.SelectedPort.BaudRate))
+                Debug.Print(zalbefen_langauge.comms_text_5 & vbLf & zalbefen_langauge.comms_text_6 & Str(UserPort1.SelectedPort.BaudRate))
             End If
 
             'check serial comm state
-            If comPortExists And selectedPortState = selectedPortState_open And UserPort1.SelectedPort.IsOpen Then
+            If comPortExists And selectedPortState = zalbefen_langauge.selectedPortState_open And UserPort1.SelectedPort.IsOpen Then
 
                 UserPort1.SelectedPort.ReadTimeout = MODBUS_read_time_out_for_normal_operations_in_milliseconds
                 UserPort1.SelectedPort.WriteTimeout = MODBUS_write_time_out_for_normal_operations_in_milliseconds
@@ -306,9 +306,9 @@ Partial Public Class Mainform
 
                             TX_RX_comms_time_out_trip = True
 
-                            If selectedPortState = selectedPortState_open And UserPort1.SelectedPort.IsOpen And project_debug_tab Then
+                            If selectedPortState = zalbefen_langauge.selectedPortState_open And UserPort1.SelectedPort.IsOpen And project_debug_tab Then
 
-                                MsgBox(comms_text_3 & vbLf & comms_text_4 & vbLf)
+                                MsgBox(zalbefen_langauge.comms_text_3 & vbLf & zalbefen_langauge.comms_text_4 & vbLf)
 
                             End If
 
@@ -345,7 +345,7 @@ Partial Public Class Mainform
                     ' under two bytes would throw here and end in the catch-all with code 25.
                     If output.RX_buffer_bytes(1) = function_code + &H80 And modbus_write_direct.CRC_approved Then
                         modbus_write_direct.error_ = True
-                        modbus_write_direct.error_code = output.RX_buffer_bytes(3)
+                        modbus_write_direct.error_code = output.RX_buffer_bytes(2)
                     End If
 
                     If Modbus_debug Then
@@ -365,7 +365,7 @@ Partial Public Class Mainform
 
                 ' When the port is not open, only the status bar is updated. Execution then falls
                 ' through and returns the placeholder result.
-                message_bar(comms_text_38, Color.Blue)
+                message_bar(zalbefen_langauge.comms_text_38, Color.Blue)
 
             End If
 
@@ -496,7 +496,7 @@ Partial Public Class Mainform
         ' Runs before the counters are read, so the displayed values have already passed the
         ' overrun check.
         check_modbus_count_for_over_run()
-        count_string = comms_text_7 & Str(MODBUS_count_of_tx_rx_actions) & " : " & Str(MODBUS_count_of_CRC_errors)
+        count_string = zalbefen_langauge.comms_text_7 & Str(MODBUS_count_of_tx_rx_actions) & " : " & Str(MODBUS_count_of_CRC_errors)
 
         report_modbuss_error(Color.Black, time_time & count_string)
 
@@ -555,8 +555,8 @@ Partial Public Class Mainform
                        function_code, _
                        Modbus_CRC16M.uint16_to_two_bytes(modbus_table_start_address).high_byte, _
                        Modbus_CRC16M.uint16_to_two_bytes(modbus_table_start_address).low_byte, _
-                       Modbus_CRC16M.uint16_to_two_bytes(modbus_table_start_address).high_byte, _
-                       Modbus_CRC16M.uint16_to_two_bytes(modbus_table_start_address).low_byte}
+                       Modbus_CRC16M.uint16_to_two_bytes(number_of_bytes / 2).high_byte, _
+                       Modbus_CRC16M.uint16_to_two_bytes(number_of_bytes / 2).low_byte}
 
             not_crc = Modbus_CRC16M.Modbus_CRC(command, 6)
 
@@ -661,6 +661,7 @@ Partial Public Class Mainform
     ''' </summary>
     Private Sub initialise_data_structure_arrays_for_light_curtain()
 
+        backgroundworker_varables_for_light_curtain_initialise()
         cross_beam_data = New cross_beam_data_class(background_work_data_pump_read_light_curtain.number_of_beam_on_light_curtain)
 
         Dim number_of_bytes_to_read As Integer = util_number_of_bytes_beam_to_read(background_work_data_pump_read_light_curtain.number_of_beam_on_light_curtain)
@@ -681,7 +682,6 @@ Partial Public Class Mainform
         initialise_light_curtain_settings_processed(4)
         initialise_Minimum_Coherent_area_size(1)
         initialise_light_curtain_blanking_registers(number_of_bytes_to_read)
-        backgroundworker_varables_for_light_curtain_initialise()
 
         light_curtain_configuration = New light_curtain_configuration_structure(16)
 

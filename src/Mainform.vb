@@ -28,7 +28,7 @@ Partial Public Class Mainform
     ''' Tick handler may use controls directly, but any long work on the UI thread delays it.
     ''' </summary>
     Friend WithEvents tmrLookForPortChanges As System.Windows.Forms.Timer
-    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.Label
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripDropDownButton

@@ -79,7 +79,7 @@ Public Class Received_chain_debug_form
         temp_command_result.TX_failure = False
         temp_command_result.RX_time_out = False
         temp_command_result.exit_due_to_general_error = False
-        temp_command_result.RX_buffer_size = 8
+        temp_command_result.RX_buffer_size = 7
         temp_command_result.RX_data_received_full_length = True
 
         Mainform.debug_output(Color.Red, " Injected RX packet : " & txt_Command_byte1.Text & "h " & txt_Command_byte2.Text & "h " & txt_Command_byte3.Text & "h " & txt_Command_byte4.Text & "h " & txt_Command_byte5.Text & "h " & txt_Command_byte6.Text & "h " & txt_Command_byte7.Text & "h " & txt_Command_byte8.Text & "h ")

@@ -22,32 +22,33 @@ End Enum
 ''' Members 0 to 63 are bit numbers (0 = least significant) of the 64-bit general settings word
 ''' (registers 21-24, big-endian): modbus_update_light_curtain_settings_bit_value sets or clears
 ''' bit CByte(member). Members from 64 up are case codes of the other settings, in the order
-''' Mainform.10.vb lists them; they are never used as bit numbers.
+''' Mainform.10.vb lists them; they are never used as bit numbers. The output and analogue bits
+''' are the ones Mainform.16.vb tests (3/6, 8/11, 13/16, 18/21 and 24/26).
 ''' </summary>
 Public Enum util_bit_setting_description
     Dark_mode_or_light_mode = 0
     Hole_detection__Invert_beam_data = 1
     Gain_mode_or_Auto_gain = 2
-    Measure_blanking_data__zero_if_read__Can_only_be_set = 3
-    Measure_size_of_minimnum_coherent_detection_area_in_beam_count = 4
-    Blanking_data_measured_and_stored_at_start_up = 5
-    Analogue_output_enabled = 6
-    Analogue_output_voltage_mode_0_or_current_mode_1 = 7
-    Analogue_output_forced_to_a_set_value = 8
-    Output_1_processing_enabled = 9
-    Output_1_forced = 10
-    Output_1_forced_high_low = 11
-    Output_2_processing_enabled = 12
-    Output_2_forced = 13
-    Output_2_forced_high_low = 14
-    Output_3_processing_enabled = 15
+    Output_1_processing_enabled = 3
+    Output_1_forced = 6
+    Output_1_forced_high_low = 7
+    Output_2_processing_enabled = 8
+    Output_2_forced = 11
+    Output_2_forced_high_low = 12
+    Output_3_processing_enabled = 13
     Output_3_forced = 16
     Output_3_forced_high_low = 17
     Output_4_processing_enabled = 18
-    Output_4_forced = 19
-    Output_4_forced_high_low = 20
-    Inversed_display_format = 21
-    Dont_save_to_eeprom = 22
+    Output_4_forced = 21
+    Output_4_forced_high_low = 22
+    Analogue_output_enabled = 24
+    Analogue_output_voltage_mode_0_or_current_mode_1 = 25
+    Analogue_output_forced_to_a_set_value = 26
+    Measure_blanking_data__zero_if_read__Can_only_be_set = 28
+    Measure_size_of_minimnum_coherent_detection_area_in_beam_count = 29
+    Blanking_data_measured_and_stored_at_start_up = 30
+    Inversed_display_format = 31
+    Dont_save_to_eeprom = 32
 
     My_configuration_type = 64
     Production_YR

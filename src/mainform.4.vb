@@ -64,7 +64,8 @@ Partial Public Class Mainform
 
 
     'Load the form and set as much backgoround data as possible
-    Private Sub Form1_Load(sender As Object, e As EventArgs)
+    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        initialise_start_values_at_boot_up()
 
         'if there is a language save request the update teh no of supported launguages and load that up
         If CInt(My.Settings.xml_language_setting_index) > 0 And CInt(My.Settings.xml_language_setting_index) < (xml_number_of_supported_languages + 1) Then
@@ -193,6 +194,7 @@ Partial Public Class Mainform
         ' These handlers are added only after the initial port setup, so events raised during that
         ' setup do not reach these form methods.
         AddHandler ComPorts.debug_output, AddressOf Me.debug_output
+        AddHandler UserPort1.SelectedPort.ErrorReceived, AddressOf Me.ErrorReceived
         AddHandler PortSettingsDialog.UserInterfaceData, AddressOf Me.UI_AccessFormMarshal
         ' Port changes applied in the settings dialog come back to the form through
         ' COM_SetPortParameters.
@@ -226,7 +228,7 @@ Partial Public Class Mainform
 
     'Handles the FormClosing event. Executes when user
     'clicks the "X" in the top right corner of the form.
-    Private Sub MainForm_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub MainForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
 
         ' The window close button and the Exit menu share the same shutdown routine.
         close_down_application_processes_safely()
@@ -234,7 +236,7 @@ Partial Public Class Mainform
     End Sub
 
     'The Exit menu is selected.
-    Private Sub close_down_application_safely(sender As Object, e As EventArgs)
+    Private Sub close_down_application_safely(sender As Object, e As EventArgs) Handles Exit_ToolStripMenuItem.Click
 
         close_down_application_processes_safely()
 
@@ -740,7 +742,7 @@ Partial Public Class Mainform
     'Looks for changes in ports.
 
     Private Sub tmrLookForPortChanges_Tick(ByVal sender As System.Object, _
-                                              ByVal e As System.EventArgs)
+                                              ByVal e As System.EventArgs) Handles tmrLookForPortChanges.Tick
 
         'Look for a COM port.
         ComPorts.FindComPorts()

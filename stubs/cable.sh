@@ -5,15 +5,16 @@
 #                           end) and /tmp/lightcurtain (the device's end) with socat, starts the stand-in
 #   stubs/cable.sh stop     stops both
 # Mono's SerialPort needs the shim on a pty: run the program with LD_PRELOAD=stubs/modemlines/modemlines.so.
-# Build output, PIDs and the stand-in's log go to $CABLE_DIR (default /tmp/gartalio_cable).
+# Build output, PIDs and the stand-in's log go to $CABLE_DIR (default /tmp/gartalio_cable); the two ends can be
+# named by $PROGRAM_PORT (default /dev/ttyUSB0) and $DEVICE_PORT (default /tmp/lightcurtain).
 # Never touches /dev/ttyS0 or any real port.
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd)
 dir=${CABLE_DIR:-/tmp/gartalio_cable}
 shim=$here/modemlines/modemlines.so
 exe=$dir/bin/lightcurtain/debug/lightcurtain.exe
-host_end=/dev/ttyUSB0
-device_end=/tmp/lightcurtain
+host_end=${PROGRAM_PORT:-/dev/ttyUSB0}
+device_end=${DEVICE_PORT:-/tmp/lightcurtain}
 pids=$dir/pids
 
 stop() {

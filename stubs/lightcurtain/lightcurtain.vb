@@ -112,14 +112,14 @@ Module device
         Return reply.ToArray()
     End Function
 
-    ''' <summary>The broken beams of the moving window in register r of a beam block (one bit a beam, high byte first, the lowest beam of a byte in its bit 7).</summary>
+    ''' <summary>The made beams (bit set) around the moving window of broken beams (bit clear) in register r of a beam block (one bit a beam, high byte first, the lowest beam of a byte in its bit 7).</summary>
     Function window_bits(ByVal r As Integer) As Integer
         For Each block As Integer In beam_blocks
             If r >= block And r < block + block_registers Then
                 Dim value As Integer = 0
                 For bit As Integer = 0 To 15
                     Dim beam As Integer = (r - block) * 16 + (15 - bit) ' the high byte holds the lower beams, each byte MSB first
-                    If beam < number_of_beams AndAlso (beam - window_start(block) + number_of_beams) Mod number_of_beams < window_width Then value = value Or (1 << bit)
+                    If beam < number_of_beams AndAlso (beam - window_start(block) + number_of_beams) Mod number_of_beams >= window_width Then value = value Or (1 << bit)
                 Next
                 Return value
             End If
