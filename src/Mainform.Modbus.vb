@@ -71,7 +71,7 @@ Partial Public Class Mainform
         ' the language and settings file, shipped next to the program; hidden tab pages
         xml_number_of_supported_languages = 1
         use_xml_langauge_external_settings_file = True
-        xml_setting_file_location = Application.StartupPath
+        xml_setting_file_location = IO.Path.GetDirectoryName(GetType(Mainform).Assembly.Location)
         xml_setting_file_name = "GartaLio_settings.xml"
         user_allowed_to_select_which_xml_file_to_read_in = False
         hiddenPages = New List(Of TabPage)

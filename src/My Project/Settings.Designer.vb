@@ -87,7 +87,8 @@ Namespace My
             End Set
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("")>
+        ''' <summary>The saved port: by default the first USB serial adapter of a Linux machine (also the virtual cable's end).</summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("/dev/ttyUSB0")>
         Public Property ComPort() As String
             Get
                 Return CType(Me("ComPort"), String)

@@ -1,0 +1,94 @@
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The program as it runs for a user: its own main form (My.Forms' default instance, the one the
+''' other forms reach as Mainform) on a UI thread of its own, started once for all tests, with the
+''' saved port pointed at the virtual cable's end ($GARTALIO_PORT, default /dev/ttyUSB0) where the
+''' light curtain stand-in answers. Tests act on the form through On_ui, so no test waits on a
+''' message box: a call that does not come back in time fails.
+''' </summary>
+Public Module Running_program
+
+    Public ReadOnly Port As String = If(Environment.GetEnvironmentVariable("GARTALIO_PORT"), "/dev/ttyUSB0")
+    Private form As GartaLio.Mainform
+
+    ''' <summary>The program's main form, started on first use.</summary>
+    Public Function Main_form() As GartaLio.Mainform
+        If form IsNot Nothing Then Return form
+        GartaLio.My.MySettings.Default.ComPort = Port
+        Dim shown As New ManualResetEventSlim
+        Dim ui As New Thread(Sub()
+                                 form = GartaLio.My.MyProject.Forms.Mainform
+                                 AddHandler form.Shown, Sub() shown.Set()
+                                 Application.Run(form)
+                             End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.IsBackground = True
+        ui.Start()
+        If Not shown.Wait(60000) Then Throw New TimeoutException("the main form did not show")
+        Return form
+    End Function
+
+    ''' <summary>Runs an action on the form's thread and waits for it (30 s at most).</summary>
+    Public Sub On_ui(action As Action, Optional timeout_ms As Integer = 30000)
+        Dim call_ As IAsyncResult = Main_form().BeginInvoke(action)
+        If Not call_.AsyncWaitHandle.WaitOne(timeout_ms) Then Throw New TimeoutException("the form's thread did not come back (a message box?)")
+        form.EndInvoke(call_)
+    End Sub
+
+    Public Function On_ui(Of T)(value As Func(Of T)) As T
+        Dim result As T
+        On_ui(Sub() result = value())
+        Return result
+    End Function
+
+    ''' <summary>Waits until the condition, tested on the form's thread, holds.</summary>
+    Public Function Wait_until(condition As Func(Of Boolean), Optional timeout_ms As Integer = 20000) As Boolean
+        Dim waited As Stopwatch = Stopwatch.StartNew
+        Do
+            If On_ui(condition) Then Return True
+            Thread.Sleep(50)
+        Loop While waited.ElapsedMilliseconds < timeout_ms
+        Return False
+    End Function
+
+    ''' <summary>True while the polling thread runs against the curtain.</summary>
+    Public Function Polling() As Boolean
+        Dim worker As Thread = Main_form().setup_worker_Thread_background
+        Return worker IsNot Nothing AndAlso worker.IsAlive
+    End Function
+
+    ''' <summary>Connect through the menu, as a user does, and wait until the polling thread runs.</summary>
+    Public Sub Connect()
+        If Polling() Then Return
+        On_ui(Sub() form.MNU_Connect_Disconnect.PerformClick(), 60000)
+        If Not Wait_until(AddressOf Polling) Then Throw New TimeoutException("Connect did not start the polling thread")
+    End Sub
+
+    ''' <summary>Disconnect through the menu, if connected.</summary>
+    Public Sub Disconnect()
+        If On_ui(Function() form.MNU_Connect_Disconnect.Text = GartaLio.Mainform.zalbefen_langauge.ButtonTextOpenPort) Then Return
+        On_ui(Sub() form.MNU_Connect_Disconnect.PerformClick(), 60000)
+        Wait_until(Function() Not Polling())
+    End Sub
+
+    ''' <summary>
+    ''' Reads holding registers of the device through the program's own modbus_read, holding the
+    ''' port as the polling thread does, so the two never talk at once.
+    ''' </summary>
+    Public Function Device_registers(start As UShort, count As Integer) As UShort()
+        Dim reply As modbus_comms_output
+        SyncLock Main_form().UserPort1.SelectedPort
+            reply = form.modbus_read(form.rs485_address_as_byte, 3, start, CUShort(count * 2))
+        End SyncLock
+        If Not reply.CRC_approved Or reply.error_ Then Throw New InvalidOperationException("the device did not answer the read")
+        Dim registers(count - 1) As UShort
+        For i As Integer = 0 To count - 1
+            registers(i) = CUShort(reply.packet(3 + 2 * i) * 256 + reply.packet(4 + 2 * i))
+        Next
+        Return registers
+    End Function
+
+End Module
