@@ -28,6 +28,12 @@ Public Module Running_program
         ui.IsBackground = True
         ui.Start()
         If Not shown.Wait(60000) Then Throw New TimeoutException("the main form did not show")
+        ' at the end of the run the program is closed as a user closes it, before the runner unloads
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
+                                                             Disconnect()
+                                                             form.BeginInvoke(New Action(AddressOf form.Close))
+                                                             ui.Join(20000)
+                                                         End Sub
         Return form
     End Function
 
@@ -89,6 +95,28 @@ Public Module Running_program
             registers(i) = CUShort(reply.packet(3 + 2 * i) * 256 + reply.packet(4 + 2 * i))
         Next
         Return registers
+    End Function
+
+    ''' <summary>
+    ''' Runs an action on the form's thread that is to end in a message box of the program's own:
+    ''' waits for the box, closes it and returns its text (Nothing when no box came).
+    ''' </summary>
+    Public Function Message_box_of(action As Action, Optional timeout_ms As Integer = 15000) As String
+        Dim call_ As IAsyncResult = Main_form().BeginInvoke(action)
+        Dim text As String = Nothing
+        Wait_until(Function()
+                       For Each open_form As Form In Application.OpenForms
+                           If open_form.GetType().Name = "MessageBoxForm" Then
+                               text = CStr(open_form.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(open_form))
+                               open_form.Close()
+                               Return True
+                           End If
+                       Next
+                       Return call_.IsCompleted
+                   End Function, timeout_ms)
+        If Not call_.AsyncWaitHandle.WaitOne(30000) Then Throw New TimeoutException("the form's thread did not come back")
+        form.EndInvoke(call_)
+        Return text
     End Function
 
 End Module
