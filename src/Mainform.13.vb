@@ -84,7 +84,10 @@ Partial Public Class Mainform
         If blanking_data.Modbus_read_data_successful = True Then
             light_curtain_blanking_registers_previous_read = light_curtain_blanking_registers
             light_curtain_blanking_registers = blanking_data
-            light_curtain_blanking_settings_buffer_update(light_curtain_blanking_registers)
+            ' shown only when it changed (False = not identical), so the polling does not overwrite a
+            ' blanking text the user is editing in RTB_blanking
+            error_array_changed_flag = check_data_array_for_change_in_settings(light_curtain_blanking_registers, light_curtain_blanking_registers_previous_read, "blanking_data_buffer_process")
+            If error_array_changed_flag = False Then light_curtain_blanking_settings_buffer_update(light_curtain_blanking_registers)
         End If
     End Sub
 

@@ -594,6 +594,12 @@ Partial Public Class Mainform
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.save_to_eeprom", value)
                 End Select
+            ' The new bus address (1-127) goes to its register. Once the curtain has taken it, the
+            ' program talks to the curtain at that address.
+            Case util_bit_setting_description.RS485_address_setting_changed
+                SyncLock UserPort1.SelectedPort
+                    If Not modbus_write(rs485_address_as_byte, modbus_function_type.Write_Holding_16d, Modbus_table_address_for_RS485_addresss, 2, {String_functions.highbyte(value), String_functions.lowbyte(value)}).error_ Then rs485_address_as_byte = CByte(value)
+                End SyncLock
             ' An unhandled setting writes nothing. It is reported with its enum name.
             Case Else
                 update_general_settings_not_supported(" settings bit  : " & function_to_update.ToString & vbLf, value)

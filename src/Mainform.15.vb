@@ -263,6 +263,7 @@ Partial Public Class Mainform
             Exit Sub
         End If
         data_pump_read_light_curtain = str_to_blanking_array(blanking_string)
+        If Not data_pump_read_light_curtain.Modbus_read_data_successful Then Exit Sub ' a wrong format (its message shown) is not sent
 
 
         ' pull out the first x bytes - where x is the number of bytes used for the assigned number of beams detected by the light curtain.

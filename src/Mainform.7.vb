@@ -239,6 +239,7 @@ Partial Public Class Mainform
                                 RS485_Write_read_MODBUS.RX_data_received_full_length = False
                             End If
                             RS485_Write_read_MODBUS.RX_buffer_bytes = RX_byte_exception_buffer
+                            If rx_diagnostic_data_save Then process_RX_buffer_byte(RS485_Write_read_MODBUS) ' the Debug RX packets record function
                             RS485_Write_read_MODBUS.RX_read_time_in_milliseconds = run_time_milliseconds(comms_stopwatch.ElapsedTicks)
                             If monitor_port_error_code = True Then
                                 debug_text = "~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~" & vbLf
@@ -360,6 +361,7 @@ Partial Public Class Mainform
                                         RS485_Write_read_MODBUS.RX_data_received_full_length = False
                                     End If
                                     RS485_Write_read_MODBUS.RX_buffer_bytes = RX_byte_exception_buffer
+                                    If rx_diagnostic_data_save Then process_RX_buffer_byte(RS485_Write_read_MODBUS) ' the Debug RX packets record function
 
                                 End If
 

@@ -568,7 +568,7 @@ Partial Public Class Mainform
             output = RS485_Write_read_MODBUS(not_crc, 8, byte_length_header, MODBUS_read_time_out_for_normal_operations_in_milliseconds)
 
 
-            If Not output.RX_time_out Or Not output.TX_failure Then
+            If Not output.RX_time_out And Not output.TX_failure Then
 
                 Console.WriteLine(" RS485_Write_read_MODBUS : TX/RX packet No : " & Str(count) & " OK")
 

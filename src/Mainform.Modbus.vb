@@ -381,6 +381,8 @@ Partial Public Class Mainform
         Catch ex As Exception
             Trace.WriteLine("background_work_data_pump_read_light_curtain stopped by : " & ex.Message)
         End Try
+        ' a thread that a newer polling thread has replaced leaves that thread's state alone
+        If Thread.CurrentThread IsNot setup_worker_Thread_background Then Exit Sub
         SyncLock background_work_data_pump_read_light_curtain
             background_work_data_pump_read_light_curtain.curtain_running = False
             background_work_data_pump_read_light_curtain.pause_for_rs485_comms_accepted = False
@@ -389,13 +391,17 @@ Partial Public Class Mainform
         clear_graphic_display_Marshal()
     End Sub
 
-    ''' <summary>False once shut_down is set or the port is closed.</summary>
+    ''' <summary>
+    ''' False once shut_down is set or the port is closed, and for a thread that a newer polling thread
+    ''' has replaced (one that did not stop in time, e.g. held in a marshalled call, while the poll
+    ''' was restarted, perhaps at another bus address).
+    ''' </summary>
     Private Function data_pump_keeps_running() As Boolean
         Dim shut_down As Boolean
         SyncLock background_work_data_pump_read_light_curtain
             shut_down = background_work_data_pump_read_light_curtain.shut_down
         End SyncLock
-        Return Not shut_down AndAlso UserPort1.SelectedPort.IsOpen
+        Return Not shut_down AndAlso UserPort1.SelectedPort.IsOpen AndAlso Thread.CurrentThread Is setup_worker_Thread_background
     End Function
 
     ''' <summary>One read under the port lock; False (and no read) when the pump must stop.</summary>
@@ -442,6 +448,9 @@ Partial Public Class Mainform
             settings_bits = (settings_bits << 8) Or setting_data_array(byte_index)
         Next
         Dim bit_set = Function(bit As util_bit_setting_description) test_if_bit_in_number_word_is_true(settings_bits, CInt(bit))
+        ' the buttons set below are the read-back: their handlers must not write it back
+        Dim controls_already_being_set As Boolean = general_setup_button_pressed_update_in_progress
+        general_setup_button_pressed_update_in_progress = True
 
         If Not first_run AndAlso previous_setting.data_array IsNot Nothing AndAlso previous_setting.data_array.Length = current_setting.data_array.Length Then
             Trace.WriteLine(" General settings bits changed : " & Hex(settings_bits Xor util_get_settings_bits(previous_setting)) & "h")
@@ -482,6 +491,7 @@ Partial Public Class Mainform
         CB_display_inverse.Checked = inversed
         If display_size.display_inversed <> inversed Then display_inverse(inversed)
         CB_Save_to_EEPROM.Checked = bit_set(util_bit_setting_description.Dont_save_to_eeprom) Xor dont_save_to_eeprom_obsolete_version
+        general_setup_button_pressed_update_in_progress = controls_already_being_set
     End Sub
 
     ''' <summary>
@@ -492,7 +502,10 @@ Partial Public Class Mainform
     Private Sub get_dont_save_to_eeprom_compatibility()
         dont_save_to_eeprom_obsolete_version = (light_curtain_firmwareVersionNumber < 110)
         If light_curtain_settings_registers_read.data_array Is Nothing OrElse light_curtain_settings_registers_read.data_array.Length < light_curtain_settings_processed.general_settings.byte_index_from_settings_base_address + 8 Then Exit Sub
+        Dim controls_already_being_set As Boolean = general_setup_button_pressed_update_in_progress
+        general_setup_button_pressed_update_in_progress = True ' a read-back: the box's handler must not write it
         CB_Save_to_EEPROM.Checked = test_if_bit_in_number_word_is_true(util_get_settings_bits(light_curtain_settings_registers_read), util_bit_setting_description.Dont_save_to_eeprom) Xor dont_save_to_eeprom_obsolete_version
+        general_setup_button_pressed_update_in_progress = controls_already_being_set
     End Sub
 
     ''' <summary>
@@ -517,13 +530,10 @@ Partial Public Class Mainform
         Dim number_of_beams As Integer = background_work_data_pump_read_light_curtain.number_of_beam_on_light_curtain
         Dim n_bytes As Integer = util_number_of_bytes_beam_to_read(number_of_beams)
         Dim demo_scan As New cross_beam_data_class.cross_beam_data_struc(n_bytes)
-        Dim pattern As Byte
-        For byte_index As Integer = 0 To n_bytes - 1
-            pattern = If(byte_index = n_bytes \ 2, CByte(&HF), CByte(&HFF))
-            demo_scan.parrel_scan_data_in_bytes(byte_index) = String_functions.byte_to_sequential_lookup(pattern)
-            demo_scan.down_scan_data_in_bytes(byte_index) = String_functions.byte_to_sequential_lookup(pattern)
-            demo_scan.up_scan_data_in_bytes(byte_index) = String_functions.byte_to_sequential_lookup(pattern)
-        Next
+        Dim raw_bytes() As Byte = demo_raw_beam_bytes(n_bytes)
+        raw_bytes.CopyTo(demo_scan.parrel_scan_data_in_bytes, 0)
+        raw_bytes.CopyTo(demo_scan.down_scan_data_in_bytes, 0)
+        raw_bytes.CopyTo(demo_scan.up_scan_data_in_bytes, 0)
         demo_scan.Modbus_read_data_successful = True
         demo_scan.number_of_beam_on_light_curtain = number_of_beams
         SyncLock graphic_settings
@@ -538,6 +548,19 @@ Partial Public Class Mainform
         menu_display_when_connected()
         draw_data_plot_buffer_cross_scan_Marshal(demo_scan)
     End Sub
+
+    ''' <summary>
+    ''' The made-up raw bytes of one beam block as the curtain sends them (the lowest beam of a byte in
+    ''' bit 7): all beams made except a broken window of four beams in the middle byte. The demo draws
+    ''' them and the debug page's test data button writes them into the curtain.
+    ''' </summary>
+    Private Function demo_raw_beam_bytes(ByVal n_bytes As Integer) As Byte()
+        Dim raw_bytes(n_bytes - 1) As Byte
+        For byte_index As Integer = 0 To n_bytes - 1
+            raw_bytes(byte_index) = String_functions.byte_to_sequential_lookup(If(byte_index = n_bytes \ 2, CByte(&HF), CByte(&HFF)))
+        Next
+        Return raw_bytes
+    End Function
 
     ''' <summary>Leaves demo mode: parallel scan again and the not-connected display.</summary>
     Private Sub load_up_raw_X_byte_data_pump_data_demo_disconnect()

@@ -573,6 +573,7 @@ Partial Class Mainform
         Me.VSB_SIZE.Name = "VSB_SIZE"
         Me.VSB_SIZE.Location = New Point(326, 44)
         Me.VSB_SIZE.Size = New Size(20, 520)
+        Me.VSB_SIZE.LargeChange = 1 ' the thumb reaches Maximum: every beam can be shown
         'Label6
         Me.Label6.Name = "Label6"
         Me.Label6.Location = New Point(358, 26)
@@ -582,6 +583,7 @@ Partial Class Mainform
         Me.VSB_Position.Name = "VSB_Position"
         Me.VSB_Position.Location = New Point(370, 44)
         Me.VSB_Position.Size = New Size(20, 520)
+        Me.VSB_Position.LargeChange = 1
         'Label34
         Me.Label34.Name = "Label34"
         Me.Label34.Location = New Point(316, 568)

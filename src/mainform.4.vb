@@ -230,17 +230,31 @@ Partial Public Class Mainform
     'clicks the "X" in the top right corner of the form.
     Private Sub MainForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
 
+        ' Mono's Application.DoEvents takes the quit message off the queue and drops it, so a window
+        ' closed inside a DoEvents (the draws that the polling thread marshals pump messages) leaves
+        ' Application.Run running for ever: such a close is tried again when the message loop is idle.
+        RemoveHandler Application.Idle, AddressOf close_when_idle
+        If New StackTrace().GetFrames().Any(Function(frame) frame.GetMethod().Name = "DoEvents") Then
+            e.Cancel = True
+            AddHandler Application.Idle, AddressOf close_when_idle
+            Exit Sub
+        End If
         ' The window close button and the Exit menu share the same shutdown routine.
         close_down_application_processes_safely()
 
     End Sub
 
+    Private Sub close_when_idle(sender As Object, e As EventArgs)
+        If Not IsDisposed Then Close()
+    End Sub
+
     'The Exit menu is selected.
     Private Sub close_down_application_safely(sender As Object, e As EventArgs) Handles Exit_ToolStripMenuItem.Click
 
-        close_down_application_processes_safely()
+        close_down_application_safely_subroutine()
 
     End Sub
+
     Private Sub close_down_application_processes_safely()
 
         stop_running_process_for_menu_item_change()
@@ -735,6 +749,8 @@ Partial Public Class Mainform
         Catch ex As System.IO.IOException
             UserPort1.ParameterChanged = True
             DisplayException("SS02 TerminalSystem.IO.IOException", ex)
+        Catch ex As NotImplementedException
+            ' Mono's SerialPort has no ReceivedBytesThreshold (it tunes only DataReceived, unused here)
         End Try
 
     End Sub
@@ -818,6 +834,7 @@ Partial Public Class Mainform
         If Debug_mode = False Then
             ' Leaving debug mode also withdraws the device connection approval.
             connection_to_serial_device_approved = False ' stop comport output if debug is not set
+            System.Diagnostics.Debug.Listeners.Remove(mydebugWriter)
             Debug_results_form.Close()
             ToolStrip1.BackColor = SystemColors.Control
             TL_DEBUG_ON_OFF.Visible = False

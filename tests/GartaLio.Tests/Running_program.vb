@@ -99,24 +99,26 @@ Public Module Running_program
 
     ''' <summary>
     ''' Runs an action on the form's thread that is to end in a message box of the program's own:
-    ''' waits for the box, closes it and returns its text (Nothing when no box came).
+    ''' waits for the box, closes it and returns its text (Nothing when no box came). Boxes that
+    ''' follow before the action ends are closed too; their texts come one a line, in order.
     ''' </summary>
     Public Function Message_box_of(action As Action, Optional timeout_ms As Integer = 15000) As String
         Dim call_ As IAsyncResult = Main_form().BeginInvoke(action)
-        Dim text As String = Nothing
+        Dim texts As New List(Of String)
+        Dim closed As New HashSet(Of Form)
         Wait_until(Function()
                        For Each open_form As Form In Application.OpenForms
-                           If open_form.GetType().Name = "MessageBoxForm" Then
-                               text = CStr(open_form.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(open_form))
+                           If open_form.GetType().Name = "MessageBoxForm" AndAlso closed.Add(open_form) Then
+                               texts.Add(CStr(open_form.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(open_form)))
                                open_form.Close()
-                               Return True
+                               Return False
                            End If
                        Next
                        Return call_.IsCompleted
                    End Function, timeout_ms)
         If Not call_.AsyncWaitHandle.WaitOne(30000) Then Throw New TimeoutException("the form's thread did not come back")
         form.EndInvoke(call_)
-        Return text
+        Return If(texts.Count = 0, Nothing, String.Join(vbLf, texts))
     End Function
 
 End Module

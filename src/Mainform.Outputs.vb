@@ -1,0 +1,102 @@
+''' <summary>
+''' The analogue output and the four digital outputs: the forced analogue value, each output's
+''' enable and forced high/low radio pairs, and the output status write and read of the debug page.
+''' </summary>
+Partial Public Class Mainform
+
+#Region "Analogue output"
+
+    ''' <summary>Writes TB_analog_op_level (0 - 65535) to the forced analogue value register.</summary>
+    Private Sub BTN_wrt_analogue_op_val_Click(sender As Object, e As EventArgs) Handles BTN_wrt_analogue_op_val.Click
+        Dim value As Integer
+        If Not Integer.TryParse(TB_analog_op_level.Text, value) OrElse value < 0 OrElse value > UInt16.MaxValue Then
+            MsgBox(LB_AN_3.Text & " : " & LB_AN_4.Text & " " & LB_AN_5.Text)
+            Exit Sub
+        End If
+        modbus_update_general_settings(util_bit_setting_description.Analogue_output_forced_value, CUShort(value))
+    End Sub
+
+    Private Sub BTN_wrt_zero_AN_op_Click(sender As Object, e As EventArgs) Handles BTN_wrt_zero_AN_op.Click
+        modbus_update_general_settings(util_bit_setting_description.Analogue_output_forced_value, 0)
+    End Sub
+
+#End Region
+
+#Region "Digital outputs"
+
+    ''' <summary>
+    ''' One radio pair of an output: the button that became checked writes the pair's bit (set when
+    ''' on_button is the checked one). The button that lost its check, and the program setting the
+    ''' buttons from a settings read-back, write nothing.
+    ''' </summary>
+    Private Sub output_radio_pair_changed(sender As Object, on_button As RadioButton, bit As util_bit_setting_description)
+        If general_setup_button_pressed_update_in_progress OrElse Not DirectCast(sender, RadioButton).Checked Then Exit Sub
+        modbus_update_general_settings(bit, If(sender Is on_button, 1US, 0US))
+    End Sub
+
+    Private Sub RB_DIG_1_EN_CheckedChanged(sender As Object, e As EventArgs) Handles RB_DIG_1_EN.CheckedChanged, RB_DIG_1_DIS_EN.CheckedChanged
+        output_radio_pair_changed(sender, RB_DIG_1_EN, util_bit_setting_description.Output_1_processing_enabled)
+    End Sub
+
+    Private Sub RB_DIG_1_OP_F_H_CheckedChanged(sender As Object, e As EventArgs) Handles RB_DIG_1_OP_F_H.CheckedChanged, RB_DIG_1_OP_F_L.CheckedChanged
+        output_radio_pair_changed(sender, RB_DIG_1_OP_F_H, util_bit_setting_description.Output_1_forced_high_low)
+    End Sub
+
+    Private Sub RB_DIG_2_EN_CheckedChanged(sender As Object, e As EventArgs) Handles RB_DIG_2_EN.CheckedChanged, RB_DIG_2_DIS_EN.CheckedChanged
+        output_radio_pair_changed(sender, RB_DIG_2_EN, util_bit_setting_description.Output_2_processing_enabled)
+    End Sub
+
+    Private Sub RB_DIG_2_OP_F_H_CheckedChanged(sender As Object, e As EventArgs) Handles RB_DIG_2_OP_F_H.CheckedChanged, RB_DIG_2_OP_F_L.CheckedChanged
+        output_radio_pair_changed(sender, RB_DIG_2_OP_F_H, util_bit_setting_description.Output_2_forced_high_low)
+    End Sub
+
+    Private Sub RB_DIG_3_EN_CheckedChanged(sender As Object, e As EventArgs) Handles RB_DIG_3_EN.CheckedChanged, RB_DIG_3_DIS_EN.CheckedChanged
+        output_radio_pair_changed(sender, RB_DIG_3_EN, util_bit_setting_description.Output_3_processing_enabled)
+    End Sub
+
+    Private Sub RB_DIG_3_OP_F_H_CheckedChanged(sender As Object, e As EventArgs) Handles RB_DIG_3_OP_F_H.CheckedChanged, RB_DIG_3_OP_F_L.CheckedChanged
+        output_radio_pair_changed(sender, RB_DIG_3_OP_F_H, util_bit_setting_description.Output_3_forced_high_low)
+    End Sub
+
+    Private Sub RB_DIG_4_EN_CheckedChanged(sender As Object, e As EventArgs) Handles RB_DIG_4_EN.CheckedChanged, RB_DIG_4_DIS_EN.CheckedChanged
+        output_radio_pair_changed(sender, RB_DIG_4_EN, util_bit_setting_description.Output_4_processing_enabled)
+    End Sub
+
+    Private Sub RB_DIG_4_OP_F_H_CheckedChanged(sender As Object, e As EventArgs) Handles RB_DIG_4_OP_F_H.CheckedChanged, RB_DIG_4_OP_F_L.CheckedChanged
+        output_radio_pair_changed(sender, RB_DIG_4_OP_F_H, util_bit_setting_description.Output_4_forced_high_low)
+    End Sub
+
+#End Region
+
+#Region "Output status (debug page)"
+
+    ''' <summary>
+    ''' Sets the outputs as the output pages show them: each output's forced bit (CB_DIG_n_DEBUG_EN)
+    ''' and forced high/low bit (RB_DIG_n_OP_F_H) in one write of the general settings word.
+    ''' </summary>
+    Private Sub BTN_write_output_status_Click(sender As Object, e As EventArgs) Handles BTN_write_output_status.Click
+        If light_curtain_settings_registers_read.data_array Is Nothing Then Exit Sub
+        Dim forced_boxes() As CheckBox = {CB_DIG_1_DEBUG_EN, CB_DIG_2_DEBUG_EN, CB_DIG_3_DEBUG_EN, CB_DIG_4_DEBUG_EN}
+        Dim forced_high_buttons() As RadioButton = {RB_DIG_1_OP_F_H, RB_DIG_2_OP_F_H, RB_DIG_3_OP_F_H, RB_DIG_4_OP_F_H}
+        Dim forced_bits() As util_bit_setting_description = {util_bit_setting_description.Output_1_forced, util_bit_setting_description.Output_2_forced, util_bit_setting_description.Output_3_forced, util_bit_setting_description.Output_4_forced}
+        Dim high_low_bits() As util_bit_setting_description = {util_bit_setting_description.Output_1_forced_high_low, util_bit_setting_description.Output_2_forced_high_low, util_bit_setting_description.Output_3_forced_high_low, util_bit_setting_description.Output_4_forced_high_low}
+        Dim bits(7) As multiple_bit_setting_to_update_structure
+        For output As Integer = 0 To 3
+            bits(2 * output) = New multiple_bit_setting_to_update_structure With {.function_to_update = forced_bits(output), .new_bit_value = forced_boxes(output).Checked}
+            bits(2 * output + 1) = New multiple_bit_setting_to_update_structure With {.function_to_update = high_low_bits(output), .new_bit_value = forced_high_buttons(output).Checked}
+        Next
+        direct_write_multiple_bit_settings(light_curtain_settings_registers_read, bits)
+    End Sub
+
+    ''' <summary>Reads the output status block once and shows it on the I/O lamps.</summary>
+    Private Sub BTN_rad_output_status_Click(sender As Object, e As EventArgs) Handles BTN_rad_output_status.Click
+        Dim output_status As util_Modbus_read_data_structure
+        SyncLock UserPort1.SelectedPort
+            output_status = modbus_read_registers(rs485_address_as_byte, Modbus_table_address_for_RX_rail_status, 4)
+        End SyncLock
+        Output_status_display_update(output_status)
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,139 @@
+''' <summary>
+''' The analogue output page, the four digital output pages and the output status buttons of the
+''' debug page, through the controls against the light curtain stand-in.
+''' </summary>
+Public Class Outputs_Tests
+
+    Private ReadOnly form As GartaLio.Mainform = Main_form()
+
+    ''' <summary>The device's 64-bit general settings word (registers 21-24, big-endian).</summary>
+    Private Function Settings_word() As ULong
+        Return Device_registers(21, 4).Aggregate(0UL, Function(word, register) (word << 16) Or register)
+    End Function
+
+    Private Function Settings_bit(bit As Integer) As Boolean
+        Return ((Settings_word() >> bit) And 1UL) = 1UL
+    End Function
+
+    ''' <summary>Shows a settings page (the debug page is hidden in a released program) on top.</summary>
+    Private Sub Show_page(page As TabPage)
+        If Not form.TABC_Settings.TabPages.Contains(page) Then form.TABC_Settings.TabPages.Add(page)
+        form.TABC_Settings.SelectedTab = page
+    End Sub
+
+    ''' <summary>Stores a word in the device's output status flags register (101), as the device would.</summary>
+    Private Sub Set_device_status_flags(flags As Byte)
+        SyncLock form.UserPort1.SelectedPort
+            form.modbus_write(form.rs485_address_as_byte, 16, 101, 2, {flags, 0})
+        End SyncLock
+    End Sub
+
+    ''' <summary>A lamp of GB_IO_status (on its shape container), lit when filled solid.</summary>
+    Private Function Lamp_lit(name As String) As Boolean
+        Dim lamp = form.GB_IO_status.Controls.OfType(Of Microsoft.VisualBasic.PowerPacks.ShapeContainer)().First().Shapes.OfType(Of Microsoft.VisualBasic.PowerPacks.SimpleShape)().First(Function(shape) shape.Name = name)
+        Return lamp.FillStyle = Microsoft.VisualBasic.PowerPacks.FillStyle.Solid
+    End Function
+
+    <Fact>
+    Public Sub Analogue_value_is_written_to_the_forced_analogue_register()
+        Connect()
+        On_ui(Sub()
+                  Show_page(form.TB_DEBUG)
+                  form.TB_analog_op_level.Text = "1234"
+                  form.BTN_wrt_analogue_op_val.PerformClick()
+              End Sub)
+        Assert.Equal(1234US, Device_registers(9, 1)(0))
+    End Sub
+
+    <Fact>
+    Public Sub Zero_output_writes_0_and_the_value_box_shows_it()
+        Connect()
+        On_ui(Sub()
+                  Show_page(form.TB_DEBUG)
+                  form.TB_analog_op_level.Text = "777"
+                  form.BTN_wrt_analogue_op_val.PerformClick()
+              End Sub)
+        Assert.Equal(777US, Device_registers(9, 1)(0))
+        On_ui(Sub()
+                  Show_page(form.TB_A_OP)
+                  form.BTN_wrt_zero_AN_op.PerformClick()
+              End Sub)
+        Assert.Equal(0US, Device_registers(9, 1)(0))
+        Assert.True(Wait_until(Function() form.TB_analog_op_level.Text = "0"))
+    End Sub
+
+    <Fact>
+    Public Sub Analogue_value_out_of_range_or_not_a_number_is_refused_with_a_message()
+        Connect()
+        On_ui(Sub()
+                  Show_page(form.TB_DEBUG)
+                  form.TB_analog_op_level.Text = "321"
+                  form.BTN_wrt_analogue_op_val.PerformClick()
+              End Sub)
+        For Each refused As String In {"65536", "-1", "12a"}
+            Dim message As String = Message_box_of(Sub()
+                                                       form.TB_analog_op_level.Text = refused
+                                                       form.BTN_wrt_analogue_op_val.PerformClick()
+                                                   End Sub)
+            Assert.Contains("(0 - 65535)", message)
+            Assert.Equal(321US, Device_registers(9, 1)(0))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Enabling_and_disabling_an_output_sets_its_bit_and_the_page_shows_it()
+        Connect()
+        On_ui(Sub() form.RB_DIG_2_DIS_EN.Checked = True)
+        Assert.False(Settings_bit(8))
+        On_ui(Sub() form.RB_DIG_2_EN.Checked = True)
+        Assert.True(Settings_bit(8))
+        Assert.True(Wait_until(Function() form.RB_DIG_2_EN.Checked And Not form.RB_DIG_2_DIS_EN.Checked))
+        On_ui(Sub() form.RB_DIG_2_DIS_EN.Checked = True)
+        Assert.False(Settings_bit(8))
+        Assert.True(Wait_until(Function() form.RB_DIG_2_DIS_EN.Checked And Not form.RB_DIG_2_EN.Checked))
+    End Sub
+
+    <Fact>
+    Public Sub Forcing_an_output_high_or_low_sets_its_bit_and_the_page_shows_it()
+        Connect()
+        On_ui(Sub() form.RB_DIG_3_OP_F_L.Checked = True)
+        Assert.False(Settings_bit(17))
+        On_ui(Sub() form.RB_DIG_3_OP_F_H.Checked = True)
+        Assert.True(Settings_bit(17))
+        Assert.True(Wait_until(Function() form.RB_DIG_3_OP_F_H.Checked And Not form.RB_DIG_3_OP_F_L.Checked))
+        On_ui(Sub() form.RB_DIG_3_OP_F_L.Checked = True)
+        Assert.False(Settings_bit(17))
+    End Sub
+
+    <Fact>
+    Public Sub Write_output_status_sets_the_forced_outputs_as_the_pages_show_them()
+        Connect()
+        On_ui(Sub() form.RB_DIG_4_OP_F_H.Checked = True)
+        On_ui(Sub()
+                  Show_page(form.TB_DEBUG)
+                  form.CB_DIG_1_DEBUG_EN.Checked = False
+                  form.CB_DIG_4_DEBUG_EN.Checked = True
+                  form.BTN_write_output_status.PerformClick()
+              End Sub)
+        Assert.False(Settings_bit(6))
+        Assert.True(Settings_bit(21))
+        Assert.True(Settings_bit(22))
+        Assert.True(Wait_until(Function() form.CB_DIG_4_DEBUG_EN.Checked And form.RB_DIG_4_OP_F_H.Checked))
+    End Sub
+
+    <Fact>
+    Public Sub Read_output_status_shows_the_device_status_on_the_lamps()
+        Connect()
+        ' alarm "signal low" (bit 3 of the flags) puts the signal lamp out; no alarm lights it
+        For Each flags As Byte In {&H8, &H0}
+            Dim lit As Boolean = On_ui(Function()
+                                           Show_page(form.TB_DEBUG)
+                                           Set_device_status_flags(flags)
+                                           form.BTN_rad_output_status.PerformClick()
+                                           Return Lamp_lit("LED_SIGNALOK")
+                                       End Function)
+            Assert.Equal(flags = 0, lit)
+        Next
+    End Sub
+
+End Class
