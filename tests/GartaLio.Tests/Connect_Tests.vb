@@ -33,8 +33,9 @@ Public Class Connect_Tests
         Dim form As GartaLio.Mainform = Main_form()
         Disconnect()
         Connect()
-        ' manual gain 128 in register 4's high byte, 378 beams in register 100 (stubs/lightcurtain/device.txt)
-        Assert.True(Wait_until(Function() form.TBAR_manual_gain.Value = 128 AndAlso form.TABC_Settings.Enabled AndAlso form.VSB_SIZE.Maximum = 378))
+        ' the manual gain in register 4's high byte, 378 beams in register 100 (stubs/lightcurtain/device.txt)
+        Dim gain As Integer = Device_registers(4, 1)(0) >> 8
+        Assert.True(Wait_until(Function() form.TBAR_manual_gain.Value = gain AndAlso form.TABC_Settings.Enabled AndAlso form.VSB_SIZE.Maximum = 378))
         Assert.Equal(378, On_ui(Function() form.background_work_data_pump_read_light_curtain.number_of_beam_on_light_curtain))
         Assert.EndsWith(GartaLio.Mainform.zalbefen_langauge.selectedPortState_open, On_ui(Function() form.ToolStripStatusLabel1.Text))
         Disconnect()

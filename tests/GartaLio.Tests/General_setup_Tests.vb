@@ -14,12 +14,6 @@ Public Class General_setup_Tests
         Return ((word >> bit) And 1UL) = 1UL
     End Function
 
-    ''' <summary>Shows a settings page (the debug page is hidden in a released program) on top.</summary>
-    Private Sub Show_page(page As TabPage)
-        If Not form.TABC_Settings.TabPages.Contains(page) Then form.TABC_Settings.TabPages.Add(page)
-        form.TABC_Settings.SelectedTab = page
-    End Sub
-
     ''' <summary>Moves a bar as the user does: the new value, then the bar's Scroll event.</summary>
     Private Sub Move_bar(bar As Control, value As Integer)
         On_ui(Sub()
@@ -70,6 +64,8 @@ Public Class General_setup_Tests
         Assert.Equal(If(high_byte, value << 8, value) Or other_byte, CInt(Device_registers(CUShort(register), 1)(0)))
         Assert.True(Wait_until(Function() form.Controls.Find(box, True)(0).Text = shown))
         Move_bar(form.Controls.Find(bar, True)(0), If(high_byte, before >> 8, before And &HFF)) ' back as it was (other tests read the gain of device.txt)
+        ' and read back into the settings the next write of the register's other byte starts from
+        Assert.True(Wait_until(Function() form.light_curtain_settings_registers_read.data_array(register * 2) * 256 + form.light_curtain_settings_registers_read.data_array(register * 2 + 1) = before))
     End Sub
 
     <Fact>

@@ -15,12 +15,6 @@ Public Class Outputs_Tests
         Return ((Settings_word() >> bit) And 1UL) = 1UL
     End Function
 
-    ''' <summary>Shows a settings page (the debug page is hidden in a released program) on top.</summary>
-    Private Sub Show_page(page As TabPage)
-        If Not form.TABC_Settings.TabPages.Contains(page) Then form.TABC_Settings.TabPages.Add(page)
-        form.TABC_Settings.SelectedTab = page
-    End Sub
-
     ''' <summary>Stores a word in the device's output status flags register (101), as the device would.</summary>
     Private Sub Set_device_status_flags(flags As Byte)
         SyncLock form.UserPort1.SelectedPort

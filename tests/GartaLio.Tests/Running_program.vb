@@ -66,11 +66,31 @@ Public Module Running_program
         Return worker IsNot Nothing AndAlso worker.IsAlive
     End Function
 
-    ''' <summary>Connect through the menu, as a user does, and wait until the polling thread runs.</summary>
+    ''' <summary>
+    ''' Shows a settings page as the user sees it: the online view, and on it the page (pages that
+    ''' a released program hides, such as the debug page, are put back first). Run on the form's thread.
+    ''' </summary>
+    Public Sub Show_page(page As TabPage)
+        form.TablessControl1.SelectedTab = form.Onlineview
+        If Not form.TABC_Settings.TabPages.Contains(page) Then form.TABC_Settings.TabPages.Add(page)
+        form.TABC_Settings.SelectedTab = page
+    End Sub
+
+    ''' <summary>Connected: the menu offers Disconnect, the port is open and the polling thread runs (on the form's thread).</summary>
+    Private Function Connected() As Boolean
+        Return form.MNU_Connect_Disconnect.Text = GartaLio.Mainform.zalbefen_langauge.ButtonTextClosePort AndAlso form.UserPort1.SelectedPort.IsOpen AndAlso Polling()
+    End Function
+
+    ''' <summary>
+    ''' Connect through the menu, as a user does, and wait until the polling thread runs. A link that
+    ''' an earlier test left half closed is first disconnected, as a user would.
+    ''' </summary>
     Public Sub Connect()
-        If Polling() Then Return
+        If On_ui(AddressOf Connected) Then Return
+        Disconnect()
+        Wait_until(Function() Not Polling())
         On_ui(Sub() form.MNU_Connect_Disconnect.PerformClick(), 60000)
-        If Not Wait_until(AddressOf Polling) Then Throw New TimeoutException("Connect did not start the polling thread")
+        If Not Wait_until(AddressOf Connected) Then Throw New TimeoutException("Connect did not start the polling thread")
     End Sub
 
     ''' <summary>Disconnect through the menu, if connected.</summary>
