@@ -18,6 +18,16 @@ Partial Public Class Mainform
         modbus_update_general_settings(setting, CUShort(DirectCast(sender, TrackBar).Value))
     End Sub
 
+    ' The mode pairs of the page write their settings bit as the output pairs do (once per change,
+    ' nothing while the program sets them from a read-back).
+    Private Sub RB_light_mode_CheckedChanged(sender As Object, e As EventArgs) Handles RB_light_mode.CheckedChanged, RB_dark_mode.CheckedChanged
+        output_radio_pair_changed(sender, RB_light_mode, util_bit_setting_description.Dark_mode_or_light_mode)
+    End Sub
+
+    Private Sub RB_auto_gain_CheckedChanged(sender As Object, e As EventArgs) Handles RB_auto_gain.CheckedChanged, RB_manual_gain.CheckedChanged
+        output_radio_pair_changed(sender, RB_auto_gain, util_bit_setting_description.Gain_mode_or_Auto_gain)
+    End Sub
+
 #End Region
 
 #Region "Minimum coherent area size"

@@ -16,6 +16,10 @@ Partial Public Class Mainform
         modbus_update_general_settings(util_bit_setting_description.Analogue_output_forced_value, CUShort(value))
     End Sub
 
+    Private Sub RB_AN_op_yes_CheckedChanged(sender As Object, e As EventArgs) Handles RB_AN_op_yes.CheckedChanged, RB_AN_op_no.CheckedChanged
+        output_radio_pair_changed(sender, RB_AN_op_yes, util_bit_setting_description.Analogue_output_enabled)
+    End Sub
+
     Private Sub BTN_wrt_zero_AN_op_Click(sender As Object, e As EventArgs) Handles BTN_wrt_zero_AN_op.Click
         modbus_update_general_settings(util_bit_setting_description.Analogue_output_forced_value, 0)
     End Sub

@@ -69,6 +69,19 @@ Public Class General_setup_Tests
     End Sub
 
     <Fact>
+    Public Sub The_light_and_dark_mode_pair_writes_its_settings_bit()
+        Connect()
+        On_ui(Sub()
+                  Show_page(form.TB_gen_setup)
+                  form.RB_dark_mode.PerformClick()
+              End Sub)
+        Assert.True(Wait_until(Function() form.RB_dark_mode.Checked))
+        Assert.False(Settings_bit(0))
+        On_ui(Sub() form.RB_light_mode.PerformClick())
+        Assert.True(Settings_bit(0))
+    End Sub
+
+    <Fact>
     Public Sub MSCA_read_asks_the_curtain_to_measure_and_shows_its_size()
         Connect()
         On_ui(Sub()
