@@ -18,14 +18,19 @@ Partial Public Class Mainform
         modbus_update_general_settings(setting, CUShort(DirectCast(sender, TrackBar).Value))
     End Sub
 
-    ' The mode pairs of the page write their settings bit as the output pairs do (once per change,
-    ' nothing while the program sets them from a read-back).
+    ' The mode pairs and hole detection write their settings bit as the output pairs do (once per
+    ' change, nothing while the program sets them from a read-back).
     Private Sub RB_light_mode_CheckedChanged(sender As Object, e As EventArgs) Handles RB_light_mode.CheckedChanged, RB_dark_mode.CheckedChanged
         output_radio_pair_changed(sender, RB_light_mode, util_bit_setting_description.Dark_mode_or_light_mode)
     End Sub
 
     Private Sub RB_auto_gain_CheckedChanged(sender As Object, e As EventArgs) Handles RB_auto_gain.CheckedChanged, RB_manual_gain.CheckedChanged
         output_radio_pair_changed(sender, RB_auto_gain, util_bit_setting_description.Gain_mode_or_Auto_gain)
+    End Sub
+
+    Private Sub CB_Hole_detect_CheckedChanged(sender As Object, e As EventArgs) Handles CB_Hole_detect.CheckedChanged
+        If general_setup_button_pressed_update_in_progress Then Exit Sub
+        modbus_update_general_settings(util_bit_setting_description.Hole_detection__Invert_beam_data, If(CB_Hole_detect.Checked, 1US, 0US))
     End Sub
 
 #End Region

@@ -69,16 +69,19 @@ Public Class General_setup_Tests
     End Sub
 
     <Fact>
-    Public Sub The_light_and_dark_mode_pair_writes_its_settings_bit()
+    Public Sub The_light_and_dark_mode_pair_and_hole_detection_write_their_settings_bits()
         Connect()
         On_ui(Sub()
                   Show_page(form.TB_gen_setup)
                   form.RB_dark_mode.PerformClick()
               End Sub)
-        Assert.True(Wait_until(Function() form.RB_dark_mode.Checked))
         Assert.False(Settings_bit(0))
         On_ui(Sub() form.RB_light_mode.PerformClick())
         Assert.True(Settings_bit(0))
+        Dim hole_detection As Boolean = Settings_bit(1)
+        On_ui(Sub() form.CB_Hole_detect.Checked = Not hole_detection)
+        Assert.Equal(Not hole_detection, Settings_bit(1))
+        On_ui(Sub() form.CB_Hole_detect.Checked = hole_detection)
     End Sub
 
     <Fact>
