@@ -772,6 +772,8 @@ Partial Public Class Mainform
                     ' write_variable_to_background_work_data_pump_read_light_curtain and once
                     ' straight into the field. Value 0 gets a message box, and any other value
                     ' is reported as unsupported.
+                    Dim update_in_progress_before As Boolean = general_setup_button_pressed_update_in_progress
+                    general_setup_button_pressed_update_in_progress = True ' the buttons follow the read-back, no write
                     Select Case setting_data_array(0)
                         Case 1
                             RB_par_scan.Checked = True
@@ -803,6 +805,7 @@ Partial Public Class Mainform
                         Case Else
                             case_selection_for_update_not_supported(" settings bit  : " + case_details.update_case_number.ToString, byte_packet_to_string_h(setting_data_array))
                     End Select
+                    general_setup_button_pressed_update_in_progress = update_in_progress_before
                 End SyncLock
                 Application.DoEvents()
 

@@ -28,6 +28,12 @@ Partial Public Class Mainform
         output_radio_pair_changed(sender, RB_auto_gain, util_bit_setting_description.Gain_mode_or_Auto_gain)
     End Sub
 
+    ''' <summary>The scan type pair: 1 parallel, 2 cross scan, written once per change by the user.</summary>
+    Private Sub RB_par_scan_CheckedChanged(sender As Object, e As EventArgs) Handles RB_par_scan.CheckedChanged, RB_cross_scan.CheckedChanged
+        If general_setup_button_pressed_update_in_progress OrElse Not DirectCast(sender, RadioButton).Checked Then Exit Sub
+        modbus_update_general_settings(util_bit_setting_description.Beam_scanning_type_changed, If(sender Is RB_par_scan, 1US, 2US))
+    End Sub
+
     Private Sub CB_Hole_detect_CheckedChanged(sender As Object, e As EventArgs) Handles CB_Hole_detect.CheckedChanged
         If general_setup_button_pressed_update_in_progress Then Exit Sub
         modbus_update_general_settings(util_bit_setting_description.Hole_detection__Invert_beam_data, If(CB_Hole_detect.Checked, 1US, 0US))

@@ -85,6 +85,19 @@ Public Class General_setup_Tests
     End Sub
 
     <Fact>
+    Public Sub The_scan_type_pair_writes_the_scan_type_byte()
+        Connect()
+        Dim hysteresis As Integer = Device_registers(20, 1)(0) >> 8
+        On_ui(Sub()
+                  Show_page(form.TB_gen_setup)
+                  form.RB_cross_scan.PerformClick()
+              End Sub)
+        Assert.Equal(hysteresis * 256 + 2, CInt(Device_registers(20, 1)(0)))
+        On_ui(Sub() form.RB_par_scan.PerformClick())
+        Assert.Equal(hysteresis * 256 + 1, CInt(Device_registers(20, 1)(0)))
+    End Sub
+
+    <Fact>
     Public Sub MSCA_read_asks_the_curtain_to_measure_and_shows_its_size()
         Connect()
         On_ui(Sub()
