@@ -34,9 +34,19 @@ Partial Public Class Mainform
         modbus_update_general_settings(util_bit_setting_description.Beam_scanning_type_changed, If(sender Is RB_par_scan, 1US, 2US))
     End Sub
 
-    Private Sub CB_Hole_detect_CheckedChanged(sender As Object, e As EventArgs) Handles CB_Hole_detect.CheckedChanged
+    ''' <summary>A check box of a settings bit, ticked by the user: writes the bit (the read-back shows it).</summary>
+    Private Sub setting_box_changed(box As CheckBox, bit As util_bit_setting_description)
         If general_setup_button_pressed_update_in_progress Then Exit Sub
-        modbus_update_general_settings(util_bit_setting_description.Hole_detection__Invert_beam_data, If(CB_Hole_detect.Checked, 1US, 0US))
+        modbus_update_general_settings(bit, If(box.Checked, 1US, 0US))
+    End Sub
+
+    Private Sub CB_Hole_detect_CheckedChanged(sender As Object, e As EventArgs) Handles CB_Hole_detect.CheckedChanged
+        setting_box_changed(CB_Hole_detect, util_bit_setting_description.Hole_detection__Invert_beam_data)
+    End Sub
+
+    ''' <summary>The inversed plot is kept in the curtain; its read-back turns the plot (general_bit_setting_update).</summary>
+    Private Sub CB_display_inverse_CheckedChanged(sender As Object, e As EventArgs) Handles CB_display_inverse.CheckedChanged
+        setting_box_changed(CB_display_inverse, util_bit_setting_description.Inversed_display_format)
     End Sub
 
 #End Region

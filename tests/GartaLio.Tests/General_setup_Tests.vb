@@ -98,6 +98,17 @@ Public Class General_setup_Tests
     End Sub
 
     <Fact>
+    Public Sub Inverse_display_is_stored_in_the_curtain_and_its_read_back_turns_the_plot()
+        Connect()
+        On_ui(Sub() form.CB_display_inverse.Checked = True)
+        Assert.True(Settings_bit(31))
+        Assert.True(Wait_until(Function() form.display_size.display_inversed))
+        On_ui(Sub() form.CB_display_inverse.Checked = False)
+        Assert.False(Settings_bit(31))
+        Assert.True(Wait_until(Function() Not form.display_size.display_inversed))
+    End Sub
+
+    <Fact>
     Public Sub MSCA_read_asks_the_curtain_to_measure_and_shows_its_size()
         Connect()
         On_ui(Sub()
