@@ -20,6 +20,16 @@ Partial Public Class Mainform
         output_radio_pair_changed(sender, RB_AN_op_yes, util_bit_setting_description.Analogue_output_enabled)
     End Sub
 
+    Private Sub CB_AN_OP_Debug_EN_CheckedChanged(sender As Object, e As EventArgs) Handles CB_AN_OP_Debug_EN.CheckedChanged
+        setting_box_changed(CB_AN_OP_Debug_EN, util_bit_setting_description.Analogue_output_forced_to_a_set_value)
+    End Sub
+
+    ''' <summary>Voltage (index 0) or current (index 1) mode of the analogue output.</summary>
+    Private Sub CB_AN_VI_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CB_AN_VI.SelectedIndexChanged
+        If general_setup_button_pressed_update_in_progress OrElse CB_AN_VI.SelectedIndex < 0 Then Exit Sub
+        modbus_update_general_settings(util_bit_setting_description.Analogue_output_voltage_mode_0_or_current_mode_1, CUShort(CB_AN_VI.SelectedIndex))
+    End Sub
+
     Private Sub BTN_wrt_zero_AN_op_Click(sender As Object, e As EventArgs) Handles BTN_wrt_zero_AN_op.Click
         modbus_update_general_settings(util_bit_setting_description.Analogue_output_forced_value, 0)
     End Sub

@@ -40,6 +40,23 @@ Public Class Outputs_Tests
     End Sub
 
     <Fact>
+    Public Sub The_analogue_forced_box_and_the_voltage_or_current_list_write_their_bits()
+        Connect()
+        On_ui(Sub()
+                  Show_page(form.TB_A_OP)
+                  form.CB_AN_OP_Debug_EN.Checked = Not form.CB_AN_OP_Debug_EN.Checked
+              End Sub)
+        Dim forced As Boolean = On_ui(Function() form.CB_AN_OP_Debug_EN.Checked)
+        Assert.Equal(forced, Settings_bit(26))
+        On_ui(Sub() form.CB_AN_OP_Debug_EN.Checked = Not forced)
+        Assert.Equal(Not forced, Settings_bit(26))
+        On_ui(Sub() form.CB_AN_VI.SelectedIndex = 1)
+        Assert.True(Settings_bit(25))
+        On_ui(Sub() form.CB_AN_VI.SelectedIndex = 0)
+        Assert.False(Settings_bit(25))
+    End Sub
+
+    <Fact>
     Public Sub Zero_output_writes_0_and_the_value_box_shows_it()
         Connect()
         On_ui(Sub()
