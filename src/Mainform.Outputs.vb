@@ -24,10 +24,15 @@ Partial Public Class Mainform
         setting_box_changed(CB_AN_OP_Debug_EN, util_bit_setting_description.Analogue_output_forced_to_a_set_value)
     End Sub
 
+    ' The lists write what the user chose (SelectionChangeCommitted), not what the program sets.
     ''' <summary>Voltage (index 0) or current (index 1) mode of the analogue output.</summary>
-    Private Sub CB_AN_VI_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CB_AN_VI.SelectedIndexChanged
-        If general_setup_button_pressed_update_in_progress OrElse CB_AN_VI.SelectedIndex < 0 Then Exit Sub
+    Private Sub CB_AN_VI_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles CB_AN_VI.SelectionChangeCommitted
         modbus_update_general_settings(util_bit_setting_description.Analogue_output_voltage_mode_0_or_current_mode_1, CUShort(CB_AN_VI.SelectedIndex))
+    End Sub
+
+    ''' <summary>The analogue output's function: the high list in the high byte, the low list in the low byte.</summary>
+    Private Sub CBOX_AN_ip_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles CBOX_AN_ip_high.SelectionChangeCommitted, CBOX_AN_ip_low.SelectionChangeCommitted
+        modbus_update_general_settings(util_bit_setting_description.Analogue_output_mode_value_16_bit, CUShort(Math.Max(0, CBOX_AN_ip_high.SelectedIndex) * 256 + Math.Max(0, CBOX_AN_ip_low.SelectedIndex)))
     End Sub
 
     Private Sub BTN_wrt_zero_AN_op_Click(sender As Object, e As EventArgs) Handles BTN_wrt_zero_AN_op.Click
@@ -37,6 +42,19 @@ Partial Public Class Mainform
 #End Region
 
 #Region "Digital outputs"
+
+    ''' <summary>An output's mode: its left list (function) in the high byte, its right list in the low byte.</summary>
+    Private Sub CBOX_Digital_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles CBOX_Digital_1_L.SelectionChangeCommitted, CBOX_Digital_1_R.SelectionChangeCommitted,
+            CBOX_Digital_2_L.SelectionChangeCommitted, CBOX_Digital_2_R.SelectionChangeCommitted, CBOX_Digital_3_L.SelectionChangeCommitted, CBOX_Digital_3_R.SelectionChangeCommitted,
+            CBOX_Digital_4_L.SelectionChangeCommitted, CBOX_Digital_4_R.SelectionChangeCommitted
+        Dim lists(,) As ComboBox = {{CBOX_Digital_1_L, CBOX_Digital_1_R}, {CBOX_Digital_2_L, CBOX_Digital_2_R}, {CBOX_Digital_3_L, CBOX_Digital_3_R}, {CBOX_Digital_4_L, CBOX_Digital_4_R}}
+        Dim modes() As util_bit_setting_description = {util_bit_setting_description.Digital_op_ch_1_Mode, util_bit_setting_description.Digital_op_ch_2_Mode, util_bit_setting_description.Digital_op_ch_3_Mode, util_bit_setting_description.Digital_op_ch_4_Mode}
+        For channel As Integer = 0 To 3
+            If sender Is lists(channel, 0) Or sender Is lists(channel, 1) Then
+                modbus_update_general_settings(modes(channel), CUShort(Math.Max(0, lists(channel, 0).SelectedIndex) * 256 + Math.Max(0, lists(channel, 1).SelectedIndex)))
+            End If
+        Next
+    End Sub
 
     ''' <summary>
     ''' One radio pair of an output: the button that became checked writes the pair's bit (set when

@@ -50,10 +50,31 @@ Public Class Outputs_Tests
         Assert.Equal(forced, Settings_bit(26))
         On_ui(Sub() form.CB_AN_OP_Debug_EN.Checked = Not forced)
         Assert.Equal(Not forced, Settings_bit(26))
-        On_ui(Sub() form.CB_AN_VI.SelectedIndex = 1)
+        On_ui(Sub() Choose(form.CB_AN_VI, 1))
         Assert.True(Settings_bit(25))
-        On_ui(Sub() form.CB_AN_VI.SelectedIndex = 0)
+        On_ui(Sub() Choose(form.CB_AN_VI, 0))
         Assert.False(Settings_bit(25))
+    End Sub
+
+    <Fact>
+    Public Sub The_mode_lists_of_an_output_and_of_the_analogue_output_write_their_mode_registers()
+        Connect()
+        Dim digital_1_mode As UShort = Device_registers(12, 1)(0)
+        Dim analogue_mode As UShort = Device_registers(11, 1)(0)
+        On_ui(Sub()
+                  Show_page(form.TB_DO_1)
+                  Choose(form.CBOX_Digital_1_L, 3)
+              End Sub)
+        Assert.Equal(3, Device_registers(12, 1)(0) >> 8)
+        On_ui(Sub()
+                  Show_page(form.TB_A_OP)
+                  Choose(form.CBOX_AN_ip_low, 2)
+              End Sub)
+        Assert.Equal(2, Device_registers(11, 1)(0) And &HFF)
+        On_ui(Sub()
+                  Choose(form.CBOX_Digital_1_L, digital_1_mode >> 8)
+                  Choose(form.CBOX_AN_ip_low, analogue_mode And &HFF)
+              End Sub) ' back as they were
     End Sub
 
     <Fact>

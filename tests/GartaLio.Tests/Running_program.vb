@@ -76,6 +76,12 @@ Public Module Running_program
         form.TABC_Settings.SelectedTab = page
     End Sub
 
+    ''' <summary>Picks an entry of a list as the user does: the selection, then its SelectionChangeCommitted (on the form's thread).</summary>
+    Public Sub Choose(list As ComboBox, index As Integer)
+        list.SelectedIndex = index
+        GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {EventArgs.Empty})
+    End Sub
+
     ''' <summary>Connected: the menu offers Disconnect, the port is open and the polling thread runs (on the form's thread).</summary>
     Private Function Connected() As Boolean
         Return form.MNU_Connect_Disconnect.Text = GartaLio.Mainform.zalbefen_langauge.ButtonTextClosePort AndAlso form.UserPort1.SelectedPort.IsOpen AndAlso Polling()
