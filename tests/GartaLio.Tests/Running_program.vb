@@ -82,9 +82,13 @@ Public Module Running_program
         GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Connected: the menu offers Disconnect, the port is open and the polling thread runs (on the form's thread).</summary>
+    ''' <summary>
+    ''' Connected: the menu offers Disconnect, the port is open, the polling thread runs and has read
+    ''' the settings (on the form's thread).
+    ''' </summary>
     Private Function Connected() As Boolean
-        Return form.MNU_Connect_Disconnect.Text = GartaLio.Mainform.zalbefen_langauge.ButtonTextClosePort AndAlso form.UserPort1.SelectedPort.IsOpen AndAlso Polling()
+        Return form.MNU_Connect_Disconnect.Text = GartaLio.Mainform.zalbefen_langauge.ButtonTextClosePort AndAlso form.UserPort1.SelectedPort.IsOpen AndAlso Polling() AndAlso
+            form.background_work_data_pump_read_light_curtain.curtain_running AndAlso form.light_curtain_settings_registers_read.Modbus_read_data_successful
     End Function
 
     ''' <summary>
