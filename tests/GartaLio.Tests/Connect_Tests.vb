@@ -170,9 +170,7 @@ Public Class Connect_Tests
         Dim data() As Byte = values.SelectMany(Function(v) New Byte() {CByte(v >> 8), CByte(v And &HFF)}).ToArray()
         Dim reply As modbus_comms_output
         If polling Then
-            SyncLock form.UserPort1.SelectedPort
-                reply = form.modbus_write(form.rs485_address_as_byte, 16, start, CUShort(data.Length), data)
-            End SyncLock
+            reply = Device_write(form.rs485_address_as_byte, start, data)
         Else
             reply = On_ui(Function()
                               form.MNU_Connect_Disconnect_sub()

@@ -30,13 +30,6 @@ Public Class Debug_page_Tests
         Assert.True(Wait_until(Function() Not Polling()))
     End Sub
 
-    ''' <summary>Stores bytes in the device's holding registers through the program's modbus_write, holding the port as the program does.</summary>
-    Private Sub Device_write(address As Byte, start As UShort, ParamArray bytes() As Byte)
-        SyncLock form.UserPort1.SelectedPort
-            form.modbus_write(address, 16, start, CUShort(bytes.Length), bytes)
-        End SyncLock
-    End Sub
-
     Private Function Debug_output() As String
         Return On_ui(Function() GartaLio.My.MyProject.Forms.Debug_results_form.RTB_debug_output_box.Text)
     End Function

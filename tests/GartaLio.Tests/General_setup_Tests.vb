@@ -9,11 +9,6 @@ Public Class General_setup_Tests
 
     Private ReadOnly form As GartaLio.Mainform = Main_form()
 
-    Private Function Settings_bit(bit As Integer) As Boolean
-        Dim word As ULong = Device_registers(21, 4).Aggregate(0UL, Function(w, register) (w << 16) Or register)
-        Return ((word >> bit) And 1UL) = 1UL
-    End Function
-
     ''' <summary>Moves a bar as the user does: the new value, then the bar's Scroll event.</summary>
     Private Sub Move_bar(bar As Control, value As Integer)
         On_ui(Sub()

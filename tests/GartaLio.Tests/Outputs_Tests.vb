@@ -6,20 +6,9 @@ Public Class Outputs_Tests
 
     Private ReadOnly form As GartaLio.Mainform = Main_form()
 
-    ''' <summary>The device's 64-bit general settings word (registers 21-24, big-endian).</summary>
-    Private Function Settings_word() As ULong
-        Return Device_registers(21, 4).Aggregate(0UL, Function(word, register) (word << 16) Or register)
-    End Function
-
-    Private Function Settings_bit(bit As Integer) As Boolean
-        Return ((Settings_word() >> bit) And 1UL) = 1UL
-    End Function
-
     ''' <summary>Stores a word in the device's output status flags register (101), as the device would.</summary>
     Private Sub Set_device_status_flags(flags As Byte)
-        SyncLock form.UserPort1.SelectedPort
-            form.modbus_write(form.rs485_address_as_byte, 16, 101, 2, {flags, 0})
-        End SyncLock
+        Device_write(form.rs485_address_as_byte, 101, flags, 0)
     End Sub
 
     ''' <summary>A lamp of GB_IO_status (on its shape container), lit when filled solid.</summary>

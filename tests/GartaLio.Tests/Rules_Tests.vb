@@ -9,10 +9,7 @@ Public Class Rules_Tests
         Dim form As GartaLio.Mainform = Main_form()
         Connect()
         ' registers 21-24 hold the word big-endian: bit 0 light mode, bit 8 output 2 enabled, bit 21 output 4 forced
-        Dim reply As modbus_comms_output
-        SyncLock form.UserPort1.SelectedPort
-            reply = form.modbus_write(form.rs485_address_as_byte, 16, 21, 8, New Byte() {0, 0, 0, 0, 0, &H20, 1, 1})
-        End SyncLock
+        Dim reply As modbus_comms_output = Device_write(form.rs485_address_as_byte, 21, 0, 0, 0, 0, 0, &H20, 1, 1)
         Assert.True(reply.CRC_approved And Not reply.error_)
         Assert.True(Wait_until(Function() form.RB_light_mode.Checked AndAlso form.RB_DIG_2_EN.Checked AndAlso
                                    Not form.RB_DIG_1_EN.Checked AndAlso form.CB_DIG_4_DEBUG_EN.Checked AndAlso Not form.CB_DIG_2_DEBUG_EN.Checked))

@@ -128,6 +128,25 @@ Public Module Running_program
     End Function
 
     ''' <summary>
+    ''' Stores bytes in the device's holding registers from start on (function 16) through the
+    ''' program's own modbus_write at a bus address, holding the port as the polling thread does.
+    ''' </summary>
+    Public Function Device_write(address As Byte, start As UShort, ParamArray bytes() As Byte) As modbus_comms_output
+        SyncLock Main_form().UserPort1.SelectedPort
+            Return form.modbus_write(address, 16, start, CUShort(bytes.Length), bytes)
+        End SyncLock
+    End Function
+
+    ''' <summary>The device's 64-bit general settings word (registers 21-24, big-endian).</summary>
+    Public Function Settings_word() As ULong
+        Return Device_registers(21, 4).Aggregate(0UL, Function(word, register) (word << 16) Or register)
+    End Function
+
+    Public Function Settings_bit(bit As Integer) As Boolean
+        Return ((Settings_word() >> bit) And 1UL) = 1UL
+    End Function
+
+    ''' <summary>
     ''' Runs an action on the form's thread that is to end in a message box of the program's own:
     ''' waits for the box, closes it and returns its text (Nothing when no box came). Boxes that
     ''' follow before the action ends are closed too; their texts come one a line, in order.

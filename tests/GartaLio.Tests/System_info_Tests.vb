@@ -6,18 +6,9 @@ Imports System.Text.RegularExpressions
 ''' </summary>
 Public Class System_info_Tests
 
-    ''' <summary>The general settings word (registers 21-24) as one 64-bit number.</summary>
-    Private Shared Function Settings_word() As UInt64
-        Return Device_registers(21, 4).Aggregate(0UL, Function(word, register) (word << 16) Or register)
-    End Function
-
     ''' <summary>Writes registers of the device through the program's modbus_write, holding the port as the program does.</summary>
     Private Shared Sub Restore_registers(start As UShort, values() As UShort)
-        Dim form As GartaLio.Mainform = Main_form()
-        Dim data As Byte() = values.SelectMany(Function(v) New Byte() {CByte(v >> 8), CByte(v And &HFF)}).ToArray
-        SyncLock form.UserPort1.SelectedPort
-            form.modbus_write(form.rs485_address_as_byte, 16, start, CUShort(data.Length), data)
-        End SyncLock
+        Device_write(Main_form().rs485_address_as_byte, start, values.SelectMany(Function(v) New Byte() {CByte(v >> 8), CByte(v And &HFF)}).ToArray)
     End Sub
 
     ''' <summary>Clicks a button as a user does: its page (the debug page is hidden in a released program) shown on top first.</summary>
