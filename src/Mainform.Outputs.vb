@@ -1,6 +1,7 @@
 ''' <summary>
-''' The analogue output and the four digital outputs: the forced analogue value, each output's
-''' enable and forced high/low radio pairs, and the output status write and read of the debug page.
+''' The analogue output and the four digital outputs: the forced analogue value, the analogue
+''' output's enable pair, forced box and lists, each output's mode lists and enable and forced
+''' high/low radio pairs, and the output status write and read of the debug page.
 ''' </summary>
 Partial Public Class Mainform
 
