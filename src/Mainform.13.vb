@@ -164,6 +164,7 @@ Partial Public Class Mainform
     End Sub
 
     Public Sub RS485_addresss_registers_buffer_process(RS485_addresss_registers As util_Modbus_read_data_structure)
+        If RS485_addresss_registers.Modbus_read_data_successful Then TB_RS485_ADDRESS.Text = CStr(RS485_addresss_registers.data_array(0) * 256 + RS485_addresss_registers.data_array(1))
     End Sub
 
 #End Region

@@ -32,10 +32,13 @@ Public Class Connect_Tests
     Public Sub Connect_reads_the_settings_back_and_polls_Disconnect_stops_and_closes()
         Dim form As GartaLio.Mainform = Main_form()
         Disconnect()
+        On_ui(Sub() form.TB_RS485_ADDRESS.Text = "")
         Connect()
         ' the manual gain in register 4's high byte, 378 beams in register 100 (stubs/lightcurtain/device.txt)
         Dim gain As Integer = Device_registers(4, 1)(0) >> 8
         Assert.True(Wait_until(Function() form.TBAR_manual_gain.Value = gain AndAlso form.TABC_Settings.Enabled AndAlso form.VSB_SIZE.Maximum = 378))
+        ' the curtain's bus address (register 25) in the System Information page's address box
+        Assert.Equal(CStr(Device_registers(25, 1)(0)), On_ui(Function() form.TB_RS485_ADDRESS.Text))
         Assert.Equal(378, On_ui(Function() form.background_work_data_pump_read_light_curtain.number_of_beam_on_light_curtain))
         Assert.EndsWith(GartaLio.Mainform.zalbefen_langauge.selectedPortState_open, On_ui(Function() form.ToolStripStatusLabel1.Text))
         Disconnect()
@@ -99,7 +102,7 @@ Public Class Connect_Tests
             Assert.True(Wait_until(Function() Lamps_lit(form) = "Digital_output_LED_1 Digital_input_LED_1" AndAlso
                                        form.LB_analogue_op.Text.Contains(" 189 ") AndAlso form.LB_CTM.Text.Trim() = "40 mS"))
         Finally
-            Write_device_registers(101, New UShort() {0, 378, &H800US, 25}, polling:=True)
+            Write_device_registers(101, New UShort() {0, 378, &H96US, 25}, polling:=True)
             Write_device_registers(23, New UShort() {general_bits_31_16}, polling:=True)
         End Try
     End Sub
