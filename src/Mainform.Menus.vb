@@ -7,11 +7,14 @@ Partial Public Class Mainform
         AboutBox_for_program.ShowDialog()
     End Sub
 
-    ''' <summary>Opens the help file the language file names (help_file_location), or says it cannot.</summary>
+    ''' <summary>
+    ''' Opens the help file the language file names (help_file_location) with the system's viewer, or
+    ''' says it cannot. Mono starts programs only: there the desktop's opener (xdg-open) shows the file.
+    ''' </summary>
     Private Sub HelpToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HelpToolStripMenuItem.Click
         If IO.File.Exists(help_file_location) Then
             Try
-                Process.Start(help_file_location)
+                Process.Start(If(Environment.OSVersion.Platform = PlatformID.Unix, New ProcessStartInfo("xdg-open", """" & help_file_location & """"), New ProcessStartInfo(help_file_location)))
                 Exit Sub
             Catch ex As Exception
                 Trace.WriteLine("Help file : " & ex.Message)
@@ -32,6 +35,11 @@ Partial Public Class Mainform
     Private Sub SystemInformationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SystemInformationToolStripMenuItem.Click
         TablessControl1.SelectedTab = System_info
         TABControlMainFormtabmenu_selected = System_info_sl
+    End Sub
+
+    Private Sub SearchForZalbefenLightCurtainOnModbusToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SearchForZalbefenLightCurtainOnModbusToolStripMenuItem.Click
+        TablessControl1.SelectedTab = Search_for_RS485_modbus_device
+        TABControlMainFormtabmenu_selected = Search_for_RS485_modbus_device.Name
     End Sub
 
     Private Sub StatusMessagesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles StatusMessagesToolStripMenuItem.Click

@@ -818,6 +818,7 @@ Partial Public Class Mainform
 
     Private Sub Debug_on_of_status()
         GP_PAB_DV_read_settings.Visible = Debug_mode
+        EnablePage(TB_DEBUG, Debug_mode Or project_debug_tab)
 
         If Debug_mode = True Then
 

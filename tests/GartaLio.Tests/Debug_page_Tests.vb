@@ -1,20 +1,12 @@
-Imports System.Reflection
-
 ''' <summary>The buttons of the debug page (TB_DEBUG) against the light curtain stand-in.</summary>
 Public Class Debug_page_Tests
 
     Private ReadOnly form As GartaLio.Mainform = Main_form()
 
-    ''' <summary>Connects and shows the debug page as the program does in its debug builds (EnablePage), on top.</summary>
+    ''' <summary>Connects and shows the debug page (in debug mode, turned on as a user does), on top.</summary>
     Public Sub New()
         Connect()
-        On_ui(Sub()
-                  If Not form.TABC_Settings.TabPages.Contains(form.TB_DEBUG) Then
-                      form.GetType().GetMethod("EnablePage", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, New Object() {form.TB_DEBUG, True})
-                  End If
-                  form.TablessControl1.SelectedTab = form.Onlineview
-                  form.TABC_Settings.SelectedTab = form.TB_DEBUG
-              End Sub)
+        On_ui(Sub() Show_page(form.TB_DEBUG))
     End Sub
 
     Private Sub Click(button As Button)

@@ -26,9 +26,25 @@ Public Class Menus_Tests
     End Sub
 
     <Fact>
-    Public Sub Help_says_so_when_the_language_file_names_no_help_file()
-        ' the language file's help row is "none"
-        Assert.Contains("help file can not be opened", Message_box_of(Sub() form.HelpToolStripMenuItem.PerformClick()))
+    Public Sub Help_opens_the_help_page_shipped_next_to_the_program_with_the_systems_viewer()
+        ' the system's viewer (xdg-open) is the test's own here: it notes the page it is given
+        Dim viewer_folder As String = Temporary_file("")
+        Dim opened As String = IO.Path.Combine(viewer_folder, "opened")
+        Dim path As String = Environment.GetEnvironmentVariable("PATH")
+        IO.Directory.CreateDirectory(viewer_folder)
+        IO.File.WriteAllText(IO.Path.Combine(viewer_folder, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & opened & """" & vbLf)
+        Process.Start("chmod", "+x " & IO.Path.Combine(viewer_folder, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", viewer_folder & ":" & path)
+        Try
+            Assert.Null(Message_box_of(Sub() form.HelpToolStripMenuItem.PerformClick()))
+            Assert.True(Wait_until(Function() IO.File.Exists(opened) AndAlso IO.File.ReadAllText(opened).Trim = form.help_file_location))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", path)
+            IO.Directory.Delete(viewer_folder, True)
+        End Try
+        ' the language file's help row names the page shipped in the program's folder
+        Assert.Equal(IO.Path.Combine(Application.StartupPath, "GartaLio_help.html"), form.help_file_location)
+        Assert.Contains("<h1>GartaLio Light Curtain Terminal</h1>", IO.File.ReadAllText(form.help_file_location))
     End Sub
 
     <Fact>
@@ -126,11 +142,12 @@ Public Class Menus_Tests
     Public Sub Debug_on_and_off_show_and_hide_the_debug_parts()
         ' leaving debug mode withdraws the connection's approval: done while not connected
         Disconnect()
+        On_ui(Sub() Debug_mode(False))
         On_ui(Sub() form.ToolStripStatusLabel2.PerformClick())
         Assert.True(On_ui(Function() form.TL_DEBUG_ON_OFF.Visible And form.Debug_rx_packets_ToolStripDropDownButton2.Visible And form.ToolStrip1.BackColor = Color.Red))
-        Assert.True(On_ui(Function() GartaLio.My.MyProject.Forms.Debug_results_form.Visible))
+        Assert.True(On_ui(Function() GartaLio.My.MyProject.Forms.Debug_results_form.Visible And form.TABC_Settings.TabPages.Contains(form.TB_DEBUG)))
         On_ui(Sub() form.TL_DEBUG_ON_OFF.PerformClick())
-        Assert.False(On_ui(Function() form.TL_DEBUG_ON_OFF.Visible Or form.ToolStrip1.BackColor = Color.Red))
+        Assert.False(On_ui(Function() form.TL_DEBUG_ON_OFF.Visible Or form.ToolStrip1.BackColor = Color.Red Or form.TABC_Settings.TabPages.Contains(form.TB_DEBUG)))
         Assert.False(On_ui(Function() Application.OpenForms.OfType(Of GartaLio.Debug_results_form).Any))
         Close_the_packet_injector()
     End Sub
@@ -138,7 +155,7 @@ Public Class Menus_Tests
     <Fact>
     Public Sub The_record_items_start_show_clear_and_stop_the_recorded_packets()
         Disconnect()
-        On_ui(Sub() form.ToolStripStatusLabel2.PerformClick())
+        On_ui(Sub() Debug_mode(True))
         Try
             Connect()
             On_ui(Sub() form.TurnOnRecordFunctionToolStripMenuItem.PerformClick())
@@ -154,7 +171,7 @@ Public Class Menus_Tests
             Assert.Equal("", On_ui(AddressOf Recorded_packets_shown))
         Finally
             Disconnect()
-            On_ui(Sub() form.TL_DEBUG_ON_OFF.PerformClick())
+            On_ui(Sub() Debug_mode(False))
             Close_the_packet_injector()
         End Try
     End Sub

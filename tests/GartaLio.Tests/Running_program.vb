@@ -67,13 +67,22 @@ Public Module Running_program
     End Function
 
     ''' <summary>
-    ''' Shows a settings page as the user sees it: the online view, and on it the page (pages that
-    ''' a released program hides, such as the debug page, are put back first). Run on the form's thread.
+    ''' Shows a settings page as the user sees it: the online view, and on it the page. The debug
+    ''' page shows in debug mode only: it is turned on first, as a user does. Run on the form's thread.
     ''' </summary>
     Public Sub Show_page(page As TabPage)
         form.TablessControl1.SelectedTab = form.Onlineview
-        If Not form.TABC_Settings.TabPages.Contains(page) Then form.TABC_Settings.TabPages.Add(page)
+        If page Is form.TB_DEBUG Then Debug_mode(True)
         form.TABC_Settings.SelectedTab = page
+    End Sub
+
+    ''' <summary>
+    ''' Turns debug mode on (a click on the message bar) or off (the DEBUG button) as a user does,
+    ''' where it is not so already: the debug page shows while it is on. Run on the form's thread.
+    ''' </summary>
+    Public Sub Debug_mode(turn_on As Boolean)
+        If form.TABC_Settings.TabPages.Contains(form.TB_DEBUG) = turn_on Then Return
+        If turn_on Then form.ToolStripStatusLabel2.PerformClick() Else form.TL_DEBUG_ON_OFF.PerformClick()
     End Sub
 
     ''' <summary>Picks an entry of a list as the user does: the selection, then its SelectionChangeCommitted (on the form's thread).</summary>

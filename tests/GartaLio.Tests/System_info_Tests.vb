@@ -11,13 +11,13 @@ Public Class System_info_Tests
         Device_write(Main_form().rs485_address_as_byte, start, values.SelectMany(Function(v) New Byte() {CByte(v >> 8), CByte(v And &HFF)}).ToArray)
     End Sub
 
-    ''' <summary>Clicks a button as a user does: its page (the debug page is hidden in a released program) shown on top first.</summary>
+    ''' <summary>Clicks a button as a user does: its page (the debug page in debug mode) shown on top first.</summary>
     Private Shared Sub Click(button As Button)
         Dim form As GartaLio.Mainform = Main_form()
         Dim parent As Control = button.Parent
         Do While parent IsNot Nothing
             If TypeOf parent Is TabPage Then
-                If parent.Parent Is Nothing Then form.TABC_Settings.TabPages.Add(DirectCast(parent, TabPage))
+                If parent Is form.TB_DEBUG Then Debug_mode(True)
                 DirectCast(parent.Parent, TabControl).SelectedTab = DirectCast(parent, TabPage)
             End If
             parent = parent.Parent
@@ -98,8 +98,11 @@ Public Class System_info_Tests
         Dim form As GartaLio.Mainform = Main_form()
         Connect()
         Dim time_out As Integer = On_ui(Function() form.MODBUS_time_out_for_search_operations_in_milliseconds)
+        ' the search page is reached through the File menu
+        On_ui(Sub() form.SearchForZalbefenLightCurtainOnModbusToolStripMenuItem.PerformClick())
+        Assert.Same(form.Search_for_RS485_modbus_device, On_ui(Function() form.TablessControl1.SelectedTab))
         Dim took As Stopwatch = Stopwatch.StartNew
-        On_ui(Sub() Click(form.BTN_scan_bus), 127 * time_out * 3)
+        On_ui(Sub() form.BTN_scan_bus.PerformClick(), 127 * time_out * 3)
         took.Stop()
         Dim found As String() = Regex.Matches(On_ui(Function() form.RTB_modbus_search.Text), Regex.Escape(GartaLio.Mainform.zalbefen_langauge.comms_text_70) & "(\d+)").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToArray
         Assert.Equal({"1"}, found)
