@@ -1,7 +1,8 @@
 ''' <summary>
 ''' The analogue output and the four digital outputs: the forced analogue value, the analogue
 ''' output's enable pair, forced box and lists, each output's mode lists and enable and forced
-''' high/low radio pairs, and the output status write and read of the debug page.
+''' high/low radio pairs, the value, speed limit and delay boxes, and the output status write and
+''' read of the debug page.
 ''' </summary>
 Partial Public Class Mainform
 
@@ -97,6 +98,62 @@ Partial Public Class Mainform
 
     Private Sub RB_DIG_4_OP_F_H_CheckedChanged(sender As Object, e As EventArgs) Handles RB_DIG_4_OP_F_H.CheckedChanged, RB_DIG_4_OP_F_L.CheckedChanged
         output_radio_pair_changed(sender, RB_DIG_4_OP_F_H, util_bit_setting_description.Output_4_forced_high_low)
+    End Sub
+
+#End Region
+
+#Region "Value, speed limit and delay boxes"
+
+    ''' <summary>
+    ''' Enter in a value, speed limit or delay box of the output pages writes the typed number,
+    ''' scaled back as the read-back shows it, through the box's setting. A text that is no number
+    ''' or lies outside the setting's range writes nothing and is refused with a message. Either way
+    ''' the box then shows the curtain's value again, through the settings read-back of the setting.
+    ''' </summary>
+    Private Sub TB_output_setting_KeyDown(sender As Object, e As KeyEventArgs) Handles TB_AN_IN_LOW_SPEED_LOW.KeyDown, TB_AN_IN_LOW_SPEED_HIGH.KeyDown,
+            TB_AN_IN_HIGH_SPEED_LOW.KeyDown, TB_AN_IN_HIGH_SPEED_HIGH.KeyDown, TB_AN_Running_Average_Value.KeyDown,
+            TB_DIG_1_OP_F_Val.KeyDown, TB_DIG_1_OP_F_Val1.KeyDown, TB_DIG_1_OP_F_Val2.KeyDown, TB_DIG_1_On_Delay.KeyDown, TB_DIG_1_Off_Delay.KeyDown,
+            TB_DIG_2_OP_F_Val.KeyDown, TB_DIG_2_OP_F_Val1.KeyDown, TB_DIG_2_OP_F_Val2.KeyDown, TB_DIG_2_On_Delay.KeyDown, TB_DIG_2_Off_Delay.KeyDown,
+            TB_DIG_3_OP_F_Val.KeyDown, TB_DIG_3_OP_F_Val1.KeyDown, TB_DIG_3_OP_F_Val2.KeyDown, TB_DIG_3_On_Delay.KeyDown, TB_DIG_3_Off_Delay.KeyDown,
+            TB_DIG_4_OP_F_Val.KeyDown, TB_DIG_4_OP_F_Val1.KeyDown, TB_DIG_4_OP_F_Val2.KeyDown, TB_DIG_4_On_Delay.KeyDown, TB_DIG_4_Off_Delay.KeyDown
+        If e.KeyCode <> Keys.Enter Then Exit Sub
+        e.SuppressKeyPress = True
+        ' box -> setting, scale (hundredths, whole number, tenths) and range of the register value
+        Dim table As New Dictionary(Of Object, (setting As util_bit_setting_description, scale As Integer, min As Integer, max As Integer)) From {
+            {TB_AN_IN_LOW_SPEED_LOW, (util_bit_setting_description.Analogue_output_control_low_speed_low, 100, Short.MinValue, Short.MaxValue)},
+            {TB_AN_IN_LOW_SPEED_HIGH, (util_bit_setting_description.Analogue_output_control_low_speed_high, 100, Short.MinValue, Short.MaxValue)},
+            {TB_AN_IN_HIGH_SPEED_LOW, (util_bit_setting_description.Analogue_output_control_high_speed_low, 100, Short.MinValue, Short.MaxValue)},
+            {TB_AN_IN_HIGH_SPEED_HIGH, (util_bit_setting_description.Analogue_output_control_high_speed_high, 100, Short.MinValue, Short.MaxValue)},
+            {TB_AN_Running_Average_Value, (util_bit_setting_description.Analogue_output_moving_average_timeconst_16_bit, 1, 0, UShort.MaxValue)},
+            {TB_DIG_1_OP_F_Val, (util_bit_setting_description.Digital_op_ch_1_mode_value_16_bit, 1, 0, UShort.MaxValue)},
+            {TB_DIG_1_OP_F_Val1, (util_bit_setting_description.Digital_op_ch_1_mode_value1_16_bit, 1, 0, UShort.MaxValue)},
+            {TB_DIG_1_OP_F_Val2, (util_bit_setting_description.Digital_op_ch_1_mode_value2_16_bit, 1, 0, UShort.MaxValue)},
+            {TB_DIG_1_On_Delay, (util_bit_setting_description.Digital_op_ch_1_on_delay_8_bit, 10, 0, Byte.MaxValue)},
+            {TB_DIG_1_Off_Delay, (util_bit_setting_description.Digital_op_ch_1_off_delay_8_bit, 10, 0, Byte.MaxValue)},
+            {TB_DIG_2_OP_F_Val, (util_bit_setting_description.Digital_op_ch_2_mode_value_16_bit, 1, 0, UShort.MaxValue)},
+            {TB_DIG_2_OP_F_Val1, (util_bit_setting_description.Digital_op_ch_2_mode_value1_16_bit, 1, 0, UShort.MaxValue)},
+            {TB_DIG_2_OP_F_Val2, (util_bit_setting_description.Digital_op_ch_2_mode_value2_16_bit, 1, 0, UShort.MaxValue)},
+            {TB_DIG_2_On_Delay, (util_bit_setting_description.Digital_op_ch_2_on_delay_8_bit, 10, 0, Byte.MaxValue)},
+            {TB_DIG_2_Off_Delay, (util_bit_setting_description.Digital_op_ch_2_off_delay_8_bit, 10, 0, Byte.MaxValue)},
+            {TB_DIG_3_OP_F_Val, (util_bit_setting_description.Digital_op_ch_3_mode_value_16_bit, 1, 0, UShort.MaxValue)},
+            {TB_DIG_3_OP_F_Val1, (util_bit_setting_description.Digital_op_ch_3_mode_value1_16_bit, 1, 0, UShort.MaxValue)},
+            {TB_DIG_3_OP_F_Val2, (util_bit_setting_description.Digital_op_ch_3_mode_value2_16_bit, 1, 0, UShort.MaxValue)},
+            {TB_DIG_3_On_Delay, (util_bit_setting_description.Digital_op_ch_3_on_delay_8_bit, 10, 0, Byte.MaxValue)},
+            {TB_DIG_3_Off_Delay, (util_bit_setting_description.Digital_op_ch_3_off_delay_8_bit, 10, 0, Byte.MaxValue)},
+            {TB_DIG_4_OP_F_Val, (util_bit_setting_description.Digital_op_ch_4_mode_value_16_bit, 1, 0, UShort.MaxValue)},
+            {TB_DIG_4_OP_F_Val1, (util_bit_setting_description.Digital_op_ch_4_mode_value1_16_bit, 1, 0, UShort.MaxValue)},
+            {TB_DIG_4_OP_F_Val2, (util_bit_setting_description.Digital_op_ch_4_mode_value2_16_bit, 1, 0, UShort.MaxValue)},
+            {TB_DIG_4_On_Delay, (util_bit_setting_description.Digital_op_ch_4_on_delay_8_bit, 10, 0, Byte.MaxValue)},
+            {TB_DIG_4_Off_Delay, (util_bit_setting_description.Digital_op_ch_4_off_delay_8_bit, 10, 0, Byte.MaxValue)}}
+        Dim row = table(sender)
+        Dim typed As Double
+        Dim value As Double = If(Double.TryParse(DirectCast(sender, TextBox).Text, typed), Math.Round(typed * row.scale), Double.NaN)
+        If value >= row.min AndAlso value <= row.max Then
+            modbus_update_general_settings(row.setting, CUShort(CInt(value) And &HFFFF))
+        Else
+            MsgBox(LB_AN_4.Text & " (" & row.min / row.scale & " - " & row.max / row.scale & ")")
+        End If
+        case_selection_for_update(light_curtain_settings_array_data.First(Function(entry) entry.update_case_number = row.setting), light_curtain_settings_registers_read, light_curtain_settings_registers_read, False, False)
     End Sub
 
 #End Region

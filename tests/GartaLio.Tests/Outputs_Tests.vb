@@ -17,6 +17,12 @@ Public Class Outputs_Tests
         Return lamp.FillStyle = Microsoft.VisualBasic.PowerPacks.FillStyle.Solid
     End Function
 
+    ''' <summary>Types a text into a box and commits it with Enter as a user does: the box's KeyDown (on the form's thread).</summary>
+    Private Sub Type_and_enter(box As TextBox, text As String)
+        box.Text = text
+        GetType(TextBox).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyEventArgs(Keys.Enter)})
+    End Sub
+
     <Fact>
     Public Sub Analogue_value_is_written_to_the_forced_analogue_register()
         Connect()
@@ -154,6 +160,43 @@ Public Class Outputs_Tests
                                            Return Lamp_lit("LED_SIGNALOK")
                                        End Function)
             Assert.Equal(flags = 0, lit)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub A_value_a_delay_and_a_speed_limit_typed_with_Enter_are_written_and_the_boxes_show_the_read_back()
+        Connect()
+        Dim before As UShort() = Device_registers(51, 13) ' speed limits 51-54, alarm levels 55-62, channel 1 delays 63
+        Try
+            On_ui(Sub()
+                      Show_page(form.TB_DO_2)
+                      Type_and_enter(form.TB_DIG_2_OP_F_Val1, "01234")
+                      Show_page(form.TB_DO_1)
+                      Type_and_enter(form.TB_DIG_1_On_Delay, "2.50")
+                      Show_page(form.TB_A_OP)
+                      Type_and_enter(form.TB_AN_IN_LOW_SPEED_LOW, "-12.3")
+                  End Sub)
+            Assert.Equal(1234US, Device_registers(57, 1)(0))
+            Assert.Equal(CUShort((before(12) And &HFF00) Or 25), Device_registers(63, 1)(0)) ' on delay in the low byte, off delay kept
+            Assert.Equal(CUShort(65536 - 1230), Device_registers(51, 1)(0)) ' -1230 as a signed 16-bit word
+            Assert.True(Wait_until(Function() form.TB_DIG_2_OP_F_Val1.Text = "1234" And form.TB_DIG_1_On_Delay.Text = "2.5" And form.TB_AN_IN_LOW_SPEED_LOW.Text = "-12.30"))
+        Finally
+            Device_write(form.rs485_address_as_byte, 51, before.SelectMany(Function(word) {CByte(word >> 8), CByte(word And &HFF)}).ToArray())
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_typed_text_that_is_no_number_or_out_of_range_is_refused_and_the_box_shows_the_curtain_value_again()
+        Connect()
+        Dim before As UShort = Device_registers(65, 1)(0)
+        For Each refused As String In {"abc", "25.6", "-0.1"}
+            Dim message As String = Message_box_of(Sub()
+                                                       Show_page(form.TB_DO_3)
+                                                       Type_and_enter(form.TB_DIG_3_Off_Delay, refused)
+                                                   End Sub)
+            Assert.Contains("(0 - 25.5)", message)
+            Assert.Equal(before, Device_registers(65, 1)(0))
+            Assert.True(Wait_until(Function() form.TB_DIG_3_Off_Delay.Text = ((before >> 8) / 10).ToString("F1")))
         Next
     End Sub
 
