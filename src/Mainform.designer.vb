@@ -496,10 +496,10 @@ Partial Class Mainform
         Me.StatusStrip1.Size = New Size(1000, 22)
         'ToolStripStatusLabel1
         Me.ToolStripStatusLabel1.Name = "ToolStripStatusLabel1"
-        Me.ToolStripStatusLabel1.Spring = True
-        Me.ToolStripStatusLabel1.TextAlign = ContentAlignment.MiddleLeft
-        'ToolStripStatusLabel2
+        'ToolStripStatusLabel2 (the message bar: it fills the rest of the line, and a click on it switches debug mode)
         Me.ToolStripStatusLabel2.Name = "ToolStripStatusLabel2"
+        Me.ToolStripStatusLabel2.Spring = True
+        Me.ToolStripStatusLabel2.TextAlign = ContentAlignment.MiddleLeft
         'TablessControl1
         Me.TablessControl1.Controls.AddRange(New Control() {Me.Onlineview, Me.System_info, Me.Search_for_RS485_modbus_device, Me.STATUS_messages})
         Me.TablessControl1.Name = "TablessControl1"
