@@ -128,11 +128,10 @@ Partial Public Class Mainform
     ''' <summary>
     ''' Shows what the build's stage allows and starts on the online view. A released program (all
     ''' project flags off) shows every page; a stage 1 build the online view only, a stage 2 build
-    ''' adds the system information. The debug settings tab, the output flags menu and the scan
-    ''' cycle bar show only when their flags ask for them.
+    ''' adds the system information. The output flags menu and the scan cycle bar show only when
+    ''' their flags ask for them; the debug settings tab follows debug mode (Debug_on_of_status).
     ''' </summary>
     Private Sub UI_assess_project_stage_for_windows_setup()
-        EnablePage(TB_DEBUG, project_debug_tab)
         OutputAndFlagsToolStripMenuItem.Visible = OutputAndErrorFlagsToolStripMenuItem_show
         PB_SCAN_cycle.Visible = scan_cycle_progress_bar_visible
         SystemInformationToolStripMenuItem.Visible = Not project_stage_1
