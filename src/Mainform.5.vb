@@ -146,7 +146,7 @@ Partial Public Class Mainform
         If (digital_output_present_group_1_ip_mode_0 And digital_input_present_group_2_ip_mode_1_or_0 And Not analog_output_present_group_3_ip_mode_1) Or
             (digital_output_present_group_1_ip_mode_0 And Not digital_input_present_group_2_ip_mode_1_or_0 And Not analog_output_present_group_3_ip_mode_1) Then
             'This is the AC1/ AC2  AI2  only output 
-            System.Diagnostics.Trace.WriteLine("found analog display  AC2 / AC4 / AI2 : ")
+            message_string &= "found analog display  AC2 / AC4 / AI2 : " & vbLf
             digital_hw_present = True
 
             If digital_output_present_group_1_ip_mode_0 And Not digital_input_present_group_2_ip_mode_1_or_0 And Not analog_output_present_group_3_ip_mode_1 Then
@@ -157,7 +157,7 @@ Partial Public Class Mainform
                 Analog_output_fixed_in_current_mode = False
             End If
         Else
-            System.Diagnostics.Trace.WriteLine("not  found analog display  AC2 / AC4 / AI2 :")
+            message_string &= "not  found analog display  AC2 / AC4 / AI2 :" & vbLf
             Digital_input_LED_1.Enabled = False
             LB_Dig_ip_1.Enabled = False
             LB_Analog_OP_1.Enabled = False
@@ -166,7 +166,7 @@ Partial Public Class Mainform
         If (Not digital_output_present_group_1_ip_mode_1 And analog_voltage_present_ip_mode_0 And Not analog_current_present_ip_mode_0) Or
            (digital_output_present_group_1_ip_mode_1 And analog_voltage_present_ip_mode_0 And Not analog_current_present_ip_mode_0) Then
             'DP2 /DN2
-            System.Diagnostics.Trace.WriteLine("found digital display : DP2 / DN2  /SS2")
+            message_string &= "found digital display : DP2 / DN2  /SS2" & vbLf
             digital_hw_present = True
             EnablePage(TB_A_OP, True)
             EnablePage(TB_DO_1, True)
@@ -187,7 +187,7 @@ Partial Public Class Mainform
         End If
         If digital_output_present_group_1_ip_mode_1 And Not analog_voltage_present_ip_mode_0 And Not analog_current_present_ip_mode_0 Then
             'DP4 /DN4
-            System.Diagnostics.Trace.WriteLine("found digital display  DP4 / DN4 ")
+            message_string &= "found digital display  DP4 / DN4 " & vbLf
             digital_hw_present = True
             Digital_output_LED_1.Enabled = True
             Digital_output_LED_2.Enabled = True
@@ -196,7 +196,7 @@ Partial Public Class Mainform
         End If
         If digital_output_present_group_1_ip_mode_1 And Not analog_voltage_present_ip_mode_0 And analog_current_present_ip_mode_0 Then
             'SS1
-            System.Diagnostics.Trace.WriteLine("found digital display  SS1 ")
+            message_string &= "found digital display  SS1 " & vbLf
             EnablePage(TB_A_OP, True)
             EnablePage(TB_DO_1, True)
             EnablePage(TB_DO_2, False)
@@ -259,7 +259,7 @@ Partial Public Class Mainform
         If Not digital_hw_present Then
             'disable everything that is not working , dont allow save message displayed above to be sent 
             ' All outputs 
-            System.Diagnostics.Trace.WriteLine("No ouput hardware found ")
+            message_string &= "No ouput hardware found " & vbLf
             EnablePage(TB_DO_1, False)
             EnablePage(TB_DO_2, False)
             EnablePage(TB_DO_3, False)
@@ -295,6 +295,8 @@ Partial Public Class Mainform
             GroupBox1.Enabled = False
 
         End If
+        System.Diagnostics.Trace.WriteLine(message_string)
+        RTB_HW_config.Text = message_string
 
         System.Diagnostics.Trace.WriteLine("^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^")
 

@@ -35,6 +35,7 @@ Partial Public Class Mainform
     Private Sub SystemInformationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SystemInformationToolStripMenuItem.Click
         TablessControl1.SelectedTab = System_info
         TABControlMainFormtabmenu_selected = System_info_sl
+        system_information_table_fill()
     End Sub
 
     Private Sub SearchForZalbefenLightCurtainOnModbusToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SearchForZalbefenLightCurtainOnModbusToolStripMenuItem.Click

@@ -1,7 +1,7 @@
 ''' <summary>
-''' The System information page (RS485 address, module reset, the factory system information box),
-''' the bus search page and the factory/debug buttons for the firmware text, the beam count and the
-''' factory reset.
+''' The System information page (the table and hardware box of what was read, RS485 address,
+''' module reset, the factory system information box), the bus search page and the factory/debug
+''' buttons for the firmware text, the beam count and the factory reset.
 ''' </summary>
 Partial Public Class Mainform
 
@@ -27,6 +27,24 @@ Partial Public Class Mainform
         MsgBox(zalbefen_langauge.comms_text_23)
         Return False
     End Function
+
+    ''' <summary>
+    ''' Fills the table of the page with what the settings read-back stored: a row for each module
+    ''' whose firmware text was read ("v1.10" gives major 1, minor 10), with the curtain's address,
+    ''' configuration, production year (2000 + the year byte) and month, serial bytes and beam spacing.
+    ''' </summary>
+    Private Sub system_information_table_fill()
+        LW_WRTSYS_DISP_DATA.Items.Clear()
+        For Each firmware As KeyValuePair(Of String, Byte()) In {New KeyValuePair(Of String, Byte())("COMS module", light_curtain_Firmware_details_COMS_module_16bytes),
+                                                                  New KeyValuePair(Of String, Byte())("Light curtain module", light_curtain_Firmware_details_Light_curtain_module_16bytes)}
+            If firmware.Value Is Nothing OrElse firmware.Value(0) = 0 Then Continue For
+            Dim version() As String = (System.Text.Encoding.ASCII.GetString(firmware.Value).Split(Chr(0))(0).TrimStart("v"c) & ".").Split("."c)
+            With light_curtain_configuration
+                LW_WRTSYS_DISP_DATA.Items.Add(New ListViewItem({CStr(.RS485_address_setting), firmware.Key, String_functions.Hex_2digit_h_block(Hex(.configuration_type)), CStr(Val(version(0))), CStr(Val(version(1))),
+                                                                CStr(2000 + .Production_YR), CStr(.Production_Month), "", CStr(.Serial_Number_block_1_HB), CStr(.Serial_Number_block_1_LB), CStr(.Beam_spacing)}))
+            End With
+        Next
+    End Sub
 
 #Region "RS485 address"
 

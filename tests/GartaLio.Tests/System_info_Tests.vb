@@ -113,6 +113,27 @@ Public Class System_info_Tests
     End Sub
 
     <Fact>
+    Public Sub System_information_shows_the_devices_data_and_hardware()
+        Dim form As GartaLio.Mainform = Main_form()
+        Connect()
+        Dim production As UShort = Device_registers(1, 1)(0), serial As UShort = Device_registers(2, 1)(0)
+        Dim address_and_configuration As String = Device_registers(25, 1)(0) & "," & "{0}," & Device_registers(0, 1)(0).ToString("X2") & "h,{1},"
+        Dim curtain As String = String.Join(",", {CStr(2000 + (production >> 8)), CStr(production And &HFF), "", CStr(serial >> 8), CStr(serial And &HFF), CStr(Device_registers(67, 1)(0))})
+        Dim expected As String = String.Format(address_and_configuration, "COMS module", "1,10") & curtain & vbLf & String.Format(address_and_configuration, "Light curtain module", "1,12") & curtain
+        Dim rows As String = ""
+        ' the page, opened through the View menu, shows what the settings read-back stored
+        Wait_until(Function()
+                       form.SystemInformationToolStripMenuItem.PerformClick()
+                       rows = String.Join(vbLf, form.LW_WRTSYS_DISP_DATA.Items.Cast(Of ListViewItem).Select(Function(row) String.Join(",", row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(cell) cell.Text))))
+                       Return rows = expected
+                   End Function)
+        Assert.Equal(expected, rows)
+        Assert.Same(form.System_info, On_ui(Function() form.TablessControl1.SelectedTab))
+        ' configuration byte 18h: the analogue hardware (AC2 / AC4 / AI2), found at Connect
+        Assert.Equal("found analog display  AC2 / AC4 / AI2 : " & vbLf, On_ui(Function() form.RTB_HW_config.Text))
+    End Sub
+
+    <Fact>
     Public Sub System_information_write_stores_configuration_year_and_month()
         Dim form As GartaLio.Mainform = Main_form()
         Connect()
