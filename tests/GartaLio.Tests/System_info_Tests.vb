@@ -117,14 +117,15 @@ Public Class System_info_Tests
         Dim form As GartaLio.Mainform = Main_form()
         Connect()
         Dim production As UShort = Device_registers(1, 1)(0), serial As UShort = Device_registers(2, 1)(0)
-        Dim address_and_configuration As String = Device_registers(25, 1)(0) & "," & "{0}," & Device_registers(0, 1)(0).ToString("X2") & "h,{1},"
-        Dim curtain As String = String.Join(",", {CStr(2000 + (production >> 8)), CStr(production And &HFF), "", CStr(serial >> 8), CStr(serial And &HFF), CStr(Device_registers(67, 1)(0))})
-        Dim expected As String = String.Format(address_and_configuration, "COMS module", "1,10") & curtain & vbLf & String.Format(address_and_configuration, "Light curtain module", "1,12") & curtain
+        Dim address As String = CStr(Device_registers(25, 1)(0)), configuration As String = Device_registers(0, 1)(0).ToString("X2") & "h", spacing As String = CStr(Device_registers(67, 1)(0))
+        ' a row: address, module, configuration, software major and minor, production year and month, module number (none), serial bytes, beam spacing
+        Dim row = Function(module_name As String, version As String) String.Join(",", {address, module_name, configuration, version, CStr(2000 + (production >> 8)), CStr(production And &HFF), "", CStr(serial >> 8), CStr(serial And &HFF), spacing})
+        Dim expected As String = row("COMS module", "1,10") & vbLf & row("Light curtain module", "1,12")
         Dim rows As String = ""
         ' the page, opened through the View menu, shows what the settings read-back stored
         Wait_until(Function()
                        form.SystemInformationToolStripMenuItem.PerformClick()
-                       rows = String.Join(vbLf, form.LW_WRTSYS_DISP_DATA.Items.Cast(Of ListViewItem).Select(Function(row) String.Join(",", row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(cell) cell.Text))))
+                       rows = String.Join(vbLf, form.LW_WRTSYS_DISP_DATA.Items.Cast(Of ListViewItem).Select(Function(item) String.Join(",", item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(cell) cell.Text))))
                        Return rows = expected
                    End Function)
         Assert.Equal(expected, rows)
