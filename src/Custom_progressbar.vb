@@ -43,9 +43,8 @@ Public Class Custom_progressbar
 
         Draw3DBorder(g)
 
-        'clean up resources
+        'clean up resources (the Graphics belongs to the paint event)
         value_barBrush.Dispose()
-        g.Dispose()
 
     End Sub
 
@@ -57,7 +56,8 @@ Public Class Custom_progressbar
         Set(ByVal Value As Integer)
             If Value < 0 Then
                 min = 0
-
+            Else
+                min = Value
             End If
             ' min < max
             If Value > max Then
@@ -141,7 +141,7 @@ Public Class Custom_progressbar
             ' value directly.
             If (AveragingFactor > 1 And val > -1) Then
                 'val_array index pointer update
-                If val_array_index_pointer = AveragingFactor Then
+                If val_array_index_pointer >= AveragingFactor Then
                     val_array_index_pointer = 1
                 Else
                     val_array_index_pointer = val_array_index_pointer + 1
@@ -163,7 +163,7 @@ Public Class Custom_progressbar
                 set_val = set_val / AveragingFactor
 
             Else
-                set_val = Value
+                set_val = val
             End If
             ' The average is rounded to Integer, half to even, so 10 / 4 = 2.5 becomes 2. Only the
             ' strip between the old and new bar widths is repainted.
