@@ -266,10 +266,12 @@ Partial Public Class Mainform
                             ' Returning inside SyncLock still releases the lock.
                             Return RS485_Write_read_MODBUS
                         Else
-                            ' Any byte count other than 5 at timeout sets this flag, so the check
-                            ' further down sends the call to the general error branch, even though
-                            ' the port may still be open.
+                            ' Any other byte count at timeout, a partial or late reply, is
+                            ' dropped so that it cannot mix into the next reply, and the call
+                            ' reports an RX timeout.
                             exit_due_to_port_closed = True
+                            UserPort1.SelectedPort.DiscardInBuffer()
+                            Return RS485_Write_read_MODBUS_report_Error(False, True, False, False)
                         End If
 
                         If monitor_port_error_code = True Then
@@ -435,7 +437,7 @@ Partial Public Class Mainform
 
                 ' The port is still not usable after the reopen attempt, so it is closed and the
                 ' failure result preset at the start is returned.
-                UserPort1.SelectedPort.DiscardInBuffer()
+                If UserPort1.SelectedPort.IsOpen Then UserPort1.SelectedPort.DiscardInBuffer()
                 close_comm_port()
 
             End If
@@ -460,12 +462,17 @@ Partial Public Class Mainform
         Catch ex As IOException
             ' Pending byte counts are logged before both buffers are discarded, because after the
             ' discard they read zero.
+            ' A port already closed (the device unplugged) has no counts or buffers to discard.
             debug_output_forced("Read/Write IO Error : Write packet being processed : " + String_functions.Rx_Buffer_Bytes_to_HexPacket(bytes_to_write))
-            debug_output_forced("*^* Number bytes in  RX Buffer :: " & Str(UserPort1.SelectedPort.BytesToRead))
-            debug_output_forced("*^* Number bytes in  TX Buffer :: " & Str(UserPort1.SelectedPort.BytesToWrite))
+            If UserPort1.SelectedPort.IsOpen Then
+                debug_output_forced("*^* Number bytes in  RX Buffer :: " & Str(UserPort1.SelectedPort.BytesToRead))
+                debug_output_forced("*^* Number bytes in  TX Buffer :: " & Str(UserPort1.SelectedPort.BytesToWrite))
+            End If
             RS485_Write_read_Modbus_report_exception_error(monitor_port_error_code, "System.IO.IOException", ex)
-            UserPort1.SelectedPort.DiscardInBuffer()
-            UserPort1.SelectedPort.DiscardOutBuffer()
+            If UserPort1.SelectedPort.IsOpen Then
+                UserPort1.SelectedPort.DiscardInBuffer()
+                UserPort1.SelectedPort.DiscardOutBuffer()
+            End If
             close_comm_port()
             TX_RX_comms_time_out()
             Return RS485_Write_read_MODBUS_report_Error(False, False, True, False)
@@ -568,7 +575,7 @@ Partial Public Class Mainform
         Trace.WriteLine("mainform: close_comm_port:start")
         Dim dosomthing As Boolean = False
 
-        If ComPorts.comPortExists = True And UserPort1.SelectedPort.IsOpen = True Then
+        If ComPorts.comPortExists = True AndAlso UserPort1.SelectedPort.IsOpen = True Then
             'if check if com port was open
 
             If selectedPortState = zalbefen_langauge.selectedPortState_open Then dosomthing = True

@@ -98,7 +98,7 @@ Partial Public Class Mainform
             Loop While True
             ' The port is closed before the message box, so the user is told after the port has
             ' already been shut.
-            If count_CRC_errors >= MODBUS_countinous_crc_error_count_before_closing_comm_port Then 'No comms and should be stopped by this time
+            If count_CRC_errors >= MODBUS_countinous_crc_error_count_before_closing_comm_port And (modbus_read_out.CRC_approved = False Or modbus_read_out.error_) Then 'No comms and should be stopped by this time
                 close_comm_port_no_warning_message_from_bkg_process(6)
 
                 ' DoEvents runs pending window messages, so other event handlers can run here,
@@ -257,8 +257,8 @@ Partial Public Class Mainform
 
 
             sw.Reset()
-            ' The stopwatch is already running during the baud-rate message box below. Time the
-            ' box stays open counts toward the timeouts checked after the wait loop.
+            ' The stopwatch starts again after the baud-rate message box below, so the time the
+            ' box stays open does not count toward the timeouts checked after the wait loop.
             sw.Start()
             ' All three must hold. Otherwise only the message bar changes and the defaults from
             ' the top are returned.
@@ -267,6 +267,7 @@ Partial Public Class Mainform
 
                     MsgBox(zalbefen_langauge.comms_text_1 & vbLf _
                           & zalbefen_langauge.comms_text_2 & Str(UserPort1.SelectedPort.BaudRate))
+                    sw.Restart()
                 End If
 
                 ' Both timeouts are set on every call, so the normal values apply whatever the
@@ -350,13 +351,14 @@ Partial Public Class Mainform
                         TX_RX_comms_time_out()
                     End If
                     If data_out.RX_time_out Or data_out.TX_failure Then
+                        Dim port_was_open As Boolean = UserPort1.SelectedPort.IsOpen ' before the close below
                         close_comm_port()
                         Beep()
                         ' The flag is set on the first such failure and is not cleared in this
                         ' code, so the message shows at most once while it stays set.
                         If TX_RX_comms_time_out_trip = False Then
                             TX_RX_comms_time_out_trip = True
-                            If selectedPortState = zalbefen_langauge.selectedPortState_open And UserPort1.SelectedPort.IsOpen = True And project_debug_tab Then
+                            If selectedPortState = zalbefen_langauge.selectedPortState_open And port_was_open And project_debug_tab Then
                                 MsgBox(zalbefen_langauge.comms_text_3 & vbLf & zalbefen_langauge.comms_text_4 & vbLf)
                             End If
                         End If
@@ -595,7 +597,7 @@ Partial Public Class Mainform
             Loop While True
             ' Unlike the read path, the message box comes before the close, so the port stays open
             ' until the user dismisses it.
-            If count_CRC_errors >= MODBUS_countinous_crc_error_count_before_closing_comm_port Then 'No comms and should be stopped by this time
+            If count_CRC_errors >= MODBUS_countinous_crc_error_count_before_closing_comm_port And (modbus_write_out.CRC_approved = False Or modbus_write_out.error_) Then 'No comms and should be stopped by this time
                 MsgBox(zalbefen_langauge.comms_text_21a & Str(MODBUS_countinous_crc_error_count_before_closing_comm_port) & zalbefen_langauge.comms_text_21b & vbLf _
                         & zalbefen_langauge.comms_text_21c & vbLf & zalbefen_langauge.comms_text_21d & vbLf)
                 close_comm_port_no_warning_message_from_bkg_process(8)

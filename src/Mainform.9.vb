@@ -51,9 +51,8 @@ Partial Public Class Mainform
         ' The / operator divides as Double. Odd counts are rejected below, so only even counts
         ' reach the header; for example, 10 bytes give 5 registers.
         Dim number_of_tables_registers_to_write As UInt16 = number_bytes_to_write / 2
-        ' This conversion runs before the size checks and outside the Try. A count above 255
-        ' raises an OverflowException to the caller instead of returning code 32.
-        Dim byte_count As Byte = number_bytes_to_write
+        ' Only the low byte is kept here; a count above 246 is refused below with code 32.
+        Dim byte_count As Byte = number_bytes_to_write And &HFF
 
 
         'test for too many register to write
@@ -194,6 +193,7 @@ Partial Public Class Mainform
                 ' A baud rate mismatch only warns; the write still goes ahead.
                 MsgBox(zalbefen_langauge.comms_text_5 & vbLf & zalbefen_langauge.comms_text_6 & Str(UserPort1.SelectedPort.BaudRate))
                 Debug.Print(zalbefen_langauge.comms_text_5 & vbLf & zalbefen_langauge.comms_text_6 & Str(UserPort1.SelectedPort.BaudRate))
+                time_out_timer.Restart() ' the time the box stayed open does not count
             End If
 
             'check serial comm state
@@ -298,6 +298,7 @@ Partial Public Class Mainform
 
                     If (output.RX_time_out Or output.TX_failure) Then
 
+                        Dim port_was_open As Boolean = UserPort1.SelectedPort.IsOpen ' before the close below
                         close_comm_port()
                         Beep()
                         ' The trip flag latches, so the message box appears only for the first
@@ -306,7 +307,7 @@ Partial Public Class Mainform
 
                             TX_RX_comms_time_out_trip = True
 
-                            If selectedPortState = zalbefen_langauge.selectedPortState_open And UserPort1.SelectedPort.IsOpen And project_debug_tab Then
+                            If selectedPortState = zalbefen_langauge.selectedPortState_open And port_was_open And project_debug_tab Then
 
                                 MsgBox(zalbefen_langauge.comms_text_3 & vbLf & zalbefen_langauge.comms_text_4 & vbLf)
 
@@ -505,8 +506,8 @@ Partial Public Class Mainform
 
     Private Sub BTN_test_Click(sender As Object, e As EventArgs) Handles BTN_test.Click
 
-        ' Clearing the reference does not stop a thread started by an earlier click. Repeated
-        ' clicks can therefore run several testers at once.
+        ' A click while the tester still runs starts no second one on the same port.
+        If Test_worker_Thread_background IsNot Nothing AndAlso Test_worker_Thread_background.IsAlive Then Exit Sub
         Test_worker_Thread_background = Nothing
         Test_worker_Thread_background = New Thread(AddressOf background_work_tester_readmodbus)
 
@@ -835,9 +836,9 @@ Partial Public Class Mainform
 
     Private Sub initialise_Minimum_Coherent_area_size(ByVal number_of_registers_to_read As Integer)
 
-        RS485_addresss_registers = New util_Modbus_read_data_structure(number_of_registers_to_read * 2 + 1)
-        RS485_addresss_registers.Modbus_read_data_successful = False
-        RS485_addresss_registers.offset_index = CUShort(number_of_registers_to_read * 2)
+        Minimum_Coherent_area_size_registers = New util_Modbus_read_data_structure(number_of_registers_to_read * 2 + 1)
+        Minimum_Coherent_area_size_registers.Modbus_read_data_successful = False
+        Minimum_Coherent_area_size_registers.offset_index = CUShort(number_of_registers_to_read * 2)
 
     End Sub
 

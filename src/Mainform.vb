@@ -688,6 +688,7 @@ Partial Public Class Mainform
     Public Zalbefen_hash_id_registers As util_Modbus_read_data_structure
     Public Software_version_registers As util_Modbus_read_data_structure
     Public RS485_addresss_registers As util_Modbus_read_data_structure
+    Public Minimum_Coherent_area_size_registers As util_Modbus_read_data_structure
     Public light_curtain_settings_registers_read As util_Modbus_read_data_structure         'use to store current modbus settigns in curtain used as returned as a buffer
     Public light_curtain_settings_registers_new_write As util_Modbus_read_data_structure   'used to store the new data set by user to light curtain to be writen to the light  curtain
     Public light_curtain_settings_registers_previous_read As Modbus_read_data_class      'thie is the origonal last read back from the lightcurtan

@@ -56,6 +56,27 @@ Public Class Rules_Tests
         ' exception 2, illegal data address, in byte 2 of the reply (byte 3 is its CRC)
         Assert.True(reply.CRC_approved And reply.error_)
         Assert.Equal(2, reply.error_code)
+        ' the same for a write
+        SyncLock form.UserPort1.SelectedPort
+            reply = form.modbus_write_direct(form.rs485_address_as_byte, 16, 69, 2, {0, 1})
+        End SyncLock
+        Assert.True(reply.CRC_approved And reply.error_)
+        Assert.Equal(2, reply.error_code)
+    End Sub
+
+    <Fact>
+    Public Sub A_reply_shorter_than_expected_is_an_RX_timeout_and_does_not_reach_the_next_exchange()
+        Dim form As GartaLio.Mainform = Main_form()
+        Connect()
+        ' a read of register 0 (configuration type 0018h) asks 2 registers: its 9-byte reply is one byte short of 10
+        Dim request() As Byte = New GartaLio.Modbus_CRC16M().Modbus_CRC(New Byte() {form.rs485_address_as_byte, 3, 0, 0, 0, 2}, 6)
+        Dim reply As GartaLio.Mainform.RS485_SendReceiveResult
+        SyncLock form.UserPort1.SelectedPort
+            reply = form.RS485_Write_read_MODBUS(request, 8, 10, 100)
+        End SyncLock
+        Assert.True(reply.RX_time_out)
+        Assert.False(reply.TX_failure)
+        Assert.Equal(New UShort() {&H18US}, Device_registers(0, 1))
     End Sub
 
 End Class
