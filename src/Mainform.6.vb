@@ -89,10 +89,11 @@ Partial Public Class Mainform
                     Next pos_s
                 Catch ex As Exception
                     file_stream.Close()
+                    Throw
                 End Try
                 file_stream.Close()
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
 
         Else
@@ -124,10 +125,11 @@ Partial Public Class Mainform
                     Next pos_s
                 Catch ex As Exception
                     file_stream.Close()
+                    Throw
                 End Try
                 file_stream.Close()
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
 
         Else
@@ -166,7 +168,7 @@ Partial Public Class Mainform
 
             If File.Exists(file_dialog_string) And Len(file_dialog_string) > 6 Then
                 Try
-                    file_stream = File.Open(file_dialog_string, FileMode.Open)
+                    file_stream = File.Open(file_dialog_string, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                     file_size = file_stream.Length()
                     ' Files of 0 or 1 bytes are refused with a message.
                     If file_size > 1 Then
@@ -192,6 +194,7 @@ Partial Public Class Mainform
                     Return line_string
                 Catch ex As Exception
                     If file_stream IsNot Nothing Then file_stream.Close()
+                    MsgBox(zalbefen_langauge.comms_text_30 & vbLf & ex.Message)
                     Exit Try
                 End Try
             Else
@@ -229,6 +232,7 @@ Partial Public Class Mainform
 
             Catch ex As Exception
                 If file_stream_timing_data IsNot Nothing Then file_stream_timing_data.Close()
+                MsgBox(ex.Message)
             End Try
         Else
             MsgBox(zalbefen_langauge.comms_text_31)
@@ -316,7 +320,7 @@ Partial Public Class Mainform
             End If
             If value > 63 Then
                 result_string &= "ThreadState.Suspended" & vbLf
-                value = value - 128
+                value = value - 64
             End If
             If value > 31 Then
                 result_string &= "ThreadState.WaitSleepJoin" & vbLf

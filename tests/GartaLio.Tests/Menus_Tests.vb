@@ -116,6 +116,15 @@ Public Class Menus_Tests
     End Sub
 
     <Fact>
+    Public Sub Save_to_a_folder_that_takes_no_files_tells_the_user()
+        Connect()
+        ' /proc takes no new file, not even from root
+        Dim message As String = Click_answering_the_file_dialog(form.SaveConfigurationToolStripMenuItem, "/proc/gartalio_settings.Zalbefen")
+        Assert.False(String.IsNullOrEmpty(message))
+        Assert.False(IO.File.Exists("/proc/gartalio_settings.Zalbefen"))
+    End Sub
+
+    <Fact>
     Public Sub Load_refuses_a_file_of_another_kind()
         Connect()
         Dim file As String = Temporary_file(".txt")
@@ -133,7 +142,10 @@ Public Class Menus_Tests
         Dim file As String = Temporary_file(".Zalbefen")
         Dim before() As UShort = Device_registers(0, 69)
         IO.File.WriteAllLines(file, {"Beams : 96"}.Concat(Enumerable.Range(0, 69).Select(Function(register) register.ToString("X4") & " : 0000")))
-        Assert.StartsWith(GartaLio.Mainform.zalbefen_langauge.comms_text_51 & " 96", Click_answering_the_file_dialog(form.LoadConfigurationToolStripMenuItem, file))
+        ' the file is read though another program holds it open for reading
+        Using holder As New IO.FileStream(file, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
+            Assert.StartsWith(GartaLio.Mainform.zalbefen_langauge.comms_text_51 & " 96", Click_answering_the_file_dialog(form.LoadConfigurationToolStripMenuItem, file))
+        End Using
         Assert.Equal(before, Device_registers(0, 69))
         IO.File.Delete(file)
     End Sub
