@@ -84,8 +84,11 @@ Public Class Menus_Tests
         Connect()
         Dim file As String = Temporary_file(".Zalbefen")
         Try
-            Assert.Null(Click_answering_the_file_dialog(form.SaveConfigurationToolStripMenuItem, file))
+            ' saved once the program has read back what the device holds (an earlier test may just have changed it)
             Dim registers() As UShort = Device_registers(0, 69)
+            Assert.True(Wait_until(Function() Enumerable.Range(0, 69).All(Function(register) form.light_curtain_settings_registers_read.data_array(2 * register) * 256 +
+                                                                             form.light_curtain_settings_registers_read.data_array(2 * register + 1) = registers(register))))
+            Assert.Null(Click_answering_the_file_dialog(form.SaveConfigurationToolStripMenuItem, file))
             Dim lines As List(Of String) = IO.File.ReadAllLines(file).ToList
             Assert.Contains("Beams : 378", lines)
             For register As Integer = 0 To 68
