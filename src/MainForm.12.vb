@@ -134,7 +134,10 @@ Partial Public Class Mainform
         End If
 
 
-        If area < 1 Then Exit Sub
+        If area < 1 Then
+            g_image.Dispose() : bm.Dispose() : Pen_blocked.Dispose() : Pen_made.Dispose() : Pen_blanked.Dispose() : font_arial_bold.Dispose()
+            Exit Sub
+        End If
 
         ' This overrides the stored y_axis_line_stop on every draw. With width 300 and offset 30,
         ' beams run from x = 32 (y_axis_line_start) to x = 270.
@@ -142,7 +145,7 @@ Partial Public Class Mainform
         size_x_axis = size_y_axis_physical
         ' This is the spacing in pixels between neighbouring beams along the picture height. With
         ' height 600, offsets 25 and 30 and area 32, it is (600-25-30)/31, about 17.58 pixels.
-        step_size = (size_x_axis - x_axis_offset - x_axis_top_offset) / (area - 1)
+        step_size = (size_x_axis - x_axis_offset - x_axis_top_offset) / Math.Max(area - 1, 1)
 
         If debug_display_running Then
             Trace.WriteLine(" xxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxx")
@@ -175,9 +178,8 @@ Partial Public Class Mainform
             If display_size.display_inversed = True Then
                 Try
                     ' Positions are computed in Double and rounded into Integer, ties to even.
-                    ' When area is 1, step_size is infinite and 0 times infinity is NaN, so the
-                    ' conversion throws. The Catch then leaves the sub before the picture box is
-                    ' given a new image.
+                    ' A conversion that throws leaves the sub through the Catch before the
+                    ' picture box is given a new image.
                     array_pos_tx = step_size * (beam_number - min_display_value) + x_axis_offset        ' X's are the direct conversion of whatever the data is TX up or TX down. x_a and x_b are just a translation between the up and down on the display. 
                     array_pos_rx = array_pos_tx
                     ' In this orientation beam n sits at step_size*(n-min)+x_axis_offset pixels
@@ -190,6 +192,7 @@ Partial Public Class Mainform
                     plot_data_x_pos_rx_stop = down_beam_array_pos_tx_next + step_size
                     plot_data_x_pos_tx_stop = array_pos_tx + step_size
                 Catch
+                    g_image.Dispose() : bm.Dispose()
                     Exit Sub
                 End Try
 
@@ -213,7 +216,7 @@ Partial Public Class Mainform
                     plot_data_x_pos_tx_stop = array_pos_tx - step_size
 
                 Catch
-
+                    g_image.Dispose() : bm.Dispose()
                     Exit Sub
                 End Try
 
@@ -324,12 +327,15 @@ Partial Public Class Mainform
         Next
         If debug_display_running Then Trace.WriteLine(" xxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxx")
 
+        Dim old_image As Image = PICTBOX_graph_draw_area.Image
         PICTBOX_graph_draw_area.Image = bm
+        If old_image IsNot Nothing Then old_image.Dispose()
         ''  http://www.dreamincode.net/forums/topic/194014-basic-steps-for-drawing-and-saving-an-image-using-graphics/
         PICTBOX_graph_draw_area.Refresh()
         ' Disposing the Graphics leaves the bitmap alone, and the picture box keeps showing it.
         ' Refresh has already painted it before this point.
         g_image.Dispose()
+        Pen_blocked.Dispose() : Pen_made.Dispose() : Pen_blanked.Dispose() : font_arial_bold.Dispose()
         '  http://www.dreamincode.net/forums/topic/194014-basic-steps-for-drawing-and-saving-an-image-using-graphics/
         Application.DoEvents()
     End Sub

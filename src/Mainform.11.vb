@@ -255,6 +255,7 @@ Partial Public Class Mainform
         ' Spacing is measured over the physical axis size, which replaces the size_x_axis value
         ' read from display_size.
         size_x_axis = size_x_axis_physical
+        line_pen.Dispose()
         line_pen = New Pen(pn_colour_beam_blocked, pen_resize_coef)
         Dim line_pen_beam_made As Pen = New Pen(pn_colour_beam_made, pen_resize_coef)
         Dim line_pen_blanked_beams As Pen = New Pen(pn_colour_blanked_beams, pen_resize_coef)
@@ -295,13 +296,12 @@ Partial Public Class Mainform
         End If
         ' With no beams to show, the picture box keeps its previous image.
         If plot_array_len_temp < 1 Then
+            Graphics_draw1.Dispose() : picture_image.Dispose()
             Exit Sub
         End If
         ' Example: a physical size of 600, offsets of 20 and 20, and 17 beams shown give 560 / 16
-        ' = 35 pixels between beam lines. With one beam shown the divisor is zero and the position
-        ' becomes non-finite. The conversion to Integer then throws, and the Catch leaves without
-        ' drawing.
-        x_position_increment = (size_x_axis - x_axis_offset - x_axis_top_offset) / (plot_array_len_temp - 1)
+        ' = 35 pixels between beam lines. One beam shown sits at the first position.
+        x_position_increment = (size_x_axis - x_axis_offset - x_axis_top_offset) / Math.Max(plot_array_len_temp - 1, 1)
         Dim x_position_increment_single As Single = 0
         Dim x_position_increment_int As Single = 0
         If local_trace_enable Then
@@ -328,6 +328,7 @@ Partial Public Class Mainform
                     x_position_increment_int = (x_position_increment * (beam_index - min_display_value) + x_axis_offset)
                     x_axis_pos_int = CType((x_position_increment_int), Integer)
                 Catch
+                    Graphics_draw1.Dispose() : picture_image.Dispose()
                     Exit Sub
                 End Try
             Else
@@ -337,6 +338,7 @@ Partial Public Class Mainform
                     x_position_increment_single = size_x_axis - (x_position_increment * (beam_index - min_display_value) + x_axis_offset)
                     x_axis_pos_int = CType((x_position_increment_single), Integer)
                 Catch
+                    Graphics_draw1.Dispose() : picture_image.Dispose()
                     Exit Sub
                 End Try
             End If
@@ -423,10 +425,13 @@ Partial Public Class Mainform
         End If
         ' The bitmap goes to the picture box only after every beam is drawn, so a partly drawn
         ' plot is never shown.
+        Dim old_image As Image = Me.PICTBOX_graph_draw_area.Image
         Me.PICTBOX_graph_draw_area.Image = picture_image
+        If old_image IsNot Nothing Then old_image.Dispose()
         Me.PICTBOX_graph_draw_area.Refresh()
 
         Graphics_draw1.Dispose()
+        line_pen.Dispose() : line_pen_beam_made.Dispose() : line_pen_blanked_beams.Dispose() : black_pen.Dispose() : graphics_font_arial_7_temp_bold.Dispose()
 
         ' Lets pending window messages, including the repaint, run before returning.
         Application.DoEvents()

@@ -116,10 +116,9 @@ Partial Public Class Mainform
             Output_status_registers = Output_status
             Output_status_display_update(Output_status_registers)
         Else
-            ' The compared pair is the two reads already stored, not the incoming one. The
-            ' incoming data is drawn only when the previous pair differed, because True here
-            ' means identical.
-            error_array_changed_flag = check_data_array_for_change_in_settings(Output_status_registers, Output_status_registers_previous_read, "Output_status_buffer_process")
+            ' The incoming read is compared with the stored one and drawn when it differs,
+            ' because True here means identical.
+            error_array_changed_flag = check_data_array_for_change_in_settings(Output_status, Output_status_registers, "Output_status_buffer_process")
             ' The order matters: the current value moves into previous before the incoming
             ' read replaces current, so the two stores stay one read apart.
             Output_status_registers_previous_read = Output_status_registers
@@ -477,9 +476,7 @@ Partial Public Class Mainform
                 Application.DoEvents()
                 debug_dump = ""
             End If
-            ' The loop stops at Length - 2, so the last byte of each beam array never takes
-            ' part in the comparison.
-            For byte_count = 0 To current_array.data_array.Length - 2
+            For byte_count = 0 To current_array.data_array.Length - 1
                 If bypass_normal_decision = True Then
                     If (byte_count Mod 10 = 0) And (byte_count > 1) Then
                         debug_output_pushed_no_new_line(Color.Green, Chr(10))

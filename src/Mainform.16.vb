@@ -334,6 +334,7 @@ Partial Public Class Mainform
                     End If
 
                 Else
+                    count.Visible = True ' hidden by modes 15 to 17
                     If setting_data_array(0) <= hardware_unit.Items.Count Then
 
                         '' this is out for read in modbus control settings is implemented
@@ -465,6 +466,7 @@ Partial Public Class Mainform
                         LBL_DIG_2_OP_F_Val2.Visible = False
                     End If
                 Else
+                    count.Visible = True ' hidden by modes 15 to 17
                     If setting_data_array(0) <= hardware_unit.Items.Count Then
 
                         ' this is out for read in modbus control settings is implemented
@@ -588,6 +590,7 @@ Partial Public Class Mainform
                         LBL_DIG_3_OP_F_Val2.Visible = False
                     End If
                 Else
+                    count.Visible = True ' hidden by modes 15 to 17
                     If setting_data_array(0) <= hardware_unit.Items.Count Then
                         ' this is out for read in modbus control settings is implemented
                         If temp_value_1 = True And temp_value_2 = False Then
@@ -710,6 +713,7 @@ Partial Public Class Mainform
                     ' handlers can run before this method has finished updating the form.
                     Application.DoEvents()
                 Else
+                    count.Visible = True ' hidden by modes 15 to 17
                     If setting_data_array(0) <= hardware_unit.Items.Count Then
 
                         ' this is out for read in modbus control settings is implemented

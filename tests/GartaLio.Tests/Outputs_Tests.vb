@@ -164,6 +164,45 @@ Public Class Outputs_Tests
     End Sub
 
     <Fact>
+    Public Sub A_status_read_that_differs_from_the_last_one_is_drawn_at_once()
+        Disconnect()
+        ' the reads as the polling thread hands them on: flags byte 0, bit 3 alarm "signal low"
+        Dim status = Function(flags As Byte)
+                         Dim read As New util_Modbus_read_data_structure(5)
+                         read.data_array(0) = flags
+                         read.Modbus_read_data_successful = True
+                         Return read
+                     End Function
+        Dim lit As Boolean() = On_ui(Function()
+                                         form.Output_status_buffer_process(status(0))
+                                         form.Output_status_buffer_process(status(0))
+                                         form.Output_status_buffer_process(status(&H8))
+                                         Dim alarm As Boolean = Lamp_lit("LED_SIGNALOK")
+                                         form.Output_status_buffer_process(status(0))
+                                         Return {alarm, Lamp_lit("LED_SIGNALOK")}
+                                     End Function)
+        Assert.Equal({False, True}, lit)
+    End Sub
+
+    <Fact>
+    Public Sub The_unit_list_of_an_output_shows_again_when_a_fixed_mode_gives_way_to_an_ordinary_one()
+        Connect()
+        Dim digital_1_mode As UShort = Device_registers(12, 1)(0)
+        Try
+            ' mode 15 hides the unit list (the right-hand one); mode 3 takes a unit
+            On_ui(Sub()
+                      Show_page(form.TB_DO_1)
+                      Choose(form.CBOX_Digital_1_L, 15)
+                  End Sub)
+            Assert.True(Wait_until(Function() form.CBOX_Digital_1_L.SelectedIndex = 15 And Not form.CBOX_Digital_1_R.Visible))
+            On_ui(Sub() Choose(form.CBOX_Digital_1_L, 3))
+            Assert.True(Wait_until(Function() form.CBOX_Digital_1_R.Visible))
+        Finally
+            On_ui(Sub() Choose(form.CBOX_Digital_1_L, digital_1_mode >> 8))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub A_value_a_delay_and_a_speed_limit_typed_with_Enter_are_written_and_the_boxes_show_the_read_back()
         Connect()
         Dim before As UShort() = Device_registers(51, 13) ' speed limits 51-54, alarm levels 55-62, channel 1 delays 63
