@@ -76,7 +76,6 @@ Public Class Debug_results_form
                 ' Setting Rtf raises TextChanged again, but the shorter text is below the limit,
                 ' so no second trim happens.
                 RTB_debug_output_box.Rtf = School_RB.Rtf
-                School_RB = Nothing
 
                 RTB_debug_output_box.SelectionStart = RTB_debug_output_box.TextLength
 
@@ -86,6 +85,8 @@ Public Class Debug_results_form
             RTB_debug_output_box.Clear()
         Catch ex As Exception
             RTB_debug_output_box.Clear()
+        Finally
+            School_RB.Dispose()
         End Try
 
     End Sub

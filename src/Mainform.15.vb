@@ -204,7 +204,7 @@ Partial Public Class Mainform
         If write_bytes_as_string_to_mailform_window_enable Then
             op_str = op_str + "+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++" + vbLf
             op_str = op_str + " Light curtain bits settings written to curtain : Table byte address 0x" + String_functions.Hex4digitblock(Hex(light_curtain_settings_processed.general_settings.register_index_from_settings_base_address)) + vbLf + " 2 bytes in hex per line" + vbLf
-            op_str = op_str + op_str + " Byte count : 0x" + String_functions.Hex_2digit_block(Hex(byte_counter)) + " * "
+            op_str = op_str + " Byte count : 0x" + String_functions.Hex_2digit_block(Hex(byte_counter)) + " * "
 
             For byte_counter = 1 To register_data_array.Length - 1
                 op_str = op_str + " : " + String_functions.Hex_2digit_block(Hex(register_data_array(byte_counter)))
@@ -342,7 +342,7 @@ Partial Public Class Mainform
         '      Line 1 : comes each rs485 address 
         '      Line 2-n The rest of the array apart from byte 0  which is the RS485 address
         '------------------------------------------------------------------------------------
-        op_str = op_str + op_str + " Byte count : 0x" + String_functions.Hex_2digit_block(Hex(byte_counter)) + " * "
+        op_str = op_str + " Byte count : 0x" + String_functions.Hex_2digit_block(Hex(byte_counter)) + " * "
         ' output byte 1 to byte 0 on the first loop
         For byte_counter = 0 To read_data_pump.data_array.Length - 2
             ' A new line starts before every even byte from byte 2 on. Bytes 0 and 1 share the

@@ -189,10 +189,10 @@ Partial Public Class Mainform
                                 Else
                                     index_selected_language = xml_written_language_to_use
                                 End If
-                                ' Any value from 0 through xml_number_of_supported_languages
-                                ' inclusive is accepted. Anything else ends the load after this
-                                ' pass.
-                                If ((index_selected_language < 0) Or (index_selected_language > xml_number_of_supported_languages)) Then
+                                ' Any value from 1 through xml_number_of_supported_languages
+                                ' inclusive is accepted (column 0 holds the keys). Anything else
+                                ' ends the load after this pass.
+                                If ((index_selected_language < 1) Or (index_selected_language > xml_number_of_supported_languages)) Then
                                     Trace.WriteLine("===============================================================================================")
                                     Trace.WriteLine(" zalbefen_langauge.system_variables.selected_language  ::  " & Str(index_selected_language))
                                     Trace.WriteLine(" ")
@@ -1586,7 +1586,7 @@ Partial Public Class Mainform
                                 zalbefen_langauge.Me_MyPortSettingsDialog_btnCancel_Text = xlm_settings(i, index_selected_language)
                                 xlm_record_read_in += 1
                                 Application.DoEvents()
-                            Case Is = "zalbefen_langauge.Me_MyPortSettingsDialog_btnOK_Tex"
+                            Case Is = "zalbefen_langauge.Me_MyPortSettingsDialog_btnOK_Text"
                                 zalbefen_langauge.Me_MyPortSettingsDialog_btnOK_Text = xlm_settings(i, index_selected_language)
                                 xlm_record_read_in += 1
                                 Application.DoEvents()

@@ -43,7 +43,7 @@ Partial Public Class Mainform
         If (Debug_results_form.RTB_debug_output_box.InvokeRequired) Then
 
             Dim d As New get_variable_from_another_thread_callback(AddressOf get_variable_from_another_thread)
-            Debug_results_form.RTB_debug_output_box.BeginInvoke(d, New Object() {variable})  ' return value not important when you are invoking from main to UI thread 
+            get_variable_return_variable = Debug_results_form.RTB_debug_output_box.Invoke(d, New Object() {variable})  ' waits for the UI thread and returns its value
         Else
 
 
@@ -55,7 +55,11 @@ Partial Public Class Mainform
     Public Sub debug_text(ByVal Text As String)
         debug_text_Marshal1 = AddressOf debug_text
         Try
-            BeginInvoke(debug_text_Marshal1, New Object() {Text})
+            If InvokeRequired Then
+                BeginInvoke(debug_text_Marshal1, New Object() {Text})
+            Else
+                Debug_results_form.RTB_debug_output_box.AppendText(Text + vbLf)
+            End If
         Catch ex As Exception
         End Try
     End Sub
@@ -74,17 +78,7 @@ Partial Public Class Mainform
         If (Debug_results_form.RTB_debug_output_box.InvokeRequired) Then
 
             Dim d As New set_debug_output_forced_callback(AddressOf debug_output_forced)
-            Debug_results_form.RTB_debug_output_box.BeginInvoke(d, New Object() {color, Text})  ' return value not important when you are invoking from main to UI thread 
-            If (Debug_mode) Then
-            Else
-                Console.WriteLine(Text)
-            End If
-
-            If file_stream_timing_data_is_open Then
-                file_IO_stream_timing_data_write_data(Text)
-            End If
-
-
+            Debug_results_form.RTB_debug_output_box.BeginInvoke(d, New Object() {color, Text})  ' the UI thread call writes the console and the timing file
         Else
             Try
                 If (Debug_mode) Then

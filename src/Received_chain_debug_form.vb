@@ -43,7 +43,7 @@ Public Class Received_chain_debug_form
         '      Creat the packet to send.  Start by loading in the 6 bytes
         temp_packet_no_crc.Address_byte_1 = Mainform.rs485_address_as_byte
         ' Byte 1 always comes from the current RS485 address. The read-only box only shows it.
-        txt_Command_byte1.Text = Str(temp_packet_no_crc.Address_byte_1)
+        txt_Command_byte1.Text = Hex(temp_packet_no_crc.Address_byte_1)
         temp_packet_no_crc.Function_code_byte_2 = HexToDEC(txt_Command_byte2.Text)
         temp_packet_no_crc.Table_loc_code_byte_3 = HexToDEC(txt_Command_byte3.Text)
         temp_packet_no_crc.Table_loc_code_byte_4 = HexToDEC(txt_Command_byte4.Text)

@@ -69,7 +69,7 @@ Public Class zalbefen_langauge_class
     Public factory_mod_type As String = "NOT CORRECT"
     Public factory_year As String = "NOT CORRECT"
     Public saveFileDialog1_Title As String = "Save text Files"
-    Public openFileDialog1_Title As String = "Save text Files"
+    Public openFileDialog1_Title As String = "Open text Files"
     Public zalbefen_file_dialog_1 As String = "Zalbefen Command File "
 
     Public cycle_time_text As String = "Cycle Time"
