@@ -269,7 +269,6 @@ Partial Public Class Mainform
                             ' Any other byte count at timeout, a partial or late reply, is
                             ' dropped so that it cannot mix into the next reply, and the call
                             ' reports an RX timeout.
-                            exit_due_to_port_closed = True
                             UserPort1.SelectedPort.DiscardInBuffer()
                             Return RS485_Write_read_MODBUS_report_Error(False, True, False, False)
                         End If
