@@ -1,4 +1,5 @@
 Imports System.Runtime.InteropServices
+Imports System.Runtime.InteropServices.Marshal
 Imports Microsoft.Win32
 Imports System.IO
 Imports System.IO.Ports

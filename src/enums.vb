@@ -1,6 +1,6 @@
 ''' <summary>
 ''' How a setting is stored in the device table. The value is the setting's byte count
-''' (Mainform.10.vb copies it into number_of_bytes); bit is a flag inside a byte.
+''' (Mainform.Settings_map.vb copies it into number_of_bytes); bit is a flag inside a byte.
 ''' </summary>
 Public Enum data_type
     bit = 0
@@ -22,8 +22,8 @@ End Enum
 ''' Members 0 to 63 are bit numbers (0 = least significant) of the 64-bit general settings word
 ''' (registers 21-24, big-endian): modbus_update_light_curtain_settings_bit_value sets or clears
 ''' bit CByte(member). Members from 64 up are case codes of the other settings, in the order
-''' Mainform.10.vb lists them; they are never used as bit numbers. The output and analogue bits
-''' are the ones Mainform.16.vb tests (3/6, 8/11, 13/16, 18/21 and 24/26).
+''' Mainform.Settings_map.vb lists them; they are never used as bit numbers. The output and analogue bits
+''' are the ones Mainform.Settings_display.vb tests (3/6, 8/11, 13/16, 18/21 and 24/26).
 ''' </summary>
 Public Enum util_bit_setting_description
     Dark_mode_or_light_mode = 0

@@ -1,4 +1,4 @@
-' The user settings of the program (My.Settings; mainform.4.vb reaches the same object as
+' The user settings of the program (My.Settings; Mainform.Start_close_and_port_settings.vb reaches the same object as
 ' Settings.Default through the project import Settings = GartaLio.My.MySettings).
 Namespace My
 
