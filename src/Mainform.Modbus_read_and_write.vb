@@ -171,17 +171,17 @@ Partial Public Class Mainform
         Dim debug_modbus_on As Boolean = False
         Dim debug_crc As Boolean = False
         ' Define Local variables relating to the Serial link direct data into the system.
-        Dim read_bytes() As Byte
-        Dim read_frame_size As Integer  ' This is used to set the number of bytes to read in an RS485_Write_read_MODBUS event .
+        Dim request_bytes() As Byte
+        Dim expected_reply_length As Integer  ' This is used to set the number of bytes to read in an RS485_Write_read_MODBUS event .
         Dim read_frame_bytes() As Byte
         'Calculations to set the register count to 1/2 the bytes to read but a min of 1
-        Dim double_speed_ As Single = bytes_to_read * 0.5
+        Dim register_count_single As Single = bytes_to_read * 0.5
         ' The register count is half the byte count, at least 1. For example, 20 bytes ask for 10
         ' registers.
-        If double_speed_ < 1 Then
-            double_speed_ = 1
+        If register_count_single < 1 Then
+            register_count_single = 1
         End If
-        Dim double_speed__ As UInt16 = CType(double_speed_, UInt16)
+        Dim register_count As UInt16 = CType(register_count_single, UInt16)
         ' These defaults are returned unchanged when the port is not open in the selected state.
         ' So error_code 0 with error_ True can mean that no exchange took place, not only that a
         ' reply failed its CRC.
@@ -205,7 +205,7 @@ Partial Public Class Mainform
             modbus_read_direct.error_ = True
             Return modbus_read_direct
         End If
-        ' 242 bytes is 121 registers, and with read_frame_size that means a 247-byte reply. Larger
+        ' 242 bytes is 121 registers, and with expected_reply_length that means a 247-byte reply. Larger
         ' counts show a modal box and return code 33 without sending.
         If bytes_to_read > 242 Then
             data_rx_debug_string = "modbus_read_direct  read error " & vbLf
@@ -229,8 +229,8 @@ Partial Public Class Mainform
                             & Hex_2digit_block(Hex(address)) & " " _
                             & Hex_2digit_block(Hex(function_code)) & " " _
                             & Hex4digitblock(Hex(start_table_register_address)) & " " _
-                            & Hex_2digit_block(Hex(modbus_CRC_.uint16_to_two_bytes(double_speed__).high_byte)) & " " _
-                            & Hex_2digit_block(Hex(modbus_CRC_.uint16_to_two_bytes(double_speed__).low_byte)) & " ")
+                            & Hex_2digit_block(Hex(modbus_CRC_.uint16_to_two_bytes(register_count).high_byte)) & " " _
+                            & Hex_2digit_block(Hex(modbus_CRC_.uint16_to_two_bytes(register_count).low_byte)) & " ")
         End If
         'VB has array starting as array  element 0 [0]
         read_frame_bytes = { _
@@ -238,15 +238,15 @@ Partial Public Class Mainform
                                     function_code, _
                                     modbus_CRC_.uint16_to_two_bytes(start_table_register_address).high_byte, _
                                     modbus_CRC_.uint16_to_two_bytes(start_table_register_address).low_byte, _
-                                    modbus_CRC_.uint16_to_two_bytes(double_speed__).high_byte, _
-                                    modbus_CRC_.uint16_to_two_bytes(double_speed__).low_byte _
+                                    modbus_CRC_.uint16_to_two_bytes(register_count).high_byte, _
+                                    modbus_CRC_.uint16_to_two_bytes(register_count).low_byte _
                                     }
         ' The expected reply holds 5 bytes besides the data, so 20 data bytes mean a 25-byte
         ' reply.
-        read_frame_size = bytes_to_read + 5
+        expected_reply_length = bytes_to_read + 5
         ' The 6-byte request plus its two CRC bytes gives the 8 passed as the send length below.
-        read_bytes = modbus_CRC_.Modbus_CRC(read_frame_bytes, read_frame_bytes.Length) ' the read_size bytes Array sent to the serial link
-        'read_bytes = {address, function code, start address high_byte, start address low_byte, count high_byte, count low_byte, crc bytes}
+        request_bytes = modbus_CRC_.Modbus_CRC(read_frame_bytes, read_frame_bytes.Length) ' the read_size bytes Array sent to the serial link
+        'request_bytes = {address, function code, start address high_byte, start address low_byte, count high_byte, count low_byte, crc bytes}
         ' is the packet to be sent in the RS485_Write_read_MODBUS() which returns the packet {sending , receive packet}
 
         If debug_crc Then
@@ -341,9 +341,9 @@ Partial Public Class Mainform
 
                 ' the Rx and tx buffer both ready to be used 
                 If time_in_milliseconds < MODBUS_write_time_out_for_normal_operations_in_milliseconds Then
-                    ' 8 is the request length, and read_frame_size is the reply length expected
+                    ' 8 is the request length, and expected_reply_length is the reply length expected
                     ' back.
-                    data_out = RS485_Write_read_MODBUS(read_bytes, 8, read_frame_size, MODBUS_read_time_out_for_normal_operations_in_milliseconds)
+                    data_out = RS485_Write_read_MODBUS(request_bytes, 8, expected_reply_length, MODBUS_read_time_out_for_normal_operations_in_milliseconds)
                     If debug_crc Then
                         data_rx_debug_string = data_rx_debug_string & " Byte: Data written" & vbLf
                     End If
@@ -464,7 +464,7 @@ Partial Public Class Mainform
     ''' checks, no retries and no counter updates.
     ''' </summary>
     <CLSCompliant(False)>
-    Public Function modbus_read_bus_search2(ByVal address As Byte, ByVal function_code As Byte, ByVal start_table_address As UInt16, ByVal bytes_to_read As UInt16) As modbus_comms_output
+    Public Function modbus_read_bus_search(ByVal address As Byte, ByVal function_code As Byte, ByVal start_table_address As UInt16, ByVal bytes_to_read As UInt16) As modbus_comms_output
 
         ' Give the returns of a complete known packets as it has a known lengt . a complete known fixed length packet read
         'AS A known fixed packet length as it is decided by bytes to read
@@ -484,20 +484,20 @@ Partial Public Class Mainform
         ' The "/" gives a Double and CType rounds half to even, so 4 bytes ask for 2 registers, 3
         ' bytes also ask for 2, and 5 bytes ask for 2. Unlike modbus_read_direct, odd counts, 0
         ' and counts over 242 are not rejected.
-        Dim double_speed_ As UInt16 = CType(bytes_to_read / 2, UInt16)
-        modbus_read_bus_search2 = New modbus_comms_output(2)
-        modbus_read_bus_search2.packet = two_bytes
-        modbus_read_bus_search2.CRC_approved = False
-        modbus_read_bus_search2.error_code = 0
-        modbus_read_bus_search2.error_ = True
+        Dim register_count As UInt16 = CType(bytes_to_read / 2, UInt16)
+        modbus_read_bus_search = New modbus_comms_output(2)
+        modbus_read_bus_search.packet = two_bytes
+        modbus_read_bus_search.CRC_approved = False
+        modbus_read_bus_search.error_code = 0
+        modbus_read_bus_search.error_ = True
         'VB has array starting as array  element 0 [0]
         out_frame_array = { _
                             address, _
                             function_code, _
                             modbus_CRC_.uint16_to_two_bytes(start_table_address).high_byte, _
                             modbus_CRC_.uint16_to_two_bytes(start_table_address).low_byte, _
-                            modbus_CRC_.uint16_to_two_bytes(double_speed_).high_byte, _
-                            modbus_CRC_.uint16_to_two_bytes(double_speed_).low_byte _
+                            modbus_CRC_.uint16_to_two_bytes(register_count).high_byte, _
+                            modbus_CRC_.uint16_to_two_bytes(register_count).low_byte _
                              }
         out_CRC_frame_array = modbus_CRC_.Modbus_CRC(out_frame_array, out_frame_array.Length) ' the read_size bytes Array sent to the serial link
 
@@ -509,31 +509,31 @@ Partial Public Class Mainform
         Catch mix As SystemException 'SystemException due to SerialPort.Write() errors
             ' Only SystemException from the send is caught. It returns the same code 0, error_
             ' True shape as the defaults.
-            modbus_read_bus_search2 = New modbus_comms_output(2)
-            modbus_read_bus_search2.packet = two_bytes
-            modbus_read_bus_search2.CRC_approved = False
-            modbus_read_bus_search2.error_code = 0
-            modbus_read_bus_search2.error_ = True
-            Return modbus_read_bus_search2
+            modbus_read_bus_search = New modbus_comms_output(2)
+            modbus_read_bus_search.packet = two_bytes
+            modbus_read_bus_search.CRC_approved = False
+            modbus_read_bus_search.error_code = 0
+            modbus_read_bus_search.error_ = True
+            Return modbus_read_bus_search
         End Try
 
         ' No reply buffer counts as a failed CRC rather than raising an error.
         If modbus_read_out.RX_buffer_bytes IsNot Nothing Then
-            modbus_read_bus_search2.CRC_approved = modbus_CRC_.Modbus_CRC_packet_approved_ok(modbus_read_out.RX_buffer_bytes, modbus_read_out.RX_buffer_bytes.Length)
+            modbus_read_bus_search.CRC_approved = modbus_CRC_.Modbus_CRC_packet_approved_ok(modbus_read_out.RX_buffer_bytes, modbus_read_out.RX_buffer_bytes.Length)
         Else
-            modbus_read_bus_search2.CRC_approved = False
+            modbus_read_bus_search.CRC_approved = False
         End If
         ' Only the reply CRC decides success here. A refusal reply with &H80 added to the function
         ' code is not told apart. No counters are updated, nothing is retried and the port is
         ' never closed by this method.
-        If modbus_read_bus_search2.CRC_approved Then
-            modbus_read_bus_search2 = New modbus_comms_output(modbus_read_out.RX_buffer_bytes.Length) '
-            modbus_read_bus_search2.CRC_approved = modbus_CRC_.Modbus_CRC_packet_approved_ok(modbus_read_out.RX_buffer_bytes, modbus_read_out.RX_buffer_bytes.Length) ' Packet CRC must be ok 
-            modbus_read_bus_search2.error_code = 0
-            modbus_read_bus_search2.error_ = False
-            modbus_read_bus_search2.packet = modbus_read_out.RX_buffer_bytes
+        If modbus_read_bus_search.CRC_approved Then
+            modbus_read_bus_search = New modbus_comms_output(modbus_read_out.RX_buffer_bytes.Length) '
+            modbus_read_bus_search.CRC_approved = modbus_CRC_.Modbus_CRC_packet_approved_ok(modbus_read_out.RX_buffer_bytes, modbus_read_out.RX_buffer_bytes.Length) ' Packet CRC must be ok 
+            modbus_read_bus_search.error_code = 0
+            modbus_read_bus_search.error_ = False
+            modbus_read_bus_search.packet = modbus_read_out.RX_buffer_bytes
         End If
-        Return modbus_read_bus_search2
+        Return modbus_read_bus_search
 
     End Function
 

@@ -6,24 +6,10 @@ Imports System.IO
 Imports System.IO.Ports
 Imports System.Threading
 Imports System.Windows.Forms
-Imports GartaLio.DGV_BME280_temp_press_RH
 Imports GartaLio.String_functions
 
 Partial Public Class Mainform
     Inherits System.Windows.Forms.Form
-
-#Region "mainform_part_20_of_random_bits"
-
-    'After user language has been selected these are loaded user language strings
-    ' This allows the interface and text to be re-written to reflect the selected language
-
-#End Region
-
-    ' General counters
-
-    ' Port information
-
-    'used by serial read line
 
     Public Function RS485_Write_read_MODBUS(bytes_to_write() As Byte, number_of_bytes_to_write As Integer, number_of_bytes_to_read As Integer, RX_TX_time_out_in_milliseconds As Integer) As RS485_SendReceiveResult
 
@@ -43,13 +29,9 @@ Partial Public Class Mainform
         Dim i As Integer = 0
         Dim temp_RX_byte As Integer = 0
         Dim RX_byte_counter As Integer = 0
-        Dim RX_byte_expected_number As Integer = number_of_bytes_to_read
-        Dim RX_time_out_in_milliseconds As Integer = RX_TX_time_out_in_milliseconds
-        Dim RX_byte_exception_buffer() As Byte
-        Dim rx_byte_length As Integer = 0
+        Dim rx_bytes_read() As Byte
+        Dim rx_last_byte_index As Integer = 0
         Dim comms_stopwatch As New Stopwatch
-        Dim elapsed_time_elapsed_time As Long = 0 'This is correct for UI display set to long - this is using watchclass		
-        Dim elapsed_time1 As Single = 0 '< - this is incorrect			
         Dim debug_local_mode As Boolean = False
         Dim debug_text As String = ""
         Dim selected_port_string As String
@@ -58,7 +40,7 @@ Partial Public Class Mainform
 
         ' Assume error detection
 
-        Dim error_occured As Boolean = False
+        Dim stop_waiting As Boolean = False
         exit_due_to_port_closed = False
         monitor_port_error_code = False
         ' Starts from a failure result (TX failed, RX timed out), so any exit that does not
@@ -68,7 +50,7 @@ Partial Public Class Mainform
         RS485_Write_read_MODBUS.TX_failure = True
         RS485_Write_read_MODBUS.RX_time_out = True
         RS485_Write_read_MODBUS.exit_due_to_general_error = False
-        RS485_Write_read_MODBUS.RX_buffer_size = 0
+        RS485_Write_read_MODBUS.RX_buffer_upper_index = 0
         RS485_Write_read_MODBUS.RX_data_received_full_length = False
 
 
@@ -133,7 +115,7 @@ Partial Public Class Mainform
                     ' the reply.
                     comms_stopwatch.Reset()
                     comms_stopwatch.Start()
-                    error_occured = False
+                    stop_waiting = False
 
                     '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 
@@ -161,17 +143,17 @@ Partial Public Class Mainform
                         time_out_counter = comms_stopwatch.ElapsedMilliseconds
 
                         If ComPorts.comPortExists = True And UserPort1.SelectedPort.IsOpen = True And UserPort1.PortChanged = False Then
-                            ' error_occured True here means "stop waiting", either because enough
-                            ' bytes arrived or because time ran out. With a 100 ms timeout the
+                            ' The loop stops waiting once enough bytes arrived or time ran
+                            ' out. With a 100 ms timeout the
                             ' loop ends once ElapsedMilliseconds reaches 97.
-                            If UserPort1.SelectedPort.BytesToRead >= RX_byte_expected_number _
-                                    Or time_out_counter > RX_time_out_in_milliseconds - 4 Then
-                                error_occured = True
+                            If UserPort1.SelectedPort.BytesToRead >= number_of_bytes_to_read _
+                                    Or time_out_counter > RX_TX_time_out_in_milliseconds - 4 Then
+                                stop_waiting = True
                             Else
-                                error_occured = False
+                                stop_waiting = False
                             End If
                         Else
-                            If time_out_counter > RX_time_out_in_milliseconds - 4 Then
+                            If time_out_counter > RX_TX_time_out_in_milliseconds - 4 Then
                                 debug_text = " RS485 Write Read modbus Time Out Error : " + vbLf +
                                              " Waiting for RX buffer to fill up MK1 :" + vbLf +
                                              " Flag Status : " + vbLf +
@@ -179,7 +161,7 @@ Partial Public Class Mainform
                                              " COM port Open : " & Str(UserPort1.SelectedPort.IsOpen) & vbLf +
                                              " COM port PortChanged : " & Str(UserPort1.PortChanged) & vbLf +
                                               " Time out counter = " & Str(time_out_counter) & "ms" +
-                                             " Exceeded time value of " + Str(RX_time_out_in_milliseconds - 5) + "ms"
+                                             " Exceeded time value of " + Str(RX_TX_time_out_in_milliseconds - 5) + "ms"
                             Else
                                 debug_text = " RS485 Write Read Error : " + vbLf +
                                                " Waiting for RX buffer to fill up :" + vbLf +
@@ -197,28 +179,28 @@ Partial Public Class Mainform
                         End If
 
 
-                    Loop While error_occured = False
+                    Loop While stop_waiting = False
 
-                    If time_out_counter > RX_time_out_in_milliseconds - 4 Then
+                    If time_out_counter > RX_TX_time_out_in_milliseconds - 4 Then
 
                         ' Covers the time out exception 
                         If UserPort1.SelectedPort.BytesToRead = 5 And UserPort1.SelectedPort.IsOpen = True Then
 
                             'Get bug out size from serial buffer
-                            rx_byte_length = UserPort1.SelectedPort.BytesToRead - 1
+                            rx_last_byte_index = UserPort1.SelectedPort.BytesToRead - 1
                             'Redimension byte array to bug out size from serial buffer
-                            ReDim RX_byte_exception_buffer(rx_byte_length)
+                            ReDim rx_bytes_read(rx_last_byte_index)
 
                             Do
 
-                                RX_byte_exception_buffer(RX_byte_counter) = _
+                                rx_bytes_read(RX_byte_counter) = _
                                 CByte(UserPort1.SelectedPort.ReadByte)
 
                                 RX_byte_counter = RX_byte_counter + 1
 
                             Loop Until (UserPort1.SelectedPort.BytesToRead = 0)
 
-                            RS485_Write_read_MODBUS = New RS485_SendReceiveResult(rx_byte_length)
+                            RS485_Write_read_MODBUS = New RS485_SendReceiveResult(rx_last_byte_index)
                             exit_due_to_port_closed = False
 
                             RS485_Write_read_MODBUS.TX_failure = False
@@ -227,18 +209,18 @@ Partial Public Class Mainform
                             ' byte contents.
                             RS485_Write_read_MODBUS.RX_time_out = False
                             RS485_Write_read_MODBUS.exit_due_to_general_error = False
-                            ' RX_buffer_size keeps the same meaning, the upper index, so readers
-                            ' loop 0 To RX_buffer_size to cover every byte.
-                            RS485_Write_read_MODBUS.RX_buffer_size = rx_byte_length
+                            ' RX_buffer_upper_index keeps the same meaning, the upper index, so readers
+                            ' loop 0 To RX_buffer_upper_index to cover every byte.
+                            RS485_Write_read_MODBUS.RX_buffer_upper_index = rx_last_byte_index
                             ' Full length only when the caller asked for exactly this count. For a
                             ' 5 byte exception frame against a request expecting 9 bytes, 9 <> 4 +
                             ' 1, so it is False.
-                            If number_of_bytes_to_read = rx_byte_length + 1 Then
+                            If number_of_bytes_to_read = rx_last_byte_index + 1 Then
                                 RS485_Write_read_MODBUS.RX_data_received_full_length = True
                             Else
                                 RS485_Write_read_MODBUS.RX_data_received_full_length = False
                             End If
-                            RS485_Write_read_MODBUS.RX_buffer_bytes = RX_byte_exception_buffer
+                            RS485_Write_read_MODBUS.RX_buffer_bytes = rx_bytes_read
                             If rx_diagnostic_data_save Then process_RX_buffer_byte(RS485_Write_read_MODBUS) ' the Debug RX packets record function
                             RS485_Write_read_MODBUS.RX_read_time_in_milliseconds = run_time_milliseconds(comms_stopwatch.ElapsedTicks)
                             If monitor_port_error_code = True Then
@@ -251,7 +233,7 @@ Partial Public Class Mainform
                                         " COM port PortChanged : " & Str(UserPort1.PortChanged) & vbLf +
                                         " Time out counter = " & run_time_milliseconds(comms_stopwatch.ElapsedTicks) & "ms" & vbLf +
                                         " Time out period exceed waiting due to modbus error " & vbLf
-                                If RS485_Write_read_MODBUS.RX_buffer_size >= 4 Then
+                                If RS485_Write_read_MODBUS.RX_buffer_upper_index >= 4 Then
                                     debug_text += "Modbus error code reported " & Hex(RS485_Write_read_MODBUS.RX_buffer_bytes(1)) & "h " & vbLf
                                     debug_text += "Modbus return error packet " & Hex(RS485_Write_read_MODBUS.RX_buffer_bytes(0)) & "h "
                                     debug_text += Hex(RS485_Write_read_MODBUS.RX_buffer_bytes(1)) & "h " & Hex(RS485_Write_read_MODBUS.RX_buffer_bytes(2)) & "h "
@@ -310,7 +292,7 @@ Partial Public Class Mainform
                     '
                     If UserPort1.SelectedPort.IsOpen = True And exit_due_to_port_closed = False And exit_due_to_port_closed = False Then
                         If UserPort1.SelectedPort.IsOpen = True Then
-                            If time_out_counter < RX_time_out_in_milliseconds - 4 And UserPort1.SelectedPort.IsOpen = True _
+                            If time_out_counter < RX_TX_time_out_in_milliseconds - 4 And UserPort1.SelectedPort.IsOpen = True _
                                     And UserPort1.PortChanged = False Then
 
                                 ' The main error testing classes are initialised first with Error case or general fault condition pre set
@@ -318,11 +300,11 @@ Partial Public Class Mainform
                                 RS485_Write_read_MODBUS = New RS485_SendReceiveResult(7)
 
                                 'Get bytes into return buffer.
-                                rx_byte_length = UserPort1.SelectedPort.BytesToRead - 1
-                                ReDim RX_byte_exception_buffer(rx_byte_length)
+                                rx_last_byte_index = UserPort1.SelectedPort.BytesToRead - 1
+                                ReDim rx_bytes_read(rx_last_byte_index)
 
                                 Do
-                                    RX_byte_exception_buffer(RX_byte_counter) = _
+                                    rx_bytes_read(RX_byte_counter) = _
                                             CByte(UserPort1.SelectedPort.ReadByte)
                                     RX_byte_counter = RX_byte_counter + 1
                                 Loop Until (UserPort1.SelectedPort.BytesToRead = 0)
@@ -331,12 +313,12 @@ Partial Public Class Mainform
                                     debug_text += "~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~" & vbLf
 
                                     debug_text += "Function RS485_Write_read_Modbus : Bytes read string  "
-                                    For i = 0 To RX_byte_exception_buffer.Length - 1
-                                        debug_text += Hex(RX_byte_exception_buffer(i)) & "h "
+                                    For i = 0 To rx_bytes_read.Length - 1
+                                        debug_text += Hex(rx_bytes_read(i)) & "h "
                                     Next
 
                                     debug_text += vbLf & " Time stamp " & run_time_milliseconds(comms_stopwatch.ElapsedTicks) & " milliseconds" & vbLf
-                                    debug_text += " RX Serial buffer length" & Str(rx_byte_length + 1) & " Rx output buffer length " & Str(RX_byte_exception_buffer.Length) & vbLf
+                                    debug_text += " RX Serial buffer length" & Str(rx_last_byte_index + 1) & " Rx output buffer length " & Str(rx_bytes_read.Length) & vbLf
                                     debug_text += "~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~" & vbLf
                                     debug_output_forced(debug_text)
                                 End If
@@ -345,23 +327,23 @@ Partial Public Class Mainform
                                 ' sit in front of the next reply.
                                 UserPort1.SelectedPort.DiscardInBuffer()
 
-                                ' A single received byte gives rx_byte_length 0, so the result
+                                ' A single received byte gives rx_last_byte_index 0, so the result
                                 ' made above is kept and RX_time_out is set below.
-                                If rx_byte_length > 0 Then
+                                If rx_last_byte_index > 0 Then
                                     'reset error class if anything got returned - i.e no error
 
-                                    RS485_Write_read_MODBUS = New RS485_SendReceiveResult(rx_byte_length)
+                                    RS485_Write_read_MODBUS = New RS485_SendReceiveResult(rx_last_byte_index)
 
                                     RS485_Write_read_MODBUS.TX_failure = False
                                     RS485_Write_read_MODBUS.RX_time_out = False
                                     RS485_Write_read_MODBUS.exit_due_to_general_error = False
-                                    RS485_Write_read_MODBUS.RX_buffer_size = rx_byte_length
-                                    If number_of_bytes_to_read = rx_byte_length + 1 Then
+                                    RS485_Write_read_MODBUS.RX_buffer_upper_index = rx_last_byte_index
+                                    If number_of_bytes_to_read = rx_last_byte_index + 1 Then
                                         RS485_Write_read_MODBUS.RX_data_received_full_length = True
                                     Else
                                         RS485_Write_read_MODBUS.RX_data_received_full_length = False
                                     End If
-                                    RS485_Write_read_MODBUS.RX_buffer_bytes = RX_byte_exception_buffer
+                                    RS485_Write_read_MODBUS.RX_buffer_bytes = rx_bytes_read
                                     If rx_diagnostic_data_save Then process_RX_buffer_byte(RS485_Write_read_MODBUS) ' the Debug RX packets record function
 
                                 End If
@@ -378,7 +360,7 @@ Partial Public Class Mainform
                                 '
                                 'RX_Time_out = True means no bytes read
 
-                                If time_out_counter > RX_TX_time_out_in_milliseconds Or rx_byte_length < 1 Then
+                                If time_out_counter > RX_TX_time_out_in_milliseconds Or rx_last_byte_index < 1 Then
                                     RS485_Write_read_MODBUS.RX_time_out = True
                                     '         the RX_Time_out may also be caused due to RX buffer has stuff in it but not enough 
                                     If monitor_port_error_code = True Then
@@ -388,13 +370,13 @@ Partial Public Class Mainform
                                         If time_out_counter > RX_TX_time_out_in_milliseconds Then
                                             debug_text += " Time out reason : Time Count exceed threshold of  " & Str(RX_TX_time_out_in_milliseconds) & "mS" & vbLf
                                         End If
-                                        If rx_byte_length < 1 Then
+                                        If rx_last_byte_index < 1 Then
                                             debug_text += " Time out reason : RX buffer return empty : Error Detected " & vbLf
                                         End If
-                                        debug_text += "***x* Number bytes in RX Buffer size in bytes to read :: " & Str(rx_byte_length + 1) & vbLf
+                                        debug_text += "***x* Number bytes in RX Buffer size in bytes to read :: " & Str(rx_last_byte_index + 1) & vbLf
                                         debug_text += " Rx buffer contents :  "
-                                        For i = 0 To RX_byte_exception_buffer.Length
-                                            debug_text += Hex(RX_byte_exception_buffer(i)) & "h "
+                                        For i = 0 To rx_bytes_read.Length
+                                            debug_text += Hex(rx_bytes_read(i)) & "h "
                                         Next
                                         debug_text += vbLf
                                         debug_text += "***x* It took : " & Str(time_out_counter) & " milliseconds to read these bytes. :: Time stamp " + TimeString + vbLf
@@ -443,7 +425,7 @@ Partial Public Class Mainform
             If monitor_port_error_code = True And debug_local_mode = True Then
                 debug_output_forced("~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~")
                 debug_output_forced("Function RS485_Write_read_modbus  :  " & "RX Complete : " & run_time_milliseconds(comms_stopwatch.ElapsedTicks) & "milliseconds")
-                debug_output_forced("Number of bytes read : " & Str(rx_byte_length - 4))
+                debug_output_forced("Number of bytes read : " & Str(rx_last_byte_index - 4))
                 debug_output_forced("~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~")
             End If
         Catch ex As InvalidOperationException
@@ -493,12 +475,12 @@ Partial Public Class Mainform
     ''' <summary>
     ''' Writes only when the first argument is True. The calls above pass monitor_port_error_code.
     ''' </summary>
-    Private Sub RS485_Write_read_Modbus_report_exception_error(debug_local_mode As Boolean, message_2 As String, ex As Exception)
+    Private Sub RS485_Write_read_Modbus_report_exception_error(debug_local_mode As Boolean, exception_name As String, ex As Exception)
         Dim debug_text As String = ""
         If debug_local_mode = True Then
             debug_text = debug_text & "~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~" & vbLf
             debug_text = debug_text & "Function RS485_Write_read_MODBUS  : Caught error " & vbLf
-            debug_text = debug_text & "COM Port : " & message_2 & vbLf
+            debug_text = debug_text & "COM Port : " & exception_name & vbLf
             debug_text = debug_text & "Flag Status : " + "Comport Exists : " & Str(ComPorts.comPortExists) & vbLf
             debug_text = debug_text & "COM port Open : " & Str(UserPort1.SelectedPort.IsOpen) & vbLf
             debug_text = debug_text & "COM port PortChanged : " & Str(UserPort1.PortChanged) & vbLf
@@ -508,11 +490,11 @@ Partial Public Class Mainform
         End If
     End Sub
 
-    Private Sub RS485_Write_read_Modbus_report_status(debug_local_mode As Boolean, message_2 As String)
+    Private Sub RS485_Write_read_Modbus_report_status(debug_local_mode As Boolean, exception_name As String)
         Dim debug_text As String = ""
         If debug_local_mode = True Then
             debug_text = debug_text & "Function RS485_Write_read_MODBUS  : Status Report " & vbLf
-            debug_text = debug_text & "COM Port : " & message_2 & " :  Flag Status :" & vbLf
+            debug_text = debug_text & "COM Port : " & exception_name & " :  Flag Status :" & vbLf
             debug_text = debug_text & "Flag Status : " + "Comport Exists : " & Str(ComPorts.comPortExists) & vbLf
             debug_text = debug_text & "COM port Open : " & Str(UserPort1.SelectedPort.IsOpen) & vbLf
             debug_text = debug_text & "COM port PortChanged : " & Str(UserPort1.PortChanged) & vbLf
@@ -522,7 +504,7 @@ Partial Public Class Mainform
     End Sub
 
     ''' <summary>
-    ''' Builds a failure result with RX_buffer_size 0 and RX_buffer_bytes Nothing, so callers must
+    ''' Builds a failure result with RX_buffer_upper_index 0 and RX_buffer_bytes Nothing, so callers must
     ''' check the flags before touching the buffer.
     ''' </summary>
     Private Function RS485_Write_read_MODBUS_report_Error(TX_failure As Boolean, RX_time_out As Boolean, exit_due_to_general_error As Boolean,
@@ -532,7 +514,7 @@ Partial Public Class Mainform
             .TX_failure = TX_failure
             .RX_time_out = RX_time_out
             .exit_due_to_general_error = exit_due_to_general_error
-            .RX_buffer_size = 0
+            .RX_buffer_upper_index = 0
             .RX_data_received_full_length = RX_data_received_full_length
             .RX_buffer_bytes = Nothing
         End With
@@ -572,12 +554,12 @@ Partial Public Class Mainform
     ''' </summary>
     Public Sub close_comm_port()
         Trace.WriteLine("mainform: close_comm_port:start")
-        Dim dosomthing As Boolean = False
+        Dim show_closed_warning As Boolean = False
 
         If ComPorts.comPortExists = True AndAlso UserPort1.SelectedPort.IsOpen = True Then
             'if check if com port was open
 
-            If selectedPortState = zalbefen_langauge.selectedPortState_open Then dosomthing = True
+            If selectedPortState = zalbefen_langauge.selectedPortState_open Then show_closed_warning = True
             UserPort1.SelectedPort.DiscardInBuffer()
             UserPort1.CloseComPort(UserPort1.SelectedPort)
         End If
@@ -590,7 +572,7 @@ Partial Public Class Mainform
         UI_DisplayCurrentSettings()
         Application.DoEvents()
 
-        If dosomthing = True And TX_RX_comms_time_out_trip = False Then
+        If show_closed_warning = True And TX_RX_comms_time_out_trip = False Then
             menu_display_when_not_connected()
             Application.DoEvents()
             MsgBox(zalbefen_langauge.comms_text_20)
@@ -670,12 +652,12 @@ Partial Public Class Mainform
 
         If ComPorts.comPortExists = True And UserPort1.SelectedPort.IsOpen = True Then
             If Debug_mode = True Then
-                If TX_RX_results.RX_buffer_size > 0 Then
+                If TX_RX_results.RX_buffer_upper_index > 0 Then
                     debug_text = debug_text & "++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++" & vbLf
                     debug_text = debug_text & "RX buffer async processed  :" + vbLf
-                    ' RX_buffer_size is the upper index, so 0 To RX_buffer_size prints every byte.
+                    ' RX_buffer_upper_index is the upper index, so 0 To RX_buffer_upper_index prints every byte.
                     ' 5 bytes give a size of 4 and indexes 0 to 4.
-                    For i = 0 To TX_RX_results.RX_buffer_size
+                    For i = 0 To TX_RX_results.RX_buffer_upper_index
                         debug_text = debug_text & Hex2digit(TX_RX_results.RX_buffer_bytes(i)) & "h "
                     Next
                     debug_text = debug_text & vbLf & "  Time stamp " & TimeString & vbLf
@@ -693,12 +675,12 @@ Partial Public Class Mainform
 
         Dim i As Integer = 0
 
-        If TX_RX_results.RX_buffer_size > 0 Then
+        If TX_RX_results.RX_buffer_upper_index > 0 Then
             debug_text = debug_text & "++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++" & vbLf
             debug_text = debug_text & "RX buffer async processed :RX data packet :" + vbLf
             ' Same upper-index rule as rx_buffer_byte_process. The text is also appended to
             ' rx_coms_test_buffer for the serial read line.
-            For i = 0 To TX_RX_results.RX_buffer_size
+            For i = 0 To TX_RX_results.RX_buffer_upper_index
                 debug_text = debug_text & Hex2digit(TX_RX_results.RX_buffer_bytes(i)) & "h "
             Next
             debug_text = debug_text & vbLf & "  Time stamp " & TimeString & vbLf
@@ -737,12 +719,12 @@ Partial Public Class Mainform
 
         ' Clear UI counter if approaching over run conditions
         'If bytes than the visible max then clear counters
-        Dim overRunCases_new As ULong = ULong.MaxValue - 1000
+        Dim over_run_limit As ULong = ULong.MaxValue - 1000
 
         ' Both counters are cleared together, even when only one is near the limit, so the CRC
         ' error count stays relative to the same number of exchanges.
-        If MODBUS_count_of_CRC_errors > overRunCases_new Or
-           MODBUS_count_of_tx_rx_actions > overRunCases_new Then
+        If MODBUS_count_of_CRC_errors > over_run_limit Or
+           MODBUS_count_of_tx_rx_actions > over_run_limit Then
             MODBUS_count_of_CRC_errors = 0
             MODBUS_count_of_tx_rx_actions = 0
 

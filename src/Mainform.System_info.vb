@@ -117,7 +117,7 @@ Partial Public Class Mainform
         ReDim scan_results(126)
         For address As Integer = 1 To 127
             SyncLock UserPort1.SelectedPort
-                reply = modbus_read_bus_search2(CByte(address), modbus_function_type.Read_Holding_3d, Modbus_table_address_for_RS485_addresss, 2)
+                reply = modbus_read_bus_search(CByte(address), modbus_function_type.Read_Holding_3d, Modbus_table_address_for_RS485_addresss, 2)
             End SyncLock
             scan_results(address - 1).address = CByte(address)
             scan_results(address - 1).device_found = reply.CRC_approved And Not reply.error_

@@ -4,30 +4,30 @@ Public Class Received_chain_debug_form
     ''' fills the text boxes; nothing is sent until the send button is pressed.
     ''' </summary>
     Private Sub BTN_load_BY1_BY2_Click(sender As Object, e As EventArgs) Handles BTN_load_BY1_BY2.Click
-        Dim temp_int_1 As Integer = 0
-        Dim temp_int_2 As Integer = 0
-        If CB_B5_7.Checked = True Then temp_int_1 += 128
-        If CB_B5_6.Checked = True Then temp_int_1 += 64
-        If CB_B5_5.Checked = True Then temp_int_1 += 32
-        If CB_B5_4.Checked = True Then temp_int_1 += 16
-        If CB_B5_3.Checked = True Then temp_int_1 += 8
-        If CB_B5_2.Checked = True Then temp_int_1 += 4
-        If CB_B5_1.Checked = True Then temp_int_1 += 2
-        If CB_B5_0.Checked = True Then temp_int_1 += 1
+        Dim byte5_value As Integer = 0
+        Dim byte6_value As Integer = 0
+        If CB_B5_7.Checked = True Then byte5_value += 128
+        If CB_B5_6.Checked = True Then byte5_value += 64
+        If CB_B5_5.Checked = True Then byte5_value += 32
+        If CB_B5_4.Checked = True Then byte5_value += 16
+        If CB_B5_3.Checked = True Then byte5_value += 8
+        If CB_B5_2.Checked = True Then byte5_value += 4
+        If CB_B5_1.Checked = True Then byte5_value += 2
+        If CB_B5_0.Checked = True Then byte5_value += 1
 
-        If CB_B6_7.Checked = True Then temp_int_2 += 128
-        If CB_B6_6.Checked = True Then temp_int_2 += 64
-        If CB_B6_5.Checked = True Then temp_int_2 += 32
-        If CB_B6_4.Checked = True Then temp_int_2 += 16
-        If CB_B6_3.Checked = True Then temp_int_2 += 8
-        If CB_B6_2.Checked = True Then temp_int_2 += 4
-        If CB_B6_1.Checked = True Then temp_int_2 += 2
-        If CB_B6_0.Checked = True Then temp_int_2 += 1
+        If CB_B6_7.Checked = True Then byte6_value += 128
+        If CB_B6_6.Checked = True Then byte6_value += 64
+        If CB_B6_5.Checked = True Then byte6_value += 32
+        If CB_B6_4.Checked = True Then byte6_value += 16
+        If CB_B6_3.Checked = True Then byte6_value += 8
+        If CB_B6_2.Checked = True Then byte6_value += 4
+        If CB_B6_1.Checked = True Then byte6_value += 2
+        If CB_B6_0.Checked = True Then byte6_value += 1
 
         ' Example: bits 7 and 0 checked gives 129, and Hex gives "81". Below 16, Hex gives one
         ' digit, so 5 gives "5".
-        txt_Command_byte5.Text = Hex_2digit_block(fulltrim(Hex(temp_int_1)))
-        txt_Command_byte6.Text = Hex_2digit_block(fulltrim(Hex(temp_int_2)))
+        txt_Command_byte5.Text = Hex_2digit_block(fulltrim(Hex(byte5_value)))
+        txt_Command_byte6.Text = Hex_2digit_block(fulltrim(Hex(byte6_value)))
 
 
     End Sub
@@ -79,7 +79,7 @@ Public Class Received_chain_debug_form
         temp_command_result.TX_failure = False
         temp_command_result.RX_time_out = False
         temp_command_result.exit_due_to_general_error = False
-        temp_command_result.RX_buffer_size = 7
+        temp_command_result.RX_buffer_upper_index = 7
         temp_command_result.RX_data_received_full_length = True
 
         Mainform.debug_output(Color.Red, " Injected RX packet : " & txt_Command_byte1.Text & "h " & txt_Command_byte2.Text & "h " & txt_Command_byte3.Text & "h " & txt_Command_byte4.Text & "h " & txt_Command_byte5.Text & "h " & txt_Command_byte6.Text & "h " & txt_Command_byte7.Text & "h " & txt_Command_byte8.Text & "h ")
