@@ -133,7 +133,7 @@ Partial Public Class Mainform
                                 )
 
         If Analog_output_fixed_in_current_mode Then
-            CB_AN_VI.SelectedIndex = 1
+            CB_AN_VI.SelectedIndex = port_mode.current
             CB_AN_VI.Enabled = False
         End If
 
@@ -145,7 +145,7 @@ Partial Public Class Mainform
 
             If digital_output_present_group_1_ip_mode_0 And Not digital_input_present_group_2_ip_mode_1_or_0 And Not analog_output_present_group_3_ip_mode_1 Then
                 Analog_output_fixed_in_current_mode = True
-                CB_AN_VI.SelectedIndex = 1
+                CB_AN_VI.SelectedIndex = port_mode.current
                 CB_AN_VI.Enabled = False
             Else
                 Analog_output_fixed_in_current_mode = False
@@ -405,17 +405,17 @@ Partial Public Class Mainform
 
             device_ready = util_Is_light_curtain_Zalbefen_HASH_ID_valid(rs485_address_as_byte)
 
-            Dim temp_data_structure As util_Modbus_read_data_structure
+            Dim software_version_reply As util_Modbus_read_data_structure
 
-            temp_data_structure = modbus_Read_light_curtain_Software_version(rs485_address_as_byte)
+            software_version_reply = modbus_Read_light_curtain_Software_version(rs485_address_as_byte)
             Dim v_present As Boolean = False
             Dim decimal_point_present As Boolean = False
             Dim light_curtain_whole_number_part_of_firmwareVersionNumber As Integer = 0
             Dim light_curtain_decimal_part_of_firmwareVersionNumber As Integer = 0
             light_curtain_firmwareVersionNumber = 0
             Dim charValue As Char
-            For index = 0 To (temp_data_structure.data_array.Length - 2)
-                charValue = System.Convert.ToChar(temp_data_structure.data_array(index))
+            For index = 0 To (software_version_reply.data_array.Length - 2)
+                charValue = System.Convert.ToChar(software_version_reply.data_array(index))
                 If Char.IsDigit(charValue) Then
                     If decimal_point_present Then
                         light_curtain_decimal_part_of_firmwareVersionNumber = light_curtain_decimal_part_of_firmwareVersionNumber * 10 + Val(charValue)
@@ -433,12 +433,12 @@ Partial Public Class Mainform
 
             light_curtain_firmwareVersionNumber = light_curtain_whole_number_part_of_firmwareVersionNumber * 100 + light_curtain_decimal_part_of_firmwareVersionNumber
 
-            settings_offset_index_from_base_address_in_registers = 0
+            settings_offset_index_from_base_address_in_bytes = 0
 
-            For ab = 0 To light_curtain_settings_array_data.Length - 1
-                If (light_curtain_firmwareVersionNumber >= light_curtain_settings_array_data(ab).fromFirmwareVersionNumber) And
-                    (settings_offset_index_from_base_address_in_registers < (light_curtain_settings_array_data(ab).address + light_curtain_settings_array_data(ab).number_of_bytes)) Then
-                    settings_offset_index_from_base_address_in_registers = light_curtain_settings_array_data(ab).address + light_curtain_settings_array_data(ab).number_of_bytes
+            For setting_index = 0 To light_curtain_settings_array_data.Length - 1
+                If (light_curtain_firmwareVersionNumber >= light_curtain_settings_array_data(setting_index).fromFirmwareVersionNumber) And
+                    (settings_offset_index_from_base_address_in_bytes < (light_curtain_settings_array_data(setting_index).address + light_curtain_settings_array_data(setting_index).number_of_bytes)) Then
+                    settings_offset_index_from_base_address_in_bytes = light_curtain_settings_array_data(setting_index).address + light_curtain_settings_array_data(setting_index).number_of_bytes
                 End If
             Next
             If light_curtain_firmwareVersionNumber < 108 Then

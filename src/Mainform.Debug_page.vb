@@ -94,7 +94,7 @@ Partial Public Class Mainform
     End Sub
 
     Private Sub Btn_read_light_curtain_settings_Click(sender As Object, e As EventArgs) Handles Btn_read_light_curtain_settings.Click
-        debug_page_read_to_debug_output(Modbus_table_index_from_address_0000_for_settings, settings_offset_index_from_base_address_in_registers)
+        debug_page_read_to_debug_output(Modbus_table_index_from_address_0000_for_settings, settings_offset_index_from_base_address_in_bytes)
     End Sub
 
 #End Region

@@ -23,13 +23,13 @@ Partial Public Class Mainform
 
         Dim Modbus_CRC16M As New Modbus_CRC16M
         ' A two-byte placeholder, returned as the packet on every early exit.
-        Dim temp_byt_buff(1) As Byte
+        Dim placeholder_packet(1) As Byte
 
         Dim Error_messages As String = ""
 
         Dim output As RS485_SendReceiveResult
 
-        Dim time_out As Boolean = False
+        Dim buffer_wait_over As Boolean = False
 
         Dim time_out_timer As New Stopwatch
         Dim time_read As Integer = 0
@@ -41,12 +41,12 @@ Partial Public Class Mainform
 
         ' A standard Modbus reply to a multiple-register write is 8 bytes: address, function,
         ' start address, register count and CRC.
-        Dim byte_length_header As Integer = 8
+        Dim expected_reply_length As Integer = 8
 
 
-        Dim data_and_de_header_crc() As Byte
-        Dim data_and_de_header_no_crc() As Byte
-        Dim data_and_de_header_parts_no_crc() As Byte
+        Dim request_frame_no_crc() As Byte
+        Dim request_frame_with_crc() As Byte
+        Dim request_header() As Byte
 
         ' The / operator divides as Double. Odd counts are rejected below, so only even counts
         ' reach the header; for example, 10 bytes give 5 registers.
@@ -57,7 +57,7 @@ Partial Public Class Mainform
 
         'test for too many register to write
         modbus_write_direct = New modbus_comms_output(2)
-        modbus_write_direct.packet = temp_byt_buff
+        modbus_write_direct.packet = placeholder_packet
         modbus_write_direct.CRC_approved = False
 
         ' Everything before the Try is unprotected. data_bytes must not be Nothing, or the length
@@ -74,7 +74,7 @@ Partial Public Class Mainform
             End If
 
             modbus_write_direct = New modbus_comms_output(2)
-            modbus_write_direct.packet = temp_byt_buff
+            modbus_write_direct.packet = placeholder_packet
             modbus_write_direct.CRC_approved = False
             modbus_write_direct.error_code = 32
             modbus_write_direct.error_ = True
@@ -144,10 +144,10 @@ Partial Public Class Mainform
 
 
         'generate packet to go
-        ReDim data_and_de_header_crc(data_bytes.Length + 6)
+        ReDim request_frame_no_crc(data_bytes.Length + 6)
         'fill the header
 
-        data_and_de_header_parts_no_crc = {address, _
+        request_header = {address, _
                                            function_code, _
                                            Modbus_CRC16M.uint16_to_two_bytes(start_table_register_address).high_byte, _
                                            Modbus_CRC16M.uint16_to_two_bytes(start_table_register_address).low_byte, _
@@ -156,26 +156,26 @@ Partial Public Class Mainform
                                            byte_count}
 
         'copy the header parts into the destiantion array
-        Array.Copy(data_and_de_header_parts_no_crc, _
-                   data_and_de_header_crc, _
-                   data_and_de_header_parts_no_crc.Length)
+        Array.Copy(request_header, _
+                   request_frame_no_crc, _
+                   request_header.Length)
 
         'copy the data array into the destinationb array
         Array.Copy(data_bytes, _
                    0, _
-                   data_and_de_header_crc, _
-                   data_and_de_header_parts_no_crc.Length, _
+                   request_frame_no_crc, _
+                   request_header.Length, _
                    data_bytes.Length)
 
         'create the CRC
-        data_and_de_header_no_crc = Modbus_CRC16M.Modbus_CRC(data_and_de_header_crc, data_and_de_header_crc.Length)
+        request_frame_with_crc = Modbus_CRC16M.Modbus_CRC(request_frame_no_crc, request_frame_no_crc.Length)
 
         ' The header is seven bytes: address, function, start register high and low, register
         ' count high and low, and byte count. For 4 data bytes that is 2 registers, byte count 4,
         ' and an 11-byte array passed to Modbus_CRC. Its result is the packet that is sent.
         If Modbus_debug Then
-            Trace.WriteLine(" tx_bytes_header_no_crc : " & Modbus_CRC16M.byte_packet_to_string(data_and_de_header_parts_no_crc) & " length : " & Str(data_and_de_header_parts_no_crc.Length))
-            Trace.WriteLine(" tx_bytes_with_crc : " & Modbus_CRC16M.byte_packet_to_string(data_and_de_header_no_crc) & " length : " & Str(data_and_de_header_no_crc.Length))
+            Trace.WriteLine(" tx_bytes_header_no_crc : " & Modbus_CRC16M.byte_packet_to_string(request_header) & " length : " & Str(request_header.Length))
+            Trace.WriteLine(" tx_bytes_with_crc : " & Modbus_CRC16M.byte_packet_to_string(request_frame_with_crc) & " length : " & Str(request_frame_with_crc.Length))
             Error_messages = "+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++" & vbLf
             Error_messages &= " TX packet ready to send :waiting for RX serial buffer to empty" & vbLf
         End If
@@ -201,11 +201,11 @@ Partial Public Class Mainform
 
                 UserPort1.SelectedPort.ReadTimeout = MODBUS_read_time_out_for_normal_operations_in_milliseconds
                 UserPort1.SelectedPort.WriteTimeout = MODBUS_write_time_out_for_normal_operations_in_milliseconds
-                time_out = False
+                buffer_wait_over = False
 
                 'need to test if the serial buffer is empty
 
-                While Not time_out
+                While Not buffer_wait_over
 
                     time_read = time_out_timer.ElapsedMilliseconds
 
@@ -217,9 +217,9 @@ Partial Public Class Mainform
                         ' limit passes. Which of the two happened is decided afterwards from
                         ' time_read.
                         If (UserPort1.SelectedPort.BytesToRead < 1 And UserPort1.SelectedPort.BytesToWrite < 1) Or (time_read > MODBUS_wait_before_TX_RX_op_time_out_for_normal_operations_in_milliseconds) Then
-                            time_out = True  ' the RX and TX buffers are empty 
+                            buffer_wait_over = True  ' the RX and TX buffers are empty 
                         Else
-                            time_out = False
+                            buffer_wait_over = False
                         End If
 
                     Else
@@ -232,7 +232,7 @@ Partial Public Class Mainform
 
 
                 End While
-                If Modbus_debug And time_out Then
+                If Modbus_debug And buffer_wait_over Then
                     Error_messages &= " TX packet ready to send : RX serial buffer empty" & vbLf
                 End If
 
@@ -280,9 +280,9 @@ Partial Public Class Mainform
                 If time_read < (MODBUS_write_time_out_for_normal_operations_in_milliseconds) Then
 
                     'RS455 UART buffers empty speak on RX/TX
-                    output = RS485_Write_read_MODBUS(data_and_de_header_no_crc, _
-                                                     data_and_de_header_no_crc.Length, _
-                                                     byte_length_header, _
+                    output = RS485_Write_read_MODBUS(request_frame_with_crc, _
+                                                     request_frame_with_crc.Length, _
+                                                     expected_reply_length, _
                                                      MODBUS_read_time_out_for_normal_operations_in_milliseconds)
 
                     If Modbus_debug Then
@@ -447,13 +447,13 @@ Partial Public Class Mainform
     ''' Builds and outputs the report only when debug_local_mode is True; otherwise it does nothing.
     ''' The write variant below differs only in the procedure name in the text.
     ''' </summary>
-    Private Sub readmodbus_report_exception_error(ByVal debug_local_mode As Boolean, ByVal message_2 As String, ByVal ex As Exception)
+    Private Sub readmodbus_report_exception_error(ByVal debug_local_mode As Boolean, ByVal exception_name As String, ByVal ex As Exception)
         Dim error_string As String = ""
 
         If debug_local_mode Then
             error_string &= "~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~" & vbLf
             error_string &= "Procedure SUB : modbus_read: forced exit  : Caught error " & vbLf
-            error_string &= "COM Port : " & message_2 & vbLf
+            error_string &= "COM Port : " & exception_name & vbLf
             error_string &= "Flag Status : Comport Exists : " & Str(comPortExists) & vbLf
             error_string &= "COM port Open : " & Str(UserPort1.SelectedPort.IsOpen) & vbLf
             error_string &= "COM port PortChanged : " & Str(UserPort1.PortChanged) & vbLf
@@ -467,13 +467,13 @@ Partial Public Class Mainform
         End If
 
     End Sub
-    Private Sub writemodbus_report_exception_error(ByVal debug_local_mode As Boolean, ByVal message_2 As String, ByVal ex As Exception)
+    Private Sub writemodbus_report_exception_error(ByVal debug_local_mode As Boolean, ByVal exception_name As String, ByVal ex As Exception)
         Dim error_string As String = ""
 
         If debug_local_mode Then
             error_string &= "~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~" & vbLf
             error_string &= "Procedure SUB : modbus_write: forced exit  : Caught error " & vbLf
-            error_string &= "COM Port : " & message_2 & vbLf
+            error_string &= "COM Port : " & exception_name & vbLf
             error_string &= "Flag Status : Comport Exists : " & Str(comPortExists) & vbLf
             error_string &= "COM port Open : " & Str(UserPort1.SelectedPort.IsOpen) & vbLf
             error_string &= "COM port PortChanged : " & Str(UserPort1.PortChanged) & vbLf
@@ -491,7 +491,7 @@ Partial Public Class Mainform
 
 
         ' Assigning DateTime.Now to a String formats it with the current culture.
-        Dim time_time As String = System.DateTime.Now
+        Dim now_time As String = System.DateTime.Now
         Dim count_string As String = ""
 
         ' Runs before the counters are read, so the displayed values have already passed the
@@ -499,7 +499,7 @@ Partial Public Class Mainform
         check_modbus_count_for_over_run()
         count_string = zalbefen_langauge.comms_text_7 & Str(MODBUS_count_of_tx_rx_actions) & " : " & Str(MODBUS_count_of_CRC_errors)
 
-        report_modbuss_error(Color.Black, time_time & count_string)
+        report_modbuss_error(Color.Black, now_time & count_string)
 
 
     End Sub
@@ -533,7 +533,7 @@ Partial Public Class Mainform
 
         Dim message_bar_string As String = ""
         Dim address As Byte = 127
-        Dim function_code As Byte = 3
+        Dim function_code As Byte = modbus_function_type.Read_Holding_3d
 
         Dim modbus_table_start_address As UInt16 = 269
         Dim number_of_bytes As UInt16 = 2
@@ -545,9 +545,9 @@ Partial Public Class Mainform
 
         ' The expected reply length for a read of 2 data bytes is 7: address, function, byte
         ' count, 2 data bytes and 2 CRC bytes.
-        Dim byte_length_header = number_of_bytes + 5
+        Dim expected_reply_length = number_of_bytes + 5
 
-        Dim CRC_approved As Boolean = True
+        Dim exchange_ok As Boolean = True
 
         Dim count As Integer = 0
 
@@ -566,7 +566,7 @@ Partial Public Class Mainform
             ' makes this throw an OverflowException.
             not_crc(7) += 1
 
-            output = RS485_Write_read_MODBUS(not_crc, 8, byte_length_header, MODBUS_read_time_out_for_normal_operations_in_milliseconds)
+            output = RS485_Write_read_MODBUS(not_crc, 8, expected_reply_length, MODBUS_read_time_out_for_normal_operations_in_milliseconds)
 
 
             If Not output.RX_time_out And Not output.TX_failure Then
@@ -576,9 +576,9 @@ Partial Public Class Mainform
             End If
             count += 1
             If output.RX_time_out Or output.TX_failure Then
-                CRC_approved = False
+                exchange_ok = False
             End If
-        Loop While count < 100 And CRC_approved
+        Loop While count < 100 And exchange_ok
 
 
     End Sub
@@ -590,7 +590,7 @@ Partial Public Class Mainform
     Private Sub background_work_tester_readmodbus()
 
         Dim address As Byte = 127
-        Dim function_code As Byte = 3
+        Dim function_code As Byte = modbus_function_type.Read_Holding_3d
 
         Dim modbus_table_start_address As UInt16 = 269
         Dim number_of_bytes As UInt16 = 2
@@ -678,8 +678,8 @@ Partial Public Class Mainform
         initialise_Zalbefen_hash_id_registers(8)
         initialise_Software_version_registers(8)
         initialise_RS485_addresss_registers(1)
-        initialise_light_curtain_settings_registers_read(settings_offset_index_from_base_address_in_registers)
-        initialise_light_curtain_settings_registers_previous_read(settings_offset_index_from_base_address_in_registers)
+        initialise_light_curtain_settings_registers_read(settings_offset_index_from_base_address_in_bytes)
+        initialise_light_curtain_settings_registers_previous_read(settings_offset_index_from_base_address_in_bytes)
         initialise_light_curtain_settings_processed(4)
         initialise_Minimum_Coherent_area_size(1)
         initialise_light_curtain_blanking_registers(number_of_bytes_to_read)

@@ -58,7 +58,7 @@ Partial Public Class Mainform
     ''' from the read-back, TB_MSCA with the size the curtain holds.
     ''' </summary>
     Private Sub BTN_read_MSCA_Click(sender As Object, e As EventArgs) Handles BTN_read_MSCA.Click
-        initialise_light_curtain_settings_registers_previous_read(settings_offset_index_from_base_address_in_registers)
+        initialise_light_curtain_settings_registers_previous_read(settings_offset_index_from_base_address_in_bytes)
         modbus_update_general_settings(util_bit_setting_description.Measure_size_of_minimnum_coherent_detection_area_in_beam_count, 1)
     End Sub
 
@@ -115,7 +115,7 @@ Partial Public Class Mainform
 
     ''' <summary>Reloads every setting into the pages as after the start-up read (no previous read to compare with).</summary>
     Private Sub BTn_read_start_up_settings_Click(sender As Object, e As EventArgs) Handles BTn_read_start_up_settings.Click
-        initialise_light_curtain_settings_registers_previous_read(settings_offset_index_from_base_address_in_registers)
+        initialise_light_curtain_settings_registers_previous_read(settings_offset_index_from_base_address_in_bytes)
         SyncLock UserPort1.SelectedPort
             modbus_re_read_settings_after_user_intereaction(rs485_address_as_byte)
         End SyncLock

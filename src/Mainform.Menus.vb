@@ -80,7 +80,7 @@ Partial Public Class Mainform
         SyncLock background_work_data_pump_read_light_curtain
             file_text.Append("Beams : " & background_work_data_pump_read_light_curtain.number_of_beam_on_light_curtain & vbCrLf)
         End SyncLock
-        For register As Integer = 0 To settings_offset_index_from_base_address_in_registers \ 2 - 1
+        For register As Integer = 0 To settings_offset_index_from_base_address_in_bytes \ 2 - 1
             file_text.Append(register.ToString("X4") & " : " & (light_curtain_settings_registers_read.data_array(2 * register) * 256 + light_curtain_settings_registers_read.data_array(2 * register + 1)).ToString("X4") & vbCrLf)
         Next
         file_IO_save_data_to_file(file_text.ToString)
@@ -121,7 +121,7 @@ Partial Public Class Mainform
             MsgBox(zalbefen_langauge.comms_text_51 & Str(file_beams) & zalbefen_langauge.comms_text_52 & vbLf & zalbefen_langauge.comms_text_53 & Str(curtain_beams) & zalbefen_langauge.comms_text_54 & vbLf & zalbefen_langauge.comms_text_60)
             Exit Sub
         End If
-        If settings.Count <> settings_offset_index_from_base_address_in_registers Then
+        If settings.Count <> settings_offset_index_from_base_address_in_bytes Then
             MsgBox(zalbefen_langauge.comms_text_16a & vbLf & zalbefen_langauge.comms_text_16b & vbLf & zalbefen_langauge.comms_text_60)
             Exit Sub
         End If

@@ -8,7 +8,7 @@ Partial Public Class Mainform
     ''' Set by modbus_automatic_connection_run from the firmware version (102 bytes before v1.10, 138
     ''' from v1.10 on); 0 until a curtain has been connected.
     ''' </summary>
-    Public settings_offset_index_from_base_address_in_registers As Integer
+    Public settings_offset_index_from_base_address_in_bytes As Integer
 
     ''' <summary>
     ''' Rest of the polling thread after each pass, so the form's message loop is free most of the
@@ -281,7 +281,7 @@ Partial Public Class Mainform
     ''' thread go on. Callers hold the port lock while the curtain runs.
     ''' </summary>
     Public Sub modbus_re_read_settings_after_user_intereaction(ByVal address As Byte)
-        light_curtain_settings_buffer_Marshal(modbus_read_registers(address, Modbus_table_index_from_address_0000_for_settings, settings_offset_index_from_base_address_in_registers), False)
+        light_curtain_settings_buffer_Marshal(modbus_read_registers(address, Modbus_table_index_from_address_0000_for_settings, settings_offset_index_from_base_address_in_bytes), False)
         write_variable_to_background_work_data_pump_read_light_curtain(backgroundworker_varables_types_for_light_curtain.pause_for_rs485_comms, False)
     End Sub
 
@@ -350,7 +350,7 @@ Partial Public Class Mainform
                     RS485_addresss_registers_buffer_Marshal(read_data)
                     first_pass = False
                 End If
-                If Not data_pump_read(address, Modbus_table_index_from_address_0000_for_settings, settings_offset_index_from_base_address_in_registers, read_data) Then Exit Do
+                If Not data_pump_read(address, Modbus_table_index_from_address_0000_for_settings, settings_offset_index_from_base_address_in_bytes, read_data) Then Exit Do
                 light_curtain_settings_buffer_Marshal(read_data, False)
                 If Not data_pump_read(address, Modbus_table_address_for_start_of_blanking_data, number_of_bytes_beam_data, read_data) Then Exit Do
                 blanking_data_buffer_Marshal(read_data)

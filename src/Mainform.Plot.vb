@@ -218,13 +218,13 @@ Partial Public Class Mainform
         Dim y_axis_pos_int As Integer
         Dim beam_index As Integer = 0
         Dim plot_array_len As Integer
-        Dim line_pen As Pen = New Pen(Color.Blue, 10)
+        Dim line_pen_beam_blocked As Pen = New Pen(Color.Blue, 10)
 
 
         plot_array_len = plot_array.Length
         ' The number of beams shown is max_display_value minus min_display_value, not the length
         ' of plot_array. This count drives the beam spacing and how many labels are drawn.
-        Dim plot_array_len_temp As Integer = max_display_value - min_display_value
+        Dim number_of_beams_shown As Integer = max_display_value - min_display_value
         Dim pen_resize_coef As Single = 2
         Dim picture_image As Image = Nothing
         Dim Graphics_draw1 As Graphics = Nothing
@@ -248,15 +248,15 @@ Partial Public Class Mainform
 
         If local_trace_enable = True Then
             Trace.WriteLine(" xxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxx")
-            Trace.WriteLine(" Plot array length = " & Str(plot_array_len_temp))
+            Trace.WriteLine(" Plot array length = " & Str(number_of_beams_shown))
             Trace.WriteLine(" Pen_size before correction= " & Str(pen_resize_coef))
         End If
 
         ' Spacing is measured over the physical axis size, which replaces the size_x_axis value
         ' read from display_size.
         size_x_axis = size_x_axis_physical
-        line_pen.Dispose()
-        line_pen = New Pen(pn_colour_beam_blocked, pen_resize_coef)
+        line_pen_beam_blocked.Dispose()
+        line_pen_beam_blocked = New Pen(pn_colour_beam_blocked, pen_resize_coef)
         Dim line_pen_beam_made As Pen = New Pen(pn_colour_beam_made, pen_resize_coef)
         Dim line_pen_blanked_beams As Pen = New Pen(pn_colour_blanked_beams, pen_resize_coef)
         ' The beam lines end y_axis_offset short of the image width, whatever display_size holds
@@ -268,8 +268,7 @@ Partial Public Class Mainform
         Dim black_pen As Pen = New Pen(Color.Black, 40)
         ' graphics_font_arial_7 must be set before the first draw, because the bold label font
         ' takes its size from it.
-        Dim graphics_font_arial_7_temp As Font = graphics_font_arial_7
-        Dim graphics_font_arial_7_temp_bold As Font = New Font("Microsoft Sans Serif", graphics_font_arial_7_temp.Size, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Dim graphics_font_arial_7_temp_bold As Font = New Font("Microsoft Sans Serif", graphics_font_arial_7.Size, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 
 
         ' Draw Rx text on each side of display 
@@ -295,15 +294,15 @@ Partial Public Class Mainform
             direction_plot = -1
         End If
         ' With no beams to show, the picture box keeps its previous image.
-        If plot_array_len_temp < 1 Then
+        If number_of_beams_shown < 1 Then
             Graphics_draw1.Dispose() : picture_image.Dispose()
             Exit Sub
         End If
         ' Example: a physical size of 600, offsets of 20 and 20, and 17 beams shown give 560 / 16
         ' = 35 pixels between beam lines. One beam shown sits at the first position.
-        x_position_increment = (size_x_axis - x_axis_offset - x_axis_top_offset) / Math.Max(plot_array_len_temp - 1, 1)
-        Dim x_position_increment_single As Single = 0
-        Dim x_position_increment_int As Single = 0
+        x_position_increment = (size_x_axis - x_axis_offset - x_axis_top_offset) / Math.Max(number_of_beams_shown - 1, 1)
+        Dim x_axis_pos_normal As Single = 0
+        Dim x_axis_pos_inversed As Single = 0
         If local_trace_enable Then
             Trace.WriteLine(" Plotting with black lines between beams ")
             Trace.WriteLine(" size_Y_axis = " & Str(size_Y_axis))
@@ -313,7 +312,7 @@ Partial Public Class Mainform
             Trace.WriteLine(" X_step_size = " & Str(x_position_increment))
             Trace.WriteLine(" y_axis_line_stop  = " & Str(y_axis_line_stop))
             Trace.WriteLine(" y_axis_line_start = " & Str(y_axis_line_start))
-            Trace.WriteLine(" Plot array length = " & Str(plot_array_len_temp))
+            Trace.WriteLine(" Plot array length = " & Str(number_of_beams_shown))
             Trace.WriteLine(" count_start = " & Str(count_start))
             Trace.WriteLine(" count_stop = " & Str(count_stop))
         End If
@@ -325,8 +324,8 @@ Partial Public Class Mainform
                     ' When inversed, beam min_display_value sits x_axis_offset from the top, and
                     ' each following beam sits one step lower. With the figures above, beam min +
                     ' 2 is at 35 * 2 + 20 = 90.
-                    x_position_increment_int = (x_position_increment * (beam_index - min_display_value) + x_axis_offset)
-                    x_axis_pos_int = CType((x_position_increment_int), Integer)
+                    x_axis_pos_inversed = (x_position_increment * (beam_index - min_display_value) + x_axis_offset)
+                    x_axis_pos_int = CType((x_axis_pos_inversed), Integer)
                 Catch
                     Graphics_draw1.Dispose() : picture_image.Dispose()
                     Exit Sub
@@ -335,8 +334,8 @@ Partial Public Class Mainform
                 Try
                     ' Otherwise positions are mirrored from the bottom edge, so with the same
                     ' figures beam min + 2 is at 600 - 90 = 510.
-                    x_position_increment_single = size_x_axis - (x_position_increment * (beam_index - min_display_value) + x_axis_offset)
-                    x_axis_pos_int = CType((x_position_increment_single), Integer)
+                    x_axis_pos_normal = size_x_axis - (x_position_increment * (beam_index - min_display_value) + x_axis_offset)
+                    x_axis_pos_int = CType((x_axis_pos_normal), Integer)
                 Catch
                     Graphics_draw1.Dispose() : picture_image.Dispose()
                     Exit Sub
@@ -353,51 +352,51 @@ Partial Public Class Mainform
             ' on the line. Fewer than 33 beams labels every beam. From 33 to 64 every 2nd beam is
             ' labelled, 65 to 96 every 4th, 97 to 160 every 5th, 161 to 320 every 10th, and 321 to
             ' 384 every 20th. Above 384 no labels are drawn.
-            If plot_array_len_temp < 33 Then
+            If number_of_beams_shown < 33 Then
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(0, x_axis_pos_int - 6))
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(size_Y_axis - 28, y_axis_pos_int - 6))
             End If
-            If plot_array_len_temp > 32 And plot_array_len_temp < 65 And (beam_index + 1) Mod 2 = 0 Then
+            If number_of_beams_shown > 32 And number_of_beams_shown < 65 And (beam_index + 1) Mod 2 = 0 Then
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(0, x_axis_pos_int - 6))
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(size_Y_axis - 28, y_axis_pos_int - 6))
             End If
-            If plot_array_len_temp > 64 And plot_array_len_temp < 97 And (beam_index + 1) Mod 4 = 0 Then
+            If number_of_beams_shown > 64 And number_of_beams_shown < 97 And (beam_index + 1) Mod 4 = 0 Then
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(0, x_axis_pos_int - 6))
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(size_Y_axis - 28, y_axis_pos_int - 6))
             End If
-            If plot_array_len_temp > 96 And plot_array_len_temp < 129 And (beam_index + 1) Mod 5 = 0 Then
+            If number_of_beams_shown > 96 And number_of_beams_shown < 129 And (beam_index + 1) Mod 5 = 0 Then
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(0, x_axis_pos_int - 6))
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(size_Y_axis - 28, y_axis_pos_int - 6))
             End If
-            If plot_array_len_temp > 128 And plot_array_len_temp < 161 And (beam_index + 1) Mod 5 = 0 Then
+            If number_of_beams_shown > 128 And number_of_beams_shown < 161 And (beam_index + 1) Mod 5 = 0 Then
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(0, x_axis_pos_int - 6))
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(size_Y_axis - 28, y_axis_pos_int - 6))
             End If
-            If plot_array_len_temp > 160 And plot_array_len_temp < 193 And (beam_index + 1) Mod 10 = 0 Then
+            If number_of_beams_shown > 160 And number_of_beams_shown < 193 And (beam_index + 1) Mod 10 = 0 Then
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(0, x_axis_pos_int - 6))
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(size_Y_axis - 28, y_axis_pos_int - 6))
             End If
-            If plot_array_len_temp > 192 And plot_array_len_temp < 225 And (beam_index + 1) Mod 10 = 0 Then
+            If number_of_beams_shown > 192 And number_of_beams_shown < 225 And (beam_index + 1) Mod 10 = 0 Then
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(0, x_axis_pos_int - 6))
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(size_Y_axis - 28, y_axis_pos_int - 6))
             End If
-            If plot_array_len_temp > 224 And plot_array_len_temp < 257 And (beam_index + 1) Mod 10 = 0 Then
+            If number_of_beams_shown > 224 And number_of_beams_shown < 257 And (beam_index + 1) Mod 10 = 0 Then
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(0, x_axis_pos_int - 6))
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(size_Y_axis - 28, y_axis_pos_int - 6))
             End If
-            If plot_array_len_temp > 256 And plot_array_len_temp < 289 And (beam_index + 1) Mod 10 = 0 Then
+            If number_of_beams_shown > 256 And number_of_beams_shown < 289 And (beam_index + 1) Mod 10 = 0 Then
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(0, x_axis_pos_int - 6))
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(size_Y_axis - 28, y_axis_pos_int - 6))
             End If
-            If plot_array_len_temp > 288 And plot_array_len_temp < 321 And (beam_index + 1) Mod 10 = 0 Then
+            If number_of_beams_shown > 288 And number_of_beams_shown < 321 And (beam_index + 1) Mod 10 = 0 Then
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(0, x_axis_pos_int - 6))
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(size_Y_axis - 28, y_axis_pos_int - 6))
             End If
-            If plot_array_len_temp > 320 And plot_array_len_temp < 353 And (beam_index + 1) Mod 20 = 0 Then
+            If number_of_beams_shown > 320 And number_of_beams_shown < 353 And (beam_index + 1) Mod 20 = 0 Then
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(0, x_axis_pos_int - 6))
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(size_Y_axis - 28, y_axis_pos_int - 6))
             End If
-            If plot_array_len_temp > 352 And plot_array_len_temp < 385 And (beam_index + 1) Mod 20 = 0 Then
+            If number_of_beams_shown > 352 And number_of_beams_shown < 385 And (beam_index + 1) Mod 20 = 0 Then
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(0, x_axis_pos_int - 6))
                 Graphics_draw1.DrawString(Str(beam_index + 1), graphics_font_arial_7, Brushes.White, New Point(size_Y_axis - 28, y_axis_pos_int - 6))
             End If
@@ -408,7 +407,7 @@ Partial Public Class Mainform
                 If plot_array(beam_index) = True And beam_index >= 0 Then
                     Graphics_draw1.DrawLine(line_pen_beam_made, y_axis_line_start, x_axis_pos_int, y_axis_line_stop, y_axis_pos_int)
                 Else
-                    Graphics_draw1.DrawLine(line_pen, y_axis_line_start, x_axis_pos_int, y_axis_line_stop, y_axis_pos_int)
+                    Graphics_draw1.DrawLine(line_pen_beam_blocked, y_axis_line_start, x_axis_pos_int, y_axis_line_stop, y_axis_pos_int)
                 End If
 
             Else
@@ -431,7 +430,7 @@ Partial Public Class Mainform
         Me.PICTBOX_graph_draw_area.Refresh()
 
         Graphics_draw1.Dispose()
-        line_pen.Dispose() : line_pen_beam_made.Dispose() : line_pen_blanked_beams.Dispose() : black_pen.Dispose() : graphics_font_arial_7_temp_bold.Dispose()
+        line_pen_beam_blocked.Dispose() : line_pen_beam_made.Dispose() : line_pen_blanked_beams.Dispose() : black_pen.Dispose() : graphics_font_arial_7_temp_bold.Dispose()
 
         ' Lets pending window messages, including the repaint, run before returning.
         Application.DoEvents()

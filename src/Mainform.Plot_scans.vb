@@ -40,7 +40,7 @@ Partial Public Class Mainform
 
         ' The plot is rotated, so the picture box height (stored as size_x_axis_physical) sets the
         ' beam spacing. The width (size_Y_axis) sets the span between the RX and TX columns.
-        Dim size_y_axis_physical As Integer = display_size.size_x_axis_physical                '   This is the displayed size of the window on screen
+        Dim size_x_axis_physical As Integer = display_size.size_x_axis_physical                '   This is the displayed size of the window on screen
         Dim size_x_axis As Integer = display_size.size_x_axis
         Dim x_axis_offset As Single = display_size.x_axis_offset                   '   indents the display
         Dim x_axis_top_offset As Integer = display_size.x_axis_top_offset
@@ -63,9 +63,9 @@ Partial Public Class Mainform
         Dim array_pos_stop As Integer
         Dim array_pos_step As Integer
 
-        Dim clamped_array_pos_rx_stop As Integer
+        Dim next_beam_pos As Integer
 
-        Dim down_beam_array_pos_tx_next As Integer
+        Dim previous_beam_pos As Integer
         Dim array_pos As Integer
 
         Dim step_size As Double
@@ -104,16 +104,15 @@ Partial Public Class Mainform
         Dim pen_size As Single = 2
         ' Pen width follows the number of beams shown: 2 pixels up to 98 beams, 1 pixel from 99 to
         ' 179, and 4 pixels from 180 upwards.
-        Dim area As Integer = max_display_value - min_display_value
-        If (area > 98 And area < 180) Then pen_size = 1
-        If (area > 179) Then pen_size = 4
+        Dim number_of_beams_shown As Integer = max_display_value - min_display_value
+        If (number_of_beams_shown > 98 And number_of_beams_shown < 180) Then pen_size = 1
+        If (number_of_beams_shown > 179) Then pen_size = 4
 
         Dim Pen_blocked = New Pen(pn_colour_beam_blocked, pen_size)
         Dim Pen_made = New Pen(pn_colour_beam_made, pen_size)
         Dim Pen_blanked = New Pen(pn_colour_blanked_beams, pen_size)
 
-        Dim font_arial As Font = graphics_font_arial_7  '  need to create a new font is this time due due to the origin of the font for windows creation.
-        Dim font_arial_bold As New Font("Microsoft Sans Serif", font_arial.Size, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+        Dim font_arial_bold As New Font("Microsoft Sans Serif", graphics_font_arial_7.Size, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
         g_image.DrawString("RX", font_arial_bold, Brushes.White, New PointF(5, display_size.x_pos_for_rx_tx_text))
         g_image.DrawString("TX", font_arial_bold, Brushes.White, New PointF(size_Y_axis - 26, display_size.x_pos_for_rx_tx_text))
         g_image.DrawString(zalbefen_langauge.cable_end_text, font_arial_bold, Brushes.Black, New PointF(display_size.x_pos_for_cable_end_notice, display_size.y_pos_for_cable_end_notice))
@@ -134,7 +133,7 @@ Partial Public Class Mainform
         End If
 
 
-        If area < 1 Then
+        If number_of_beams_shown < 1 Then
             g_image.Dispose() : bm.Dispose() : Pen_blocked.Dispose() : Pen_made.Dispose() : Pen_blanked.Dispose() : font_arial_bold.Dispose()
             Exit Sub
         End If
@@ -142,14 +141,14 @@ Partial Public Class Mainform
         ' This overrides the stored y_axis_line_stop on every draw. With width 300 and offset 30,
         ' beams run from x = 32 (y_axis_line_start) to x = 270.
         y_axis_line_stop = size_Y_axis - y_axis_offset   ' 8
-        size_x_axis = size_y_axis_physical
+        size_x_axis = size_x_axis_physical
         ' This is the spacing in pixels between neighbouring beams along the picture height. With
-        ' height 600, offsets 25 and 30 and area 32, it is (600-25-30)/31, about 17.58 pixels.
-        step_size = (size_x_axis - x_axis_offset - x_axis_top_offset) / Math.Max(area - 1, 1)
+        ' height 600, offsets 25 and 30 and number_of_beams_shown 32, it is (600-25-30)/31, about 17.58 pixels.
+        step_size = (size_x_axis - x_axis_offset - x_axis_top_offset) / Math.Max(number_of_beams_shown - 1, 1)
 
         If debug_display_running Then
             Trace.WriteLine(" xxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxx")
-            Trace.WriteLine(" Plot array length = " & Str(area))
+            Trace.WriteLine(" Plot array length = " & Str(number_of_beams_shown))
             Trace.WriteLine(" Pen_size before correction= " & Str(pen_size))
             Trace.WriteLine(" Plotting with black lines between beams ")
 
@@ -158,14 +157,14 @@ Partial Public Class Mainform
             Trace.WriteLine(" size_X_axis = " & Str(size_x_axis))
             Trace.WriteLine(" Pen_size = " & Str(pen_size))                       '  offsets the main y axis. The sub routine MainForm_Resize(). 
             Trace.WriteLine(" Pen_size = " & Str(pen_size))    ' this is the width of the frame boarder thickness that is setin the windows form
-            Trace.WriteLine(" Plot array length = " & Str(area))            ' number of pixles distance to the first 
+            Trace.WriteLine(" Plot array length = " & Str(number_of_beams_shown))            ' number of pixles distance to the first 
             Trace.WriteLine(" Plotting with black lines between beams ")  ' number of pixles distance to step to th next light curtain beam
             Trace.WriteLine(" x_axis_offset " & Str(x_axis_offset))   ' sets 
             Trace.WriteLine(" x_axis_top_offset " & Str(x_axis_top_offset))
             Trace.WriteLine(" X_step_size = " & Str(step_size))
             Trace.WriteLine(" y_axis_line_stop  = " & Str(y_axis_line_stop))
             Trace.WriteLine(" y_axis_line_start = " & Str(y_axis_line_start))
-            Trace.WriteLine(" Plot array length = " & Str(area))
+            Trace.WriteLine(" Plot array length = " & Str(number_of_beams_shown))
             Trace.WriteLine(" count_start = " & Str(count_start))
             Trace.WriteLine(" count_stop = " & Str(count_stop))
         End If
@@ -187,9 +186,9 @@ Partial Public Class Mainform
                     ' this beam's TX. plot_data_x_pos_rx_stop comes back to the same place as
                     ' array_pos_tx, give or take one pixel of rounding. So the two crossed beams
                     ' form an X between beam n and beam n+1.
-                    clamped_array_pos_rx_stop = step_size * (beam_number - min_display_value) + x_axis_offset + step_size
-                    down_beam_array_pos_tx_next = step_size * (beam_number - min_display_value) + x_axis_offset - step_size
-                    plot_data_x_pos_rx_stop = down_beam_array_pos_tx_next + step_size
+                    next_beam_pos = step_size * (beam_number - min_display_value) + x_axis_offset + step_size
+                    previous_beam_pos = step_size * (beam_number - min_display_value) + x_axis_offset - step_size
+                    plot_data_x_pos_rx_stop = previous_beam_pos + step_size
                     plot_data_x_pos_tx_stop = array_pos_tx + step_size
                 Catch
                     g_image.Dispose() : bm.Dispose()
@@ -207,11 +206,11 @@ Partial Public Class Mainform
                     array_pos_tx = size_x_axis - (step_size * (beam_number - min_display_value) + x_axis_offset)
                     array_pos_rx = array_pos_tx
 
-                    clamped_array_pos_rx_stop = size_x_axis - (step_size * (beam_number - min_display_value) + x_axis_offset + step_size)
+                    next_beam_pos = size_x_axis - (step_size * (beam_number - min_display_value) + x_axis_offset + step_size)
 
-                    down_beam_array_pos_tx_next = size_x_axis - (step_size * (beam_number - min_display_value) + x_axis_offset - step_size)
+                    previous_beam_pos = size_x_axis - (step_size * (beam_number - min_display_value) + x_axis_offset - step_size)
 
-                    plot_data_x_pos_rx_stop = down_beam_array_pos_tx_next - step_size
+                    plot_data_x_pos_rx_stop = previous_beam_pos - step_size
 
                     plot_data_x_pos_tx_stop = array_pos_tx - step_size
 
@@ -223,7 +222,7 @@ Partial Public Class Mainform
             End If
 
 
-            If debug_display_running Then Trace.WriteLine("Beam plots : Beam : Xstart : Xup : Xdown : xa_down : Xb_down  ||| " & Str(beam_number + 1) & " : " & Str(array_pos_tx) & " : " & Str(clamped_array_pos_rx_stop) & " : " & Str(down_beam_array_pos_tx_next) & " : " & Str(plot_data_x_pos_rx_stop) & " : " & Str(plot_data_x_pos_tx_stop))
+            If debug_display_running Then Trace.WriteLine("Beam plots : Beam : Xstart : Xup : Xdown : xa_down : Xb_down  ||| " & Str(beam_number + 1) & " : " & Str(array_pos_tx) & " : " & Str(next_beam_pos) & " : " & Str(previous_beam_pos) & " : " & Str(plot_data_x_pos_rx_stop) & " : " & Str(plot_data_x_pos_tx_stop))
 
             If debug_display_running Then Trace.WriteLine("Beam plots > Beam No:X pos val" & Str(beam_number) & " : " & Str(array_pos_tx))
 
@@ -241,52 +240,52 @@ Partial Public Class Mainform
                 ' every 5th, from 161 to 320 every 10th, and from 321 to 384 every 20th. Above 384
                 ' only beam 0 is labelled. The test uses the absolute beam number, not the offset
                 ' from min_display_value.
-                If area < 33 Then
+                If number_of_beams_shown < 33 Then
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(0, array_pos_tx - 6))
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(size_Y_axis - 28, array_pos_rx - 6))
                 End If
-                If area > 32 And area < 65 And ((beam_number + 1) Mod 2 = 0) Then
+                If number_of_beams_shown > 32 And number_of_beams_shown < 65 And ((beam_number + 1) Mod 2 = 0) Then
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(0, array_pos_tx - 6))
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(size_Y_axis - 28, array_pos_rx - 6))
                 End If
-                If area > 64 And area < 97 And ((beam_number + 1) Mod 4 = 0) Then
+                If number_of_beams_shown > 64 And number_of_beams_shown < 97 And ((beam_number + 1) Mod 4 = 0) Then
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(0, array_pos_tx - 6))
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(size_Y_axis - 28, array_pos_rx - 6))
                 End If
-                If area > 96 And area < 129 And ((beam_number + 1) Mod 5 = 0) Then
+                If number_of_beams_shown > 96 And number_of_beams_shown < 129 And ((beam_number + 1) Mod 5 = 0) Then
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(0, array_pos_tx - 6))
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(size_Y_axis - 28, array_pos_rx - 6))
                 End If
-                If area > 128 And area < 161 And ((beam_number + 1) Mod 5 = 0) Then
+                If number_of_beams_shown > 128 And number_of_beams_shown < 161 And ((beam_number + 1) Mod 5 = 0) Then
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(0, array_pos_tx - 6))
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(size_Y_axis - 28, array_pos_rx - 6))
                 End If
-                If area > 160 And area < 193 And ((beam_number + 1) Mod 10 = 0) Then
+                If number_of_beams_shown > 160 And number_of_beams_shown < 193 And ((beam_number + 1) Mod 10 = 0) Then
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(0, array_pos_tx - 6))
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(size_Y_axis - 28, array_pos_rx - 6))
                 End If
-                If area > 192 And area < 225 And ((beam_number + 1) Mod 10 = 0) Then
+                If number_of_beams_shown > 192 And number_of_beams_shown < 225 And ((beam_number + 1) Mod 10 = 0) Then
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(0, array_pos_tx - 6))
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(size_Y_axis - 28, array_pos_rx - 6))
                 End If
-                If area > 224 And area < 257 And ((beam_number + 1) Mod 10 = 0) Then
+                If number_of_beams_shown > 224 And number_of_beams_shown < 257 And ((beam_number + 1) Mod 10 = 0) Then
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(0, array_pos_tx - 6))
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(size_Y_axis - 28, array_pos_rx - 6))
                 End If
-                If area > 256 And area < 289 And ((beam_number + 1) Mod 10 = 0) Then
+                If number_of_beams_shown > 256 And number_of_beams_shown < 289 And ((beam_number + 1) Mod 10 = 0) Then
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(0, array_pos_tx - 6))
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(size_Y_axis - 28, array_pos_rx - 6))
                 End If
 
-                If area > 288 And area < 321 And ((beam_number + 1) Mod 10 = 0) Then
+                If number_of_beams_shown > 288 And number_of_beams_shown < 321 And ((beam_number + 1) Mod 10 = 0) Then
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(0, array_pos_tx - 6))
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(size_Y_axis - 28, array_pos_rx - 6))
                 End If
-                If area > 320 And area < 353 And ((beam_number + 1) Mod 20 = 0) Then
+                If number_of_beams_shown > 320 And number_of_beams_shown < 353 And ((beam_number + 1) Mod 20 = 0) Then
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(0, array_pos_tx - 6))
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(size_Y_axis - 28, array_pos_rx - 6))
                 End If
-                If area > 352 And area < 385 And ((beam_number + 1) Mod 20 = 0) Then
+                If number_of_beams_shown > 352 And number_of_beams_shown < 385 And ((beam_number + 1) Mod 20 = 0) Then
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(0, array_pos_tx - 6))
                     g_image.DrawString(Str((beam_number * 2 + 1)), graphics_font_arial_7, Brushes.White, New PointF(size_Y_axis - 28, array_pos_rx - 6))
                 End If
@@ -303,8 +302,8 @@ Partial Public Class Mainform
                     If plot_data.down_scan_data_in_bits(beam_number) = True And beam_number >= 0 And beam_number < (number_of_beams - 1) Then g_image.DrawLine(Pen_made, y_axis_line_stop, plot_data_x_pos_rx_stop, y_axis_line_start, plot_data_x_pos_tx_stop)
                     If plot_data.down_scan_data_in_bits(beam_number) = False And beam_number >= 0 And beam_number < (number_of_beams - 1) Then g_image.DrawLine(Pen_blocked, y_axis_line_stop, plot_data_x_pos_rx_stop, y_axis_line_start, plot_data_x_pos_tx_stop)
 
-                    If plot_data.up_scan_data_in_bits(beam_number) = True And beam_number >= 0 And beam_number < (number_of_beams - 1) Then g_image.DrawLine(Pen_made, y_axis_line_stop, clamped_array_pos_rx_stop, y_axis_line_start, array_pos_tx)
-                    If plot_data.up_scan_data_in_bits(beam_number) = False And beam_number >= 0 And beam_number < (number_of_beams - 1) Then g_image.DrawLine(Pen_blocked, y_axis_line_stop, clamped_array_pos_rx_stop, y_axis_line_start, array_pos_tx)
+                    If plot_data.up_scan_data_in_bits(beam_number) = True And beam_number >= 0 And beam_number < (number_of_beams - 1) Then g_image.DrawLine(Pen_made, y_axis_line_stop, next_beam_pos, y_axis_line_start, array_pos_tx)
+                    If plot_data.up_scan_data_in_bits(beam_number) = False And beam_number >= 0 And beam_number < (number_of_beams - 1) Then g_image.DrawLine(Pen_blocked, y_axis_line_stop, next_beam_pos, y_axis_line_start, array_pos_tx)
 
                 End If
                 ' The straight beam is drawn after the crossed beams so that it lies on top of
@@ -435,7 +434,7 @@ Partial Public Class Mainform
         'This sub routine is used to market the data from one thread to another  so that a Background worker thread cann send information using a marshalled call to the sub routine.
 
         ' This is an MSDN Sanctioned method of passing data to the forms control
-        draw_data_plot_buffer_Parrel_scan_Marshal1 = New draw_data_plot_buffer_Parrel_scan_MarshalDelegate(AddressOf draw_data_plot_process_parrel_scan_)
+        draw_data_plot_buffer_Parrel_scan_Marshal1 = New draw_data_plot_buffer_Parrel_scan_MarshalDelegate(AddressOf draw_data_plot_process_parrel_scan)
         ' Invoke expects its arguments in an object array, one element per delegate parameter.
         Dim o(0) As Object
         o(0) = plot_data
@@ -448,10 +447,10 @@ Partial Public Class Mainform
         Catch ex As Exception
         End Try
     End Sub
-    Public Sub draw_data_plot_process_parrel_scan_(ByVal plot_data As util_Modbus_read_data_structure) ' local variable that are to be saved between calls to this sub . (not overwritten)
+    Public Sub draw_data_plot_process_parrel_scan(ByVal plot_data As util_Modbus_read_data_structure) ' local variable that are to be saved between calls to this sub . (not overwritten)
         Application.DoEvents()
 
-        Dim motion_detected As Boolean = False
+        Dim arrays_identical As Boolean = False
         ' The first successful pass has no earlier read to compare against, so it stores the data
         ' and draws it unconditionally.
         If light_curtain_beam_data_registers_previous_read.Modbus_read_data_successful = False Then
@@ -463,11 +462,11 @@ Partial Public Class Mainform
             If background_work_data_pump_read_light_curtain.blanking_data_updated = False Then  'look at this to ensure it is doing what is intilded
                 ' false equals the data change blank is not being made and slecion and diplay needs checking
 
-                motion_detected = check_data_array_for_change_in_settings(light_curtain_beam_data_registers, light_curtain_beam_data_registers_previous_read, "draw_data_plot_process")
+                arrays_identical = check_data_arrays_identical(light_curtain_beam_data_registers, light_curtain_beam_data_registers_previous_read, "draw_data_plot_process")
 
                 light_curtain_beam_data_registers_previous_read = light_curtain_beam_data_registers
                 light_curtain_beam_data_registers = plot_data  '                      ' saves the current data plotted in a form that uses is global and accesible
-                If motion_detected = False Then draw_data_plot_parrel_scan_update(light_curtain_beam_data_registers)
+                If arrays_identical = False Then draw_data_plot_parrel_scan_update(light_curtain_beam_data_registers)
             End If
             ' When the settings flag is set, both held reads move on and the plot is redrawn
             ' without a comparison. The flag is then cleared.
@@ -503,9 +502,9 @@ Partial Public Class Mainform
         Dim i As Integer = 0  ' loop counter
         Dim read_byte As Byte
         Dim byte_to_Bool_array As BitArray
-        Dim byte_to_Bool_array_stringy As String = ""
+        Dim bits_debug_text As String = ""
 
-        Dim read_byte_i As Integer = 0
+        Dim bit_index As Integer = 0
         Dim total_number_of_beams As Integer
         Dim byte_array_length As Integer = 0
         '*************rectifing changed to a 16 channel at a time data transfer ******************
@@ -518,7 +517,7 @@ Partial Public Class Mainform
 
         Dim message_text As String = ""
 
-        Dim byte_to_bool_val As Integer = 0 ' counts the bytes converted from the read data array
+        Dim byte_index As Integer = 0 ' counts the bytes converted from the read data array
         If debug Then Trace.WriteLine(" number of beams = " & Str(plot_beam_data_array.data_array.Length))
         ' A short packet or a failed read goes to the error path instead of being partly decoded.
         If (read_data.data_array.Length >= byte_array_length And read_data.Modbus_read_data_successful) Then  ' readbyte Array is the byte read value arrya the data array is the bollean value array.
@@ -526,26 +525,26 @@ Partial Public Class Mainform
             ' byte to boolean array conversion
 
             i = 0
-            For byte_to_bool_val = 0 To (byte_array_length - 1)  ' this is the loop for translation read_byte is the incoming byte from the comms port
-                byte_to_Bool_array = byte8_to_boolean_array_MSB_last_bit(sequential_lookup_to_byte(read_data.data_array(byte_to_bool_val))) 'convert byte value to set 8 boolean values in an array boolean_array. 
+            For byte_index = 0 To (byte_array_length - 1)  ' this is the loop for translation read_byte is the incoming byte from the comms port
+                byte_to_Bool_array = byte8_to_boolean_array_MSB_last_bit(sequential_lookup_to_byte(read_data.data_array(byte_index))) 'convert byte value to set 8 boolean values in an array boolean_array. 
 
-                read_byte_i = 0 ' reset bollean_array_inc so that the new boolean data can go directly alongside, it enables it to follow on from the values set 
-                If debug Then Trace.Write(Str(read_data.data_array(byte_to_bool_val)) & " , ")
+                bit_index = 0 ' reset bollean_array_inc so that the new boolean data can go directly alongside, it enables it to follow on from the values set 
+                If debug Then Trace.Write(Str(read_data.data_array(byte_index)) & " , ")
                 ' Do...Loop Until tests after the body, so each byte after the last beam still
                 ' copies one bit. The index still stays below byte_array_length*8.
                 Do
-                    plot_beam_data_array.data_array(i) = byte_to_Bool_array(read_byte_i)
+                    plot_beam_data_array.data_array(i) = byte_to_Bool_array(bit_index)
 
-                    If debug Then byte_to_Bool_array_stringy = byte_to_Bool_array_stringy & " " & Str(plot_beam_data_array.data_array(i))
+                    If debug Then bits_debug_text = bits_debug_text & " " & Str(plot_beam_data_array.data_array(i))
                     i = i + 1
-                    read_byte_i = read_byte_i + 1
-                Loop Until i >= background_work_data_pump_read_light_curtain.number_of_beam_on_light_curtain Or read_byte_i >= 8
+                    bit_index = bit_index + 1
+                Loop Until i >= background_work_data_pump_read_light_curtain.number_of_beam_on_light_curtain Or bit_index >= 8
 
                 If debug Then
-                    message_text = "Position i = " & Str(byte_to_bool_val) & " Data byte " & Str(read_data.data_array(byte_to_bool_val)) & " Position in byte read_byte_i = " & Str(read_byte_i)
-                    message_text = message_text & " Beam array Index = " & Str(i) & " Beam " & byte_to_Bool_array_stringy
+                    message_text = "Position i = " & Str(byte_index) & " Data byte " & Str(read_data.data_array(byte_index)) & " Position in byte read_byte_i = " & Str(bit_index)
+                    message_text = message_text & " Beam array Index = " & Str(i) & " Beam " & bits_debug_text
                     Trace.WriteLine(message_text)
-                    byte_to_Bool_array_stringy = ""
+                    bits_debug_text = ""
                 End If
             Next
 

@@ -79,15 +79,15 @@ Partial Public Class Mainform
     ''' successful read behind current, and a failed read leaves both untouched.
     ''' </summary>
     Public Sub blanking_data_buffer_process(blanking_data As util_Modbus_read_data_structure)
-        Dim error_array_changed_flag As Boolean = False
+        Dim arrays_identical As Boolean = False
         Dim error_array_retrys_index As Integer = 0
         If blanking_data.Modbus_read_data_successful = True Then
             light_curtain_blanking_registers_previous_read = light_curtain_blanking_registers
             light_curtain_blanking_registers = blanking_data
             ' shown only when it changed (False = not identical), so the polling does not overwrite a
             ' blanking text the user is editing in RTB_blanking
-            error_array_changed_flag = check_data_array_for_change_in_settings(light_curtain_blanking_registers, light_curtain_blanking_registers_previous_read, "blanking_data_buffer_process")
-            If error_array_changed_flag = False Then light_curtain_blanking_settings_buffer_update(light_curtain_blanking_registers)
+            arrays_identical = check_data_arrays_identical(light_curtain_blanking_registers, light_curtain_blanking_registers_previous_read, "blanking_data_buffer_process")
+            If arrays_identical = False Then light_curtain_blanking_settings_buffer_update(light_curtain_blanking_registers)
         End If
     End Sub
 
@@ -107,7 +107,7 @@ Partial Public Class Mainform
     End Sub
 
     Public Sub Output_status_buffer_process(Output_status As util_Modbus_read_data_structure)
-        Dim error_array_changed_flag As Boolean = False
+        Dim arrays_identical As Boolean = False
         ' While the stored previous read is unsuccessful, every call seeds both stores and
         ' draws without comparing. A failed incoming read stored here keeps this branch
         ' active.
@@ -118,12 +118,12 @@ Partial Public Class Mainform
         Else
             ' The incoming read is compared with the stored one and drawn when it differs,
             ' because True here means identical.
-            error_array_changed_flag = check_data_array_for_change_in_settings(Output_status, Output_status_registers, "Output_status_buffer_process")
+            arrays_identical = check_data_arrays_identical(Output_status, Output_status_registers, "Output_status_buffer_process")
             ' The order matters: the current value moves into previous before the incoming
             ' read replaces current, so the two stores stay one read apart.
             Output_status_registers_previous_read = Output_status_registers
             Output_status_registers = Output_status
-            If error_array_changed_flag = False Then
+            If arrays_identical = False Then
                 Output_status_display_update(Output_status_registers)
             End If
         End If
@@ -184,7 +184,7 @@ Partial Public Class Mainform
     End Sub
 
     Public Sub light_curtain_settings_buffer_process(light_curtain_settings As util_Modbus_read_data_structure, graphic_debug_op As Boolean)
-        Dim error_array_changed_flag As Boolean = False
+        Dim arrays_identical As Boolean = False
         Dim debug_on As Boolean = False
         Dim first_run_scan As Boolean
         ' The worker's first_scan flag is consulted only until the fast first pass has
@@ -200,18 +200,13 @@ Partial Public Class Mainform
                 light_curtain_settings_registers_read = light_curtain_settings
                 ' The previous-read store is initialised before the loop so each entry has a
                 ' baseline to be checked against.
-                initialise_light_curtain_settings_registers_previous_read(settings_offset_index_from_base_address_in_registers)
+                initialise_light_curtain_settings_registers_previous_read(settings_offset_index_from_base_address_in_bytes)
                 Dim i As Integer
                 ' The loop indexes entries 0 to 51 directly, so
                 ' light_curtain_settings_array_data must hold at least 52 entries.
                 For i = 0 To 51    ' Adjust to you wanted to check range.
-                    Dim data_holder As util_light_curtain_settings_array_data_structure
-                    data_holder.address = light_curtain_settings_array_data(i).address
-                    data_holder.number_of_bytes = light_curtain_settings_array_data(i).number_of_bytes
-                    data_holder.update_case_number = light_curtain_settings_array_data(i).update_case_number
-                    data_holder.fromFirmwareVersionNumber = light_curtain_settings_array_data(i).fromFirmwareVersionNumber
-                    If debug_on = True Then Trace.WriteLine("F-RUN: index : " & Str(i) & " address : " & Str(data_holder.address) & " Num bytes : " & Str(data_holder.number_of_bytes) & " case number : " & data_holder.update_case_number.ToString)
-                    case_selection_for_update(data_holder, light_curtain_settings, light_curtain_settings_registers_previous_read_read(), first_run_scan, graphic_debug_op)
+                    If debug_on = True Then Trace.WriteLine("F-RUN: index : " & Str(i) & " address : " & Str(light_curtain_settings_array_data(i).address) & " Num bytes : " & Str(light_curtain_settings_array_data(i).number_of_bytes) & " case number : " & light_curtain_settings_array_data(i).update_case_number.ToString)
+                    case_selection_for_update(light_curtain_settings_array_data(i), light_curtain_settings, light_curtain_settings_registers_previous_read_read(), first_run_scan, graphic_debug_op)
                 Next i
                 ' Previous is written only after all 52 entries are processed, so every entry
                 ' sees the same pre-update baseline.
@@ -240,10 +235,10 @@ Partial Public Class Mainform
                     light_curtain_settings_buffer_update(light_curtain_settings_registers_read, light_curtain_settings_registers_previous_read_read(), True, graphic_debug_op)
                 Else
                     light_curtain_settings_registers_read = light_curtain_settings
-                    error_array_changed_flag = check_data_array_for_change_in_settings(light_curtain_settings_registers_read, light_curtain_settings_registers_previous_read_read(), "light_curtain_settings_buffer_process")
+                    arrays_identical = check_data_arrays_identical(light_curtain_settings_registers_read, light_curtain_settings_registers_previous_read_read(), "light_curtain_settings_buffer_process")
                     ' False from the check means the arrays differ, so only then are the
                     ' settings redrawn, with the False flag.
-                    If error_array_changed_flag = False Then
+                    If arrays_identical = False Then
                         If debug_on = True Then
                             change_check_counter = change_check_counter + 1
                             Trace.WriteLine("Checking new light_curtain_settings for changes : Changes Found" & Str(change_check_counter))
@@ -297,12 +292,12 @@ Partial Public Class Mainform
 
     Public Sub Analogue_output_read_back_value_accepted(value As Integer)
         Dim analogue_max As Integer
-        Dim BC_counter_of_green_bar As Single
+        Dim fraction_of_full_scale As Single
         ' The read-back value is capped at 1150 before any scaling.
         If value > 1150 Then value = 1150
         If RB_AN_op_yes.Checked = True Then
             analogue_max = 0
-            BC_counter_of_green_bar = 0
+            fraction_of_full_scale = 0
             ' The beam count and both modes are read under the same lock the worker uses, so
             ' they come from one consistent state.
             SyncLock background_work_data_pump_read_light_curtain
@@ -312,21 +307,21 @@ Partial Public Class Mainform
                     ' beams the divisor is 31: a value of 31 gives 1.0, shown as 10.000 Volts
                     ' or 20.000 mA. In parallel mode with 16 beams, a value of 8 gives 0.5,
                     ' shown as 5.000 Volts or 12.000 mA.
-                    BC_counter_of_green_bar = (value / ((analogue_max * 2) - 1))
+                    fraction_of_full_scale = (value / ((analogue_max * 2) - 1))
                 Else
                     ' The / operator does floating-point division on these Integers, so a beam
                     ' count of 0 yields infinity or NaN instead of an exception.
-                    BC_counter_of_green_bar = value / (analogue_max)
+                    fraction_of_full_scale = value / (analogue_max)
                 End If
 
                 Select Case background_work_data_pump_read_light_curtain.analogue_port_mode
                     Case backgroundworker_varables_for_light_curtain_class.port_mode.Voltage
                         ' Voltage output scales 0 to 1 onto 0 to 10 V.
-                        LB_analogue_op.Text = " " & Str(value) & " " & zalbefen_langauge.comms_text_77 & " : " & (10 * BC_counter_of_green_bar).ToString("N3") & " Volts "
+                        LB_analogue_op.Text = " " & Str(value) & " " & zalbefen_langauge.comms_text_77 & " : " & (10 * fraction_of_full_scale).ToString("N3") & " Volts "
                     Case backgroundworker_varables_for_light_curtain_class.port_mode.current
                         ' Current output scales 0 to 1 onto 4 to 20 mA, so a value of 0 still
                         ' shows 4.000 mA.
-                        LB_analogue_op.Text = " " & Str(value) & " " & zalbefen_langauge.comms_text_77 & " : " & ((16 * BC_counter_of_green_bar) + 4).ToString("N3") & " mA "
+                        LB_analogue_op.Text = " " & Str(value) & " " & zalbefen_langauge.comms_text_77 & " : " & ((16 * fraction_of_full_scale) + 4).ToString("N3") & " mA "
                 End Select
 
             End SyncLock
@@ -397,15 +392,15 @@ Partial Public Class Mainform
 #Region "Dump of Buffer data into Strings"
 
     ''' <summary>
-    ''' Despite its name, this returns True when the two arrays are equal. It returns False when
+    ''' This returns True when the two arrays are equal. It returns False when
     ''' any byte differs or the lengths differ. Callers treat False as "settings changed".
     ''' </summary>
-    Private Function check_data_array_for_change_in_settings(current_array As util_Modbus_read_data_structure, previous_array As util_Modbus_read_data_structure, case_type As String) As Boolean
-        Dim bypass_normal_decision As Boolean = False
+    Private Function check_data_arrays_identical(current_array As util_Modbus_read_data_structure, previous_array As util_Modbus_read_data_structure, case_type As String) As Boolean
+        Dim trace_comparison As Boolean = False
         Dim data_arrays_identical As Boolean = False
         Dim byte_count As Integer = 0
         Dim debug_dump As String = Chr(10) & " check_data_array_for_change_in_settings : 10 bytes in hex per line : Current--Green ! Previous-red ||" & Chr(10)
-        If bypass_normal_decision = True Then
+        If trace_comparison = True Then
             debug_dump = debug_dump & " Current array of data contains : " & Str(current_array.data_array.Length) & " of bytes " & Chr(10)
             debug_dump = debug_dump & " Previous array of data contains : " & Str(previous_array.data_array.Length) & " of bytes " & Chr(10)
         End If
@@ -413,7 +408,7 @@ Partial Public Class Mainform
         ' count as changed.
         If current_array.data_array.Length = previous_array.data_array.Length Then
             For byte_count = 0 To current_array.data_array.Length - 1
-                If bypass_normal_decision = True Then
+                If trace_comparison = True Then
                     If byte_count = 0 Then debug_dump = debug_dump & " Byte count : " & "0" & " * "
                     If (byte_count Mod 10 = 0) And (byte_count > 0) Then If byte_count > 9 Then debug_dump = debug_dump & "#" & Chr(10) & " Byte count : " & Str(byte_count) & " * "
                     debug_dump = debug_dump & " : " & Hex2digit(current_array.data_array(byte_count))
@@ -427,12 +422,12 @@ Partial Public Class Mainform
                     Exit For
                 End If
             Next byte_count
-            If bypass_normal_decision = True Then
+            If trace_comparison = True Then
                 If case_type = "light_curtain_settings_buffer_process" And data_arrays_identical = False Then Trace.WriteLine(debug_dump & Chr(10) & "Comparison result" & Str(data_arrays_identical))
             End If
             Return data_arrays_identical
         Else
-            If bypass_normal_decision = True Then
+            If trace_comparison = True Then
                 debug_dump = debug_dump & "Current array and previous array not the same lenght " & Chr(10)
                 Trace.WriteLine(debug_dump)
             End If
@@ -440,8 +435,8 @@ Partial Public Class Mainform
         End If
     End Function
 
-    Private Function light_curtain_settings_registers_previous_read_dump_data_() As String
-        Dim bypass_normal_decision As Boolean = False
+    Private Function light_curtain_settings_registers_previous_read_dump_data() As String
+        Dim trace_comparison As Boolean = False
         Dim byte_count As Integer = 0
         Dim setting_data_temp As util_Modbus_read_data_structure
         Dim debug_dump As String = Chr(10) & " check_data_array_for_change_in_settings : 10 bytes in hex per line : Current--Green ! Previous-red ||" & Chr(10)
@@ -461,23 +456,23 @@ Partial Public Class Mainform
     ''' difference. Empty arrays count as identical because data_arrays_identical starts True.
     ''' </summary>
     Private Function check_beam_array_for_change_in_settings(current_array As util_light_curtain_beam_data_array_structure, previous_array As util_light_curtain_beam_data_array_structure) As Boolean
-        Dim bypass_normal_decision As Boolean = False
+        Dim trace_comparison As Boolean = False
         Dim data_arrays_identical As Boolean = True
         Dim byte_count As Integer
         Dim debug_dump As String = Chr(10) & " check_data_array_for_change_in_settings : 5 bytes in hex per line : Current--Green : Previous-red" & Chr(10) & Chr(10)
-        If bypass_normal_decision = True Then
+        If trace_comparison = True Then
             Debug_results_form.Show()
             debug_dump = debug_dump & " Current array of data contains : " & Str(current_array.data_array.Length) & " of bytes "
         End If
         If current_array.data_array.Length = previous_array.data_array.Length Then
-            If bypass_normal_decision = True Then
+            If trace_comparison = True Then
                 debug_dump = debug_dump & " Byte count : " & Str(byte_count) & " * "
                 debug_output_pushed_no_new_line(Color.Green, debug_dump)
                 Application.DoEvents()
                 debug_dump = ""
             End If
             For byte_count = 0 To current_array.data_array.Length - 1
-                If bypass_normal_decision = True Then
+                If trace_comparison = True Then
                     If (byte_count Mod 10 = 0) And (byte_count > 1) Then
                         debug_output_pushed_no_new_line(Color.Green, Chr(10))
                         debug_dump = debug_dump & " Byte count : " & Str(byte_count) & " * "
@@ -497,13 +492,13 @@ Partial Public Class Mainform
                     Exit For
                 End If
             Next byte_count
-            If bypass_normal_decision = True Then
+            If trace_comparison = True Then
                 debug_output_pushed(Color.DarkRed, Chr(10) & "Comparison result" & Str(data_arrays_identical) & Chr(10) & Chr(10))
                 If data_arrays_identical = False Then Debugger.Break()
             End If
             Return data_arrays_identical
         Else
-            If bypass_normal_decision = True Then
+            If trace_comparison = True Then
                 debug_dump = debug_dump & "Current array and previous array not the same lenght " & Chr(10)
                 debug_output_pushed(Color.Green, debug_dump)
             End If
@@ -512,17 +507,17 @@ Partial Public Class Mainform
     End Function
 
     ''' <summary>
-    ''' This returns the opposite sense to check_data_array_for_change_in_settings: True means
+    ''' This returns the opposite sense to check_data_arrays_identical: True means
     ''' the cross beam data changed or a length differs, and False means all three scans match.
     ''' </summary>
     Private Function check_data_array_for_change_in_cross_beam_settings(current_array As cross_beam_data_class.cross_beam_data_struc, previous_array As cross_beam_data_class.cross_beam_data_struc, case_type As String) As Boolean
-        Dim bypass_normal_decision As Boolean = False
+        Dim trace_comparison As Boolean = False
         Dim data_arrays_identical As Boolean = False
         ' Tracing switches on only when the caller passes this exact case name.
-        If case_type = "light_curtain_settings_buffer_process" Then bypass_normal_decision = True
+        If case_type = "light_curtain_settings_buffer_process" Then trace_comparison = True
         Dim byte_count As Integer = 0
         Dim debug_dump As String = Chr(10) & " check_data_array_for_change_in_settings : 10 bytes in hex per line : Current--Green ! Previous-red ||" & Chr(10)
-        If bypass_normal_decision = True Then
+        If trace_comparison = True Then
             debug_dump = debug_dump & " Current array of data contains : " & Str(current_array.parrel_scan_data_in_bytes.Length) & " of bytes " & Chr(10)
             debug_dump = debug_dump & " Previous array of data contains : " & Str(previous_array.parrel_scan_data_in_bytes.Length) & " of bytes " & Chr(10)
         End If
@@ -532,49 +527,49 @@ Partial Public Class Mainform
             If current_array.down_scan_data_in_bytes.Length = previous_array.down_scan_data_in_bytes.Length Then
                 If current_array.up_scan_data_in_bytes.Length = previous_array.up_scan_data_in_bytes.Length Then
                     data_arrays_identical = True
-                    If bypass_normal_decision = True Then Trace.WriteLine(debug_dump)
+                    If trace_comparison = True Then Trace.WriteLine(debug_dump)
                     ' Empty scan arrays skip the loop and leave data_arrays_identical True, so
                     ' they count as unchanged.
                     For byte_count = 0 To current_array.parrel_scan_data_in_bytes.Length - 1
                         If current_array.parrel_scan_data_in_bytes(byte_count) = previous_array.parrel_scan_data_in_bytes(byte_count) Then
                             data_arrays_identical = True
                         Else
-                            If bypass_normal_decision = True Then Trace.WriteLine("Beam : " & Str(byte_count + 1) & " : Parrell Scan Do not match")
+                            If trace_comparison = True Then Trace.WriteLine("Beam : " & Str(byte_count + 1) & " : Parrell Scan Do not match")
                             data_arrays_identical = False
                             Exit For
                         End If
                         If current_array.down_scan_data_in_bytes(byte_count) = previous_array.down_scan_data_in_bytes(byte_count) Then
                             data_arrays_identical = True
                         Else
-                            If bypass_normal_decision = True Then Trace.WriteLine("Beam : " & Str(byte_count + 1) & " : Down Scan Do not match")
+                            If trace_comparison = True Then Trace.WriteLine("Beam : " & Str(byte_count + 1) & " : Down Scan Do not match")
                             data_arrays_identical = False
                             Exit For
                         End If
                         If current_array.up_scan_data_in_bytes(byte_count) = previous_array.up_scan_data_in_bytes(byte_count) Then
                             data_arrays_identical = True
                         Else
-                            If bypass_normal_decision = True Then Trace.WriteLine("Beam : " & Str(byte_count + 1) & " : UP Scan Do not match")
+                            If trace_comparison = True Then Trace.WriteLine("Beam : " & Str(byte_count + 1) & " : UP Scan Do not match")
                             data_arrays_identical = False
                             Exit For
                         End If
                     Next byte_count
                     Return Not (data_arrays_identical)
                 Else
-                    If bypass_normal_decision = True Then
+                    If trace_comparison = True Then
                         debug_dump = debug_dump & "Current  and previous up_scan_data_in_bytes arrays are not the same length " & Chr(10)
                         Trace.WriteLine(debug_dump)
                     End If
                     Return True
                 End If
             Else
-                If bypass_normal_decision = True Then
+                If trace_comparison = True Then
                     debug_dump = debug_dump & "Current  and previous down_scan_data_in_bytes arrays are not the same length " & Chr(10)
                     Trace.WriteLine(debug_dump)
                 End If
                 Return True
             End If
         Else
-            If bypass_normal_decision = True Then
+            If trace_comparison = True Then
                 debug_dump = debug_dump & "Current  and previous parrel_scan_data_in_bytes arrays are not the same length " & Chr(10)
                 Trace.WriteLine(debug_dump)
             End If
@@ -669,8 +664,8 @@ Partial Public Class Mainform
                     ' 1 selects parallel and 2 selects cross beam; any other byte leaves the
                     ' mode unchanged. CByte throws OverflowException for values outside 0 to
                     ' 255.
-                    If CByte(value) = 1 Then background_work_data_pump_read_light_curtain.beam_scan_mode = backgroundworker_varables_for_light_curtain_class.scan_type.parralel
-                    If CByte(value) = 2 Then background_work_data_pump_read_light_curtain.beam_scan_mode = backgroundworker_varables_for_light_curtain_class.scan_type.cross_beam
+                    If CByte(value) = scan_type.parralel Then background_work_data_pump_read_light_curtain.beam_scan_mode = backgroundworker_varables_for_light_curtain_class.scan_type.parralel
+                    If CByte(value) = scan_type.cross_beam Then background_work_data_pump_read_light_curtain.beam_scan_mode = backgroundworker_varables_for_light_curtain_class.scan_type.cross_beam
             End Select
         End SyncLock
     End Sub
