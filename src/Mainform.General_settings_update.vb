@@ -4,15 +4,6 @@ Imports System.Runtime.InteropServices
 Partial Public Class Mainform
     Inherits System.Windows.Forms.Form
 
-#Region "Graphics"
-#End Region
-#Region "Light curtain"
-
-
-
-#End Region
-
-
 #Region "general settings Modbus  "
     ''' <summary>
     ''' This is the entry point for a user setting change. While the curtain is running, the write
@@ -86,10 +77,10 @@ Partial Public Class Mainform
                     ' After the write, the background reader is told the new mode. The parallel
                     ' beam data is then read and plotted once under the port lock, so the plot
                     ' does not wait for the next background cycle.
-                    Case 1
+                    Case scan_type.parralel
                         'Call function to write data to the modbus. 1. address 2. data 3.new value
                         'If it is a sigle byte we have it in low byte only
-                        write_one_register_to_the_modbus(modbus_address, high_byte, 1)
+                        write_one_register_to_the_modbus(modbus_address, high_byte, scan_type.parralel)
 
                         'Now since we have changed scan mode we will have to trigger a read of the new data
                         'to the background worker responsible for reading data before user changes the mode.
@@ -102,8 +93,8 @@ Partial Public Class Mainform
                         End SyncLock
                     ' The cross-beam path reads the cross-scan data instead. It leaves
                     ' light_curtain_beam_data_registers_previous_read as it is.
-                    Case 2
-                        write_one_register_to_the_modbus(modbus_address, high_byte, 2)
+                    Case scan_type.cross_beam
+                        write_one_register_to_the_modbus(modbus_address, high_byte, scan_type.cross_beam)
 
                         'Now since we have changed scan mode we will have to trigger a read of the new data
                         'to the background worker responsible for reading data before user changes the mode.
@@ -120,38 +111,36 @@ Partial Public Class Mainform
             ' The new value is the low byte. The high byte of the same register is kept from the
             ' cache.
             Case util_bit_setting_description.Automatic_gain_level_changed
-                modbus_address = Me.light_curtain_settings_processed.Gain_setting_manual_level.MODBUS_address
                 ' value must be 0 to 255. With the default overflow checks, a larger UInt16 throws
                 ' an OverflowException when converted to Byte.
                 low_byte = value
                 high_byte = Me.light_curtain_settings_registers_read.data_array(light_curtain_settings_processed.Gain_setting_manual_level.byte_index_from_settings_base_address)
-                write_one_register_to_the_modbus(modbus_address, high_byte, low_byte)
+                write_one_register_to_the_modbus(Me.light_curtain_settings_processed.Gain_setting_manual_level.MODBUS_address, high_byte, low_byte)
             ' Here the new value is the high byte and the low byte is kept. It also must fit in 0
             ' to 255.
             Case util_bit_setting_description.Manual_gain_level_changed
 
-                modbus_address = Me.light_curtain_settings_processed.Gain_setting_8_Bits_Auto_gain_level.MODBUS_address
                 high_byte = value
                 low_byte = Me.light_curtain_settings_registers_read.data_array(light_curtain_settings_processed.Gain_setting_8_Bits_Auto_gain_level.byte_index_from_settings_base_address)
-                write_one_register_to_the_modbus(modbus_address, high_byte, low_byte)
+                write_one_register_to_the_modbus(Me.light_curtain_settings_processed.Gain_setting_8_Bits_Auto_gain_level.MODBUS_address, high_byte, low_byte)
 
             ' Each flag setting rebuilds the settings words from the cache with one bit changed
             ' and writes them back. The other bits are sent as last read.
             Case util_bit_setting_description.Dark_mode_or_light_mode
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Dark_mode_or_light_mode, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Dark_mode_or_light_mode, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Dark_mode_or_light_mode, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Dark_mode_or_light_mode, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Dark_mode_or_light_mode", value)
                 End Select
             Case util_bit_setting_description.Hole_detection__Invert_beam_data
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Hole_detection__Invert_beam_data, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Hole_detection__Invert_beam_data, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Hole_detection__Invert_beam_data, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Hole_detection__Invert_beam_data, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Dark_mode_or_light_mode", value)
                 End Select
@@ -160,18 +149,18 @@ Partial Public Class Mainform
 
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Gain_mode_or_Auto_gain, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Gain_mode_or_Auto_gain, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Gain_mode_or_Auto_gain, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Gain_mode_or_Auto_gain, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Dark_mode_or_light_mode", value)
                 End Select
             Case util_bit_setting_description.Measure_blanking_data__zero_if_read__Can_only_be_set
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Measure_blanking_data__zero_if_read__Can_only_be_set, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Measure_blanking_data__zero_if_read__Can_only_be_set, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Measure_blanking_data__zero_if_read__Can_only_be_set, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Measure_blanking_data__zero_if_read__Can_only_be_set, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Dark_mode_or_light_mode", value)
                 End Select
@@ -186,10 +175,10 @@ Partial Public Class Mainform
             Case util_bit_setting_description.Measure_size_of_minimnum_coherent_detection_area_in_beam_count
                 'To achieve this we will send a new setting as the setting updating by the settings registers 
                 'that will trigger the Logic role that is designed to handel this type of checks and automations.
-                write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Measure_size_of_minimnum_coherent_detection_area_in_beam_count, True))
+                write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Measure_size_of_minimnum_coherent_detection_area_in_beam_count, True))
             ' The value is ignored here as well, and the bit is always written True.
             Case util_bit_setting_description.Blanking_data_measured_and_stored_at_start_up
-                write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Blanking_data_measured_and_stored_at_start_up, True))
+                write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Blanking_data_measured_and_stored_at_start_up, True))
             ' The full 16-bit value goes out as one register, high byte first. For example, 1000
             ' (0x03E8) is sent as 0x03 and then 0xE8. The same split is used for every 16-bit
             ' setting below.
@@ -201,9 +190,9 @@ Partial Public Class Mainform
             Case util_bit_setting_description.Analogue_output_enabled
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Analogue_output_enabled, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Analogue_output_enabled, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Analogue_output_enabled, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Analogue_output_enabled, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Analogue_output_enabled", value)
                 End Select
@@ -211,9 +200,9 @@ Partial Public Class Mainform
             Case util_bit_setting_description.Analogue_output_voltage_mode_0_or_current_mode_1
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Analogue_output_voltage_mode_0_or_current_mode_1, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Analogue_output_voltage_mode_0_or_current_mode_1, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Analogue_output_voltage_mode_0_or_current_mode_1, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Analogue_output_voltage_mode_0_or_current_mode_1, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Analogue_output_current_mode_0_or_voltage_mode_1", value)
                 End Select
@@ -223,9 +212,9 @@ Partial Public Class Mainform
 
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Analogue_output_forced_to_a_set_value, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Analogue_output_forced_to_a_set_value, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Analogue_output_forced_to_a_set_value, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Analogue_output_forced_to_a_set_value, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Analogue_output_forced_to_a_set_value", value)
                 End Select
@@ -244,9 +233,9 @@ Partial Public Class Mainform
             Case util_bit_setting_description.Output_1_processing_enabled
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_1_processing_enabled, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_1_processing_enabled, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_1_processing_enabled, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_1_processing_enabled, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Output_1_processing_enabled", value)
                 End Select
@@ -254,9 +243,9 @@ Partial Public Class Mainform
             Case util_bit_setting_description.Output_1_forced
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_1_forced, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_1_forced, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_1_forced, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_1_forced, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Output_1_forced", value)
                 End Select
@@ -264,9 +253,9 @@ Partial Public Class Mainform
             Case util_bit_setting_description.Output_1_forced_high_low
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_1_forced_high_low, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_1_forced_high_low, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_1_forced_high_low, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_1_forced_high_low, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Output_1_forced_high_low", value)
                 End Select
@@ -310,19 +299,17 @@ Partial Public Class Mainform
             ' and the on delay the low byte. Changing one copies the other from the cache. value
             ' must fit in 0 to 255.
             Case util_bit_setting_description.Digital_op_ch_1_on_delay_8_bit
-                modbus_address = light_curtain_settings_processed.Channel_1_on_delay.MODBUS_address
                 high_byte = light_curtain_settings_registers_read.data_array(light_curtain_settings_processed.Channel_1_off_delay.byte_index_from_settings_base_address)
                 low_byte = value
-                write_one_register_to_the_modbus(modbus_address, high_byte, low_byte)
+                write_one_register_to_the_modbus(light_curtain_settings_processed.Channel_1_on_delay.MODBUS_address, high_byte, low_byte)
 
             ' The off delay is the new high byte, and the on delay is kept from the cache as the
             ' low byte.
             Case util_bit_setting_description.Digital_op_ch_1_off_delay_8_bit
-                modbus_address = light_curtain_settings_processed.Channel_1_off_delay.MODBUS_address
 
                 high_byte = value
                 low_byte = light_curtain_settings_registers_read.data_array(light_curtain_settings_processed.Channel_1_on_delay.byte_index_from_settings_base_address)
-                write_one_register_to_the_modbus(modbus_address, high_byte, low_byte)
+                write_one_register_to_the_modbus(light_curtain_settings_processed.Channel_1_off_delay.MODBUS_address, high_byte, low_byte)
 
 
             Case util_bit_setting_description.Digital_op_ch_1_Mode
@@ -334,27 +321,27 @@ Partial Public Class Mainform
             Case util_bit_setting_description.Output_2_processing_enabled
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_2_processing_enabled, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_2_processing_enabled, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_2_processing_enabled, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_2_processing_enabled, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Output_2_processing_enabled", value)
                 End Select
             Case util_bit_setting_description.Output_2_forced
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_2_forced, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_2_forced, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_2_forced, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_2_forced, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Output_2_forced", value)
                 End Select
             Case util_bit_setting_description.Output_2_forced_high_low
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_2_forced_high_low, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_2_forced_high_low, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_2_forced_high_low, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_2_forced_high_low, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Output_2_forced_high_low", value)
                 End Select
@@ -376,17 +363,15 @@ Partial Public Class Mainform
 
             ' The byte layout matches channel 1: the off delay is high and the on delay is low.
             Case util_bit_setting_description.Digital_op_ch_2_on_delay_8_bit
-                modbus_address = light_curtain_settings_processed.Channel_2_on_delay.MODBUS_address
                 low_byte = value
                 high_byte = light_curtain_settings_registers_read.data_array(light_curtain_settings_processed.Channel_2_off_delay.byte_index_from_settings_base_address)
-                write_one_register_to_the_modbus(modbus_address, high_byte, low_byte)
+                write_one_register_to_the_modbus(light_curtain_settings_processed.Channel_2_on_delay.MODBUS_address, high_byte, low_byte)
 
             Case util_bit_setting_description.Digital_op_ch_2_off_delay_8_bit
-                modbus_address = light_curtain_settings_processed.Channel_2_off_delay.MODBUS_address
 
                 high_byte = value
                 low_byte = light_curtain_settings_registers_read.data_array(light_curtain_settings_processed.Channel_2_on_delay.byte_index_from_settings_base_address)
-                write_one_register_to_the_modbus(modbus_address, high_byte, low_byte)
+                write_one_register_to_the_modbus(light_curtain_settings_processed.Channel_2_off_delay.MODBUS_address, high_byte, low_byte)
 
 
             Case util_bit_setting_description.Digital_op_ch_2_Mode
@@ -397,18 +382,18 @@ Partial Public Class Mainform
             Case util_bit_setting_description.Output_3_processing_enabled
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_3_processing_enabled, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_3_processing_enabled, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_3_processing_enabled, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_3_processing_enabled, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Output_3_processing_enabled", value)
                 End Select
             Case util_bit_setting_description.Output_3_forced
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_3_forced, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_3_forced, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_3_forced, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_3_forced, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Output_3_forced", value)
                 End Select
@@ -416,9 +401,9 @@ Partial Public Class Mainform
             Case util_bit_setting_description.Output_3_forced_high_low
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_3_forced_high_low, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_3_forced_high_low, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_3_forced_high_low, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_3_forced_high_low, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Output_3_forced_high_low", value)
                 End Select
@@ -440,17 +425,15 @@ Partial Public Class Mainform
                 write_one_register_to_the_modbus(light_curtain_settings_processed.Channel_3_alarm_level2.MODBUS_address, high_byte, low_byte)
 
             Case util_bit_setting_description.Digital_op_ch_3_on_delay_8_bit
-                modbus_address = light_curtain_settings_processed.Channel_3_on_delay.MODBUS_address
                 low_byte = value
                 high_byte = light_curtain_settings_registers_read.data_array(light_curtain_settings_processed.Channel_3_off_delay.byte_index_from_settings_base_address)
-                write_one_register_to_the_modbus(modbus_address, high_byte, low_byte)
+                write_one_register_to_the_modbus(light_curtain_settings_processed.Channel_3_on_delay.MODBUS_address, high_byte, low_byte)
 
             Case util_bit_setting_description.Digital_op_ch_3_off_delay_8_bit
-                modbus_address = light_curtain_settings_processed.Channel_3_off_delay.MODBUS_address
 
                 high_byte = value
                 low_byte = light_curtain_settings_registers_read.data_array(light_curtain_settings_processed.Channel_3_on_delay.byte_index_from_settings_base_address)
-                write_one_register_to_the_modbus(modbus_address, high_byte, low_byte)
+                write_one_register_to_the_modbus(light_curtain_settings_processed.Channel_3_off_delay.MODBUS_address, high_byte, low_byte)
 
 
             Case util_bit_setting_description.Digital_op_ch_3_Mode
@@ -461,27 +444,27 @@ Partial Public Class Mainform
             Case util_bit_setting_description.Output_4_processing_enabled
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_4_processing_enabled, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_4_processing_enabled, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_4_processing_enabled, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_4_processing_enabled, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Output_4_processing_enabled", value)
                 End Select
             Case util_bit_setting_description.Output_4_forced
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_4_forced, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_4_forced, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_4_forced, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_4_forced, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Output_4_forced", value)
                 End Select
             Case util_bit_setting_description.Output_4_forced_high_low
                 Select Case value
                     Case 0
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_4_forced_high_low, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_4_forced_high_low, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_4_forced_high_low, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Output_4_forced_high_low, True))
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Output_4_forced_high_low", value)
                 End Select
@@ -501,17 +484,15 @@ Partial Public Class Mainform
                 write_one_register_to_the_modbus(light_curtain_settings_processed.Channel_4_alarm_level2.MODBUS_address, high_byte, low_byte)
 
             Case util_bit_setting_description.Digital_op_ch_4_on_delay_8_bit
-                modbus_address = light_curtain_settings_processed.Channel_4_on_delay.MODBUS_address
                 low_byte = value
                 high_byte = light_curtain_settings_registers_read.data_array(light_curtain_settings_processed.Channel_4_off_delay.byte_index_from_settings_base_address)
-                write_one_register_to_the_modbus(modbus_address, high_byte, low_byte)
+                write_one_register_to_the_modbus(light_curtain_settings_processed.Channel_4_on_delay.MODBUS_address, high_byte, low_byte)
 
             Case util_bit_setting_description.Digital_op_ch_4_off_delay_8_bit
-                modbus_address = light_curtain_settings_processed.Channel_4_off_delay.MODBUS_address
 
                 high_byte = value
                 low_byte = light_curtain_settings_registers_read.data_array(light_curtain_settings_processed.Channel_4_on_delay.byte_index_from_settings_base_address)
-                write_one_register_to_the_modbus(modbus_address, high_byte, low_byte)
+                write_one_register_to_the_modbus(light_curtain_settings_processed.Channel_4_off_delay.MODBUS_address, high_byte, low_byte)
             Case util_bit_setting_description.Beam_spaceing_16_bit
 
 
@@ -535,9 +516,9 @@ Partial Public Class Mainform
                 Select Case value
                     Case 0
 
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Inversed_display_format, False))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Inversed_display_format, False))
                     Case 1
-                        write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Inversed_display_format, True))
+                        write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Inversed_display_format, True))
 
                     Case Else
                         update_general_settings_not_supported("util_bit_setting_description.Inversed_display_format", value)
@@ -577,17 +558,17 @@ Partial Public Class Mainform
                 Select Case value
                     Case 0
                         If dont_save_to_eeprom_obsolete_version = True Then
-                            write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Dont_save_to_eeprom, True))
+                            write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Dont_save_to_eeprom, True))
 
                         Else
-                            write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Dont_save_to_eeprom, False))
+                            write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Dont_save_to_eeprom, False))
                         End If
 
                     Case 1
                         If dont_save_to_eeprom_obsolete_version = True Then
-                            write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Dont_save_to_eeprom, False))
+                            write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Dont_save_to_eeprom, False))
                         Else
-                            write_general_settings_to_modbus(modbus_update_light_curtain_settings_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Dont_save_to_eeprom, True))
+                            write_general_settings_to_modbus(general_settings_with_bit_value(light_curtain_settings_registers_read, util_bit_setting_description.Dont_save_to_eeprom, True))
                         End If
 
 

@@ -7,7 +7,6 @@ Imports System.Management
 Imports System.Runtime.InteropServices
 
 Imports GartaLio.String_functions
-Imports GartaLio.debug_functions
 
 Partial Public Class Mainform
     Inherits Form
@@ -16,24 +15,23 @@ Partial Public Class Mainform
         Dim k As Integer = 0
         Dim j As Integer = 0
         Dim setting_data_array() As Byte
-        Dim first_pass As Boolean = False
+        Dim trace_enable As Boolean = False
         Dim bit_setting_descrip As String = case_details.update_case_number.ToString()
         ' These two are declared as Object so each channel's mode case can point them at its
         ' own left and right combo boxes. Calls on them such as .Items and .enabled are late
         ' bound under Option Strict Off, which is why the lower-case "enabled" still reaches
         ' the Enabled property.
-        Dim hardware_unit As Object = Nothing
-        Dim count As Object = Nothing
-        Dim inter_array_address As Integer = 0
-        Dim array As String = ""
-        Dim work_1 As Single = 0
-        Dim temp_value_1 As Boolean
-        Dim temp_value_2 As Boolean
+        Dim function_list As Object = Nothing
+        Dim comparison_list As Object = Nothing
+        Dim minimum_coherent_area_beams As Integer = 0
+        Dim scaled_level As Single = 0
+        Dim output_enabled As Boolean
+        Dim output_forced As Boolean
         ' The settings bits come from the current block. Each digital channel's mode case
         ' reads one pair of bits from it, and the pairs step by 5 per channel: 3/6, 8/11,
         ' 13/16 and 18/21. The first bit must be set and the second clear for that channel's
         ' combo boxes to be editable.
-        Dim operants As ULong = util_get_settings_bits(current_setting)
+        Dim general_settings_bits As ULong = util_get_settings_bits(current_setting)
 
         ' The buffer is reallocated on every call, and index 0 is the byte at
         ' case_details.address. A byte count of zero gives an empty array, and any case that
@@ -53,7 +51,7 @@ Partial Public Class Mainform
         End If
 
         j = 0
-        If first_pass Then
+        If trace_enable Then
             For k = case_details.address To case_details.address + case_details.number_of_bytes - 1
                 setting_data_array(j) = previous_setting.data_array(k)
                 j += 1
@@ -76,12 +74,12 @@ Partial Public Class Mainform
         ' - 1 must lie inside current_setting.data_array, or this throws.
         For k = case_details.address To case_details.address + case_details.number_of_bytes - 1
             setting_data_array(j) = current_setting.data_array(k)
-            If first_pass Then
+            If trace_enable Then
                 debug_output = debug_output + " " + fulltrim(Hex_2digit_h_block(Hex(setting_data_array(j))))
             End If
             j += 1
         Next
-        If first_pass Then
+        If trace_enable Then
             debug_output = debug_output + vbLf + vbLf
             Trace.WriteLine(debug_output)
         End If
@@ -129,12 +127,12 @@ Partial Public Class Mainform
                 ' Below 10 the text keeps Str's leading space and is cut to 4 characters, so
                 ' 20 gives 7.843137, shown as " 7.8". No whole bar value maps to exactly 10,
                 ' so one of the two branches always runs.
-                work_1 = (TBAR_manual_gain.Value) * (100 / 255)
-                If work_1 > 10 Then
-                    TB_manual_gain_level.Text = Mid(Str(CInt(work_1)), 1, 4)
+                scaled_level = (TBAR_manual_gain.Value) * (100 / 255)
+                If scaled_level > 10 Then
+                    TB_manual_gain_level.Text = Mid(Str(CInt(scaled_level)), 1, 4)
                 End If
-                If work_1 < 10 Then
-                    TB_manual_gain_level.Text = Mid(Str(work_1), 1, 4)
+                If scaled_level < 10 Then
+                    TB_manual_gain_level.Text = Mid(Str(scaled_level), 1, 4)
                 End If
 
             Case util_bit_setting_description.Automatic_gain_level_changed
@@ -147,20 +145,20 @@ Partial Public Class Mainform
                 TBAR_hystersis_level.Value = CInt(setting_data_array(0))
                 ' This maps 0..255 onto 0..35. For example, 200 gives 27.45, which is rounded
                 ' to " 27". As with the manual gain, no whole value lands on exactly 10.
-                work_1 = (TBAR_hystersis_level.Value) * (35 / 255)
+                scaled_level = (TBAR_hystersis_level.Value) * (35 / 255)
 
-                If work_1 > 10 Then
-                    TB_hystersis_level.Text = Mid(Str(CInt(work_1)), 1, 4)
+                If scaled_level > 10 Then
+                    TB_hystersis_level.Text = Mid(Str(CInt(scaled_level)), 1, 4)
                 End If
-                If work_1 < 10 Then
-                    TB_hystersis_level.Text = Mid(Str(work_1), 1, 4)
+                If scaled_level < 10 Then
+                    TB_hystersis_level.Text = Mid(Str(scaled_level), 1, 4)
                 End If
             Case util_bit_setting_description.Analogue_output_forced_value
                 ' The forced value is shown as a raw unsigned 16-bit number from 0 to 65535.
                 TB_analog_op_level.Text = fulltrim(Str(setting_data_array(0) * 256 + setting_data_array(1)))
             Case util_bit_setting_description.Analogue_output_mode_value_16_bit
-                temp_value_1 = test_if_bit_in_number_word_is_true(operants, 24)
-                temp_value_2 = test_if_bit_in_number_word_is_true(operants, 26)
+                output_enabled = test_if_bit_in_number_word_is_true(general_settings_bits, util_bit_setting_description.Analogue_output_enabled)
+                output_forced = test_if_bit_in_number_word_is_true(general_settings_bits, util_bit_setting_description.Analogue_output_forced_to_a_set_value)
 
                 ' Both bytes are clamped to the last index of their combo box, so an
                 ' out-of-range mode shows as the last entry instead of throwing. An empty
@@ -256,22 +254,22 @@ Partial Public Class Mainform
             Case util_bit_setting_description.Digital_op_ch_1_off_delay_8_bit
                 TB_DIG_1_Off_Delay.Text = fulltrim(Math.Round(setting_data_array(0) / 10, 1).ToString("F1"))
             Case util_bit_setting_description.Digital_op_ch_1_Mode
-                temp_value_1 = test_if_bit_in_number_word_is_true(operants, 3)
-                temp_value_2 = test_if_bit_in_number_word_is_true(operants, 6)
+                output_enabled = test_if_bit_in_number_word_is_true(general_settings_bits, util_bit_setting_description.Output_1_processing_enabled)
+                output_forced = test_if_bit_in_number_word_is_true(general_settings_bits, util_bit_setting_description.Output_1_forced)
 
-                hardware_unit = CBOX_Digital_1_L
-                count = CBOX_Digital_1_R
+                function_list = CBOX_Digital_1_L
+                comparison_list = CBOX_Digital_1_R
 
                 ' Each byte is clamped to the last item index so the SelectedIndex assignments
                 ' below cannot go out of range. An unknown mode shows as the last list entry.
                 ' The clamped value is written back into the buffer, so the mode tests and any
                 ' error text see the clamped byte. An empty list gives -1, which cannot be
                 ' stored in a Byte and throws OverflowException.
-                If setting_data_array(0) > (hardware_unit.Items.Count - 1) Then
-                    setting_data_array(0) = (hardware_unit.Items.Count - 1)
+                If setting_data_array(0) > (function_list.Items.Count - 1) Then
+                    setting_data_array(0) = (function_list.Items.Count - 1)
                 End If
-                If setting_data_array(1) > count.Items.Count - 1 Then
-                    setting_data_array(1) = (count.Items.Count - 1)
+                If setting_data_array(1) > comparison_list.Items.Count - 1 Then
+                    setting_data_array(1) = (comparison_list.Items.Count - 1)
                 End If
 
                 ' Modes 0, 15, 16 and 17 get a fixed layout and ignore the enable bit pair.
@@ -281,17 +279,17 @@ Partial Public Class Mainform
                 If setting_data_array(0) = 0 Or setting_data_array(0) = 15 Or setting_data_array(0) = 16 Or setting_data_array(0) = 17 Then
                     '' these settings reguire no aditonal setting of the frequency.
                     If setting_data_array(0) = 0 Then
-                        hardware_unit.SelectedIndex = CInt(setting_data_array(0))
-                        count.SelectedIndex = 0
+                        function_list.SelectedIndex = CInt(setting_data_array(0))
+                        comparison_list.SelectedIndex = 0
                         TB_DIG_1_OP_F_Val.Text = ""
                         TB_DIG_1_OP_F_Val.Enabled = False
                     End If
                     If setting_data_array(0) = 15 Then
-                        hardware_unit.SelectedIndex = CInt(setting_data_array(0))
+                        function_list.SelectedIndex = CInt(setting_data_array(0))
                         ' Mode 15 forces the right-hand combo to index 5 and the value to "1",
                         ' and then hides both. That index is not clamped, so the right-hand
                         ' list needs at least six items.
-                        count.SelectedIndex = 5
+                        comparison_list.SelectedIndex = 5
                         TB_DIG_1_OP_F_Val.Text = "1"
                         TB_DIG_1_OP_F_Val.Enabled = False
                         TB_DIG_1_OP_F_Val.Visible = False
@@ -304,7 +302,7 @@ Partial Public Class Mainform
                     ' labels appear only in mode 16. Mode 16 is the one layout that uses the
                     ' two values Val1 and Val2.
                     If setting_data_array(0) = 16 Then
-                        hardware_unit.SelectedIndex = 16
+                        function_list.SelectedIndex = 16
                         TB_DIG_1_OP_F_Val.Visible = False
                         TB_DIG_1_OP_F_Val.Enabled = False
                         TB_DIG_1_OP_F_Val1.Visible = True
@@ -321,7 +319,7 @@ Partial Public Class Mainform
                     End If
                     If setting_data_array(0) = 17 Then
                         '' these settings reguire no aditonal setting of the frequency.
-                        hardware_unit.SelectedIndex = 17
+                        function_list.SelectedIndex = 17
                         TB_DIG_1_OP_F_Val.Visible = False
                         TB_DIG_1_OP_F_Val.Enabled = False
                         TB_DIG_1_OP_F_Val1.Visible = False
@@ -334,58 +332,58 @@ Partial Public Class Mainform
                     End If
 
                 Else
-                    count.Visible = True ' hidden by modes 15 to 17
-                    If setting_data_array(0) <= hardware_unit.Items.Count Then
+                    comparison_list.Visible = True ' hidden by modes 15 to 17
+                    If setting_data_array(0) <= function_list.Items.Count Then
 
                         '' this is out for read in modbus control settings is implemented
-                        If temp_value_1 = True And temp_value_2 = False Then
-                            hardware_unit.enabled = True
+                        If output_enabled = True And output_forced = False Then
+                            function_list.enabled = True
                         Else
-                            hardware_unit.enabled = False
+                            function_list.enabled = False
                         End If
-                        If Not hardware_unit.SelectedIndex = CInt(setting_data_array(0)) Then
+                        If Not function_list.SelectedIndex = CInt(setting_data_array(0)) Then
 
-                            hardware_unit.SelectedIndex = CInt(setting_data_array(0))
+                            function_list.SelectedIndex = CInt(setting_data_array(0))
                         End If
                     Else
-                        case_selection_for_update_not_supported(" settings byte 0  : " + case_details.update_case_number.ToString + " : max value = " + Str(hardware_unit.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
+                        case_selection_for_update_not_supported(" settings byte 0  : " + case_details.update_case_number.ToString + " : max value = " + Str(function_list.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
                     End If
-                    If setting_data_array(1) <= count.Items.Count Then
-                        If Not count.SelectedIndex = CInt(setting_data_array(1)) Then
-                            count.SelectedIndex = CInt(setting_data_array(1))
+                    If setting_data_array(1) <= comparison_list.Items.Count Then
+                        If Not comparison_list.SelectedIndex = CInt(setting_data_array(1)) Then
+                            comparison_list.SelectedIndex = CInt(setting_data_array(1))
                         End If
                         ' The frequency entry is live only for modes 1 to 14 with the
                         ' channel's enable bit pair set. The value box is editable only when
                         ' the right-hand combo is past index 0.
-                        If hardware_unit.SelectedIndex > 0 And hardware_unit.SelectedIndex < 15 And temp_value_1 = True And temp_value_2 = False Then
-                            count.enabled = True
+                        If function_list.SelectedIndex > 0 And function_list.SelectedIndex < 15 And output_enabled = True And output_forced = False Then
+                            comparison_list.enabled = True
 
-                            count.SelectedIndex = CInt(setting_data_array(1))
+                            comparison_list.SelectedIndex = CInt(setting_data_array(1))
                             TB_DIG_1_OP_F_Val.Visible = True
                             TB_DIG_1_OP_F_Val1.Visible = False
                             TB_DIG_1_OP_F_Val1.Enabled = False
                             LBL_DIG_1_OP_F_Val.Visible = False
                             LBL_DIG_1_OP_F_Val2.Visible = False
                             TB_DIG_1_OP_F_Val2.Visible = False
-                            If count.SelectedIndex > 0 Then
+                            If comparison_list.SelectedIndex > 0 Then
                                 TB_DIG_1_OP_F_Val.Enabled = True
                             Else
                                 TB_DIG_1_OP_F_Val.Enabled = False
                             End If
 
                         Else
-                            count.enabled = False
+                            comparison_list.enabled = False
                             TB_DIG_1_OP_F_Val.Enabled = False
                         End If
 
                     Else
-                        case_selection_for_update_not_supported(" settings byte 1  : " + case_details.update_case_number.ToString + " : max value = " + Str(count.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
+                        case_selection_for_update_not_supported(" settings byte 1  : " + case_details.update_case_number.ToString + " : max value = " + Str(comparison_list.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
                     End If
                 End If
                 ' The whole frequency group depends only on the second bit of the pair and the
                 ' channel's disable radio button. It is evaluated for every mode, fixed
                 ' layouts included.
-                If temp_value_2 = False And RB_DIG_1_DIS_EN.Checked = False Then
+                If output_forced = False And RB_DIG_1_DIS_EN.Checked = False Then
                     GB_DIG_1_OP_F.Enabled = True
                 Else
                     GB_DIG_1_OP_F.Enabled = False
@@ -405,27 +403,27 @@ Partial Public Class Mainform
             Case util_bit_setting_description.Digital_op_ch_2_Mode
                 ' Channel 2 uses bits 8 and 11. Apart from that and its own controls, the
                 ' logic is the same as channel 1.
-                temp_value_1 = test_if_bit_in_number_word_is_true(operants, 8)
-                temp_value_2 = test_if_bit_in_number_word_is_true(operants, 11)
-                hardware_unit = CBOX_Digital_2_L
-                count = CBOX_Digital_2_R
-                If setting_data_array(0) > (hardware_unit.Items.Count - 1) Then
-                    setting_data_array(0) = (hardware_unit.Items.Count - 1)
+                output_enabled = test_if_bit_in_number_word_is_true(general_settings_bits, util_bit_setting_description.Output_2_processing_enabled)
+                output_forced = test_if_bit_in_number_word_is_true(general_settings_bits, util_bit_setting_description.Output_2_forced)
+                function_list = CBOX_Digital_2_L
+                comparison_list = CBOX_Digital_2_R
+                If setting_data_array(0) > (function_list.Items.Count - 1) Then
+                    setting_data_array(0) = (function_list.Items.Count - 1)
                 End If
-                If setting_data_array(1) > (count.Items.Count - 1) Then
-                    setting_data_array(1) = (count.Items.Count - 1)
+                If setting_data_array(1) > (comparison_list.Items.Count - 1) Then
+                    setting_data_array(1) = (comparison_list.Items.Count - 1)
                 End If
                 If setting_data_array(0) = 0 Or setting_data_array(0) = 15 Or setting_data_array(0) = 16 Or setting_data_array(0) = 17 Then
                     If setting_data_array(0) = 0 Then
                         '' these settings reguire no aditonal setting of the frequency.
-                        hardware_unit.SelectedIndex = CInt(setting_data_array(0))
-                        count.SelectedIndex = 0
+                        function_list.SelectedIndex = CInt(setting_data_array(0))
+                        comparison_list.SelectedIndex = 0
                         TB_DIG_2_OP_F_Val.Text = ""
                         TB_DIG_2_OP_F_Val.Enabled = False
                     End If
                     If setting_data_array(0) = 15 Then
-                        hardware_unit.SelectedIndex = CInt(setting_data_array(0))
-                        count.SelectedIndex = 5
+                        function_list.SelectedIndex = CInt(setting_data_array(0))
+                        comparison_list.SelectedIndex = 5
                         TB_DIG_2_OP_F_Val.Text = "1"
                         TB_DIG_2_OP_F_Val.Enabled = False
                         TB_DIG_2_OP_F_Val.Visible = False
@@ -436,7 +434,7 @@ Partial Public Class Mainform
                     End If
 
                     If setting_data_array(0) = 16 Then
-                        hardware_unit.SelectedIndex = 16
+                        function_list.SelectedIndex = 16
                         TB_DIG_2_OP_F_Val.Visible = False
                         TB_DIG_2_OP_F_Val.Enabled = False
                         TB_DIG_2_OP_F_Val1.Visible = True
@@ -454,7 +452,7 @@ Partial Public Class Mainform
 
                     If setting_data_array(0) = 17 Then
                         '' these settings reguire no aditonal setting of the frequency.
-                        hardware_unit.SelectedIndex = 17
+                        function_list.SelectedIndex = 17
                         TB_DIG_2_OP_F_Val.Visible = False
                         TB_DIG_2_OP_F_Val.Enabled = False
                         TB_DIG_2_OP_F_Val1.Visible = False
@@ -466,52 +464,52 @@ Partial Public Class Mainform
                         LBL_DIG_2_OP_F_Val2.Visible = False
                     End If
                 Else
-                    count.Visible = True ' hidden by modes 15 to 17
-                    If setting_data_array(0) <= hardware_unit.Items.Count Then
+                    comparison_list.Visible = True ' hidden by modes 15 to 17
+                    If setting_data_array(0) <= function_list.Items.Count Then
 
                         ' this is out for read in modbus control settings is implemented
-                        If temp_value_1 = True And temp_value_2 = False Then
-                            hardware_unit.enabled = True
+                        If output_enabled = True And output_forced = False Then
+                            function_list.enabled = True
                         Else
-                            hardware_unit.enabled = False
+                            function_list.enabled = False
                         End If
 
-                        If Not hardware_unit.SelectedIndex = CInt(setting_data_array(0)) Then
-                            hardware_unit.SelectedIndex = CInt(setting_data_array(0))
+                        If Not function_list.SelectedIndex = CInt(setting_data_array(0)) Then
+                            function_list.SelectedIndex = CInt(setting_data_array(0))
                         End If
                     Else
-                        case_selection_for_update_not_supported(" settings byte 0  : " + case_details.update_case_number.ToString + " : max value = " + Str(hardware_unit.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
+                        case_selection_for_update_not_supported(" settings byte 0  : " + case_details.update_case_number.ToString + " : max value = " + Str(function_list.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
                     End If
-                    If setting_data_array(1) <= count.Items.Count Then
+                    If setting_data_array(1) <= comparison_list.Items.Count Then
 
-                        If Not count.SelectedIndex = CInt(setting_data_array(1)) Then
-                            count.SelectedIndex = CInt(setting_data_array(1))
+                        If Not comparison_list.SelectedIndex = CInt(setting_data_array(1)) Then
+                            comparison_list.SelectedIndex = CInt(setting_data_array(1))
                         End If
-                        If hardware_unit.SelectedIndex > 0 And hardware_unit.SelectedIndex < 15 And temp_value_1 = True And temp_value_2 = False Then
-                            count.enabled = True
+                        If function_list.SelectedIndex > 0 And function_list.SelectedIndex < 15 And output_enabled = True And output_forced = False Then
+                            comparison_list.enabled = True
 
-                            count.SelectedIndex = CInt(setting_data_array(1))
+                            comparison_list.SelectedIndex = CInt(setting_data_array(1))
                             TB_DIG_2_OP_F_Val.Visible = True
                             TB_DIG_2_OP_F_Val1.Visible = False
                             TB_DIG_2_OP_F_Val1.Enabled = False
                             LBL_DIG_2_OP_F_Val.Visible = False
                             LBL_DIG_2_OP_F_Val2.Visible = False
                             TB_DIG_2_OP_F_Val2.Visible = False
-                            If count.SelectedIndex > 0 Then
+                            If comparison_list.SelectedIndex > 0 Then
                                 TB_DIG_2_OP_F_Val.Enabled = True
                             Else
                                 TB_DIG_2_OP_F_Val.Enabled = False
                             End If
                         Else
-                            count.enabled = False
+                            comparison_list.enabled = False
                             TB_DIG_2_OP_F_Val.Enabled = False
                         End If
 
                     Else
-                        case_selection_for_update_not_supported(" settings byte 1  : " + case_details.update_case_number.ToString + " : max value = " + Str(count.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
+                        case_selection_for_update_not_supported(" settings byte 1  : " + case_details.update_case_number.ToString + " : max value = " + Str(comparison_list.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
                     End If
                 End If
-                If temp_value_2 = False And RB_DIG_2_DIS_EN.Checked = False Then
+                If output_forced = False And RB_DIG_2_DIS_EN.Checked = False Then
                     GB_DIG_2_OP_F.Enabled = True
                 Else
                     GB_DIG_2_OP_F.Enabled = False
@@ -530,28 +528,28 @@ Partial Public Class Mainform
                 TB_DIG_3_Off_Delay.Text = fulltrim(Math.Round(setting_data_array(0) / 10, 1).ToString("F1"))
             Case util_bit_setting_description.Digital_op_ch_3_Mode
                 ' Channel 3 uses bits 13 and 16, with the same logic as channel 1.
-                temp_value_1 = test_if_bit_in_number_word_is_true(operants, 13)
-                temp_value_2 = test_if_bit_in_number_word_is_true(operants, 16)
-                hardware_unit = CBOX_Digital_3_L
-                count = CBOX_Digital_3_R
+                output_enabled = test_if_bit_in_number_word_is_true(general_settings_bits, util_bit_setting_description.Output_3_processing_enabled)
+                output_forced = test_if_bit_in_number_word_is_true(general_settings_bits, util_bit_setting_description.Output_3_forced)
+                function_list = CBOX_Digital_3_L
+                comparison_list = CBOX_Digital_3_R
 
-                If setting_data_array(0) > (hardware_unit.Items.Count - 1) Then
-                    setting_data_array(0) = (hardware_unit.Items.Count - 1)
+                If setting_data_array(0) > (function_list.Items.Count - 1) Then
+                    setting_data_array(0) = (function_list.Items.Count - 1)
                 End If
-                If setting_data_array(1) > (count.Items.Count - 1) Then
-                    setting_data_array(1) = (count.Items.Count - 1)
+                If setting_data_array(1) > (comparison_list.Items.Count - 1) Then
+                    setting_data_array(1) = (comparison_list.Items.Count - 1)
                 End If
                 If setting_data_array(0) = 0 Or setting_data_array(0) = 15 Or setting_data_array(0) = 16 Or setting_data_array(0) = 17 Then
                     '' these settings reguire no aditonal setting of the frequency.
                     If setting_data_array(0) = 0 Then
-                        hardware_unit.SelectedIndex = CInt(setting_data_array(0))
-                        count.SelectedIndex = 0
+                        function_list.SelectedIndex = CInt(setting_data_array(0))
+                        comparison_list.SelectedIndex = 0
                         TB_DIG_3_OP_F_Val.Text = ""
                         TB_DIG_3_OP_F_Val.Enabled = False
                     End If
                     If setting_data_array(0) = 15 Then
-                        hardware_unit.SelectedIndex = CInt(setting_data_array(0))
-                        count.SelectedIndex = 5
+                        function_list.SelectedIndex = CInt(setting_data_array(0))
+                        comparison_list.SelectedIndex = 5
                         TB_DIG_3_OP_F_Val.Text = "1"
                         TB_DIG_3_OP_F_Val.Enabled = False
                         TB_DIG_3_OP_F_Val.Visible = False
@@ -561,7 +559,7 @@ Partial Public Class Mainform
                         CBOX_Digital_3_R.Visible = False
                     End If
                     If setting_data_array(0) = 16 Then
-                        hardware_unit.SelectedIndex = 16
+                        function_list.SelectedIndex = 16
                         TB_DIG_3_OP_F_Val.Visible = False
                         TB_DIG_3_OP_F_Val.Enabled = False
                         TB_DIG_3_OP_F_Val1.Visible = True
@@ -578,7 +576,7 @@ Partial Public Class Mainform
 
                     If setting_data_array(0) = 17 Then
                         '' these settings reguire no aditonal setting of the frequency.
-                        hardware_unit.SelectedIndex = 17
+                        function_list.SelectedIndex = 17
                         TB_DIG_3_OP_F_Val.Visible = False
                         TB_DIG_3_OP_F_Val.Enabled = False
                         TB_DIG_3_OP_F_Val1.Visible = False
@@ -590,49 +588,49 @@ Partial Public Class Mainform
                         LBL_DIG_3_OP_F_Val2.Visible = False
                     End If
                 Else
-                    count.Visible = True ' hidden by modes 15 to 17
-                    If setting_data_array(0) <= hardware_unit.Items.Count Then
+                    comparison_list.Visible = True ' hidden by modes 15 to 17
+                    If setting_data_array(0) <= function_list.Items.Count Then
                         ' this is out for read in modbus control settings is implemented
-                        If temp_value_1 = True And temp_value_2 = False Then
-                            hardware_unit.enabled = True
+                        If output_enabled = True And output_forced = False Then
+                            function_list.enabled = True
                         Else
-                            hardware_unit.enabled = False
+                            function_list.enabled = False
                         End If
-                        If Not hardware_unit.SelectedIndex = CInt(setting_data_array(0)) Then
-                            hardware_unit.SelectedIndex = CInt(setting_data_array(0))
+                        If Not function_list.SelectedIndex = CInt(setting_data_array(0)) Then
+                            function_list.SelectedIndex = CInt(setting_data_array(0))
                         End If
                     Else
-                        case_selection_for_update_not_supported(" settings byte 0  : " + case_details.update_case_number.ToString + " : max value = " + Str(hardware_unit.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
+                        case_selection_for_update_not_supported(" settings byte 0  : " + case_details.update_case_number.ToString + " : max value = " + Str(function_list.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
                     End If
-                    If setting_data_array(1) <= count.Items.Count Then
-                        If Not count.SelectedIndex = CInt(setting_data_array(1)) Then
-                            count.SelectedIndex = CInt(setting_data_array(1))
+                    If setting_data_array(1) <= comparison_list.Items.Count Then
+                        If Not comparison_list.SelectedIndex = CInt(setting_data_array(1)) Then
+                            comparison_list.SelectedIndex = CInt(setting_data_array(1))
                         End If
-                        If hardware_unit.SelectedIndex > 0 And hardware_unit.SelectedIndex < 15 And temp_value_1 = True And temp_value_2 = False Then
-                            count.enabled = True
+                        If function_list.SelectedIndex > 0 And function_list.SelectedIndex < 15 And output_enabled = True And output_forced = False Then
+                            comparison_list.enabled = True
 
-                            count.SelectedIndex = CInt(setting_data_array(1))
+                            comparison_list.SelectedIndex = CInt(setting_data_array(1))
                             TB_DIG_3_OP_F_Val.Visible = True
                             TB_DIG_3_OP_F_Val1.Visible = False
                             TB_DIG_3_OP_F_Val1.Enabled = False
                             LBL_DIG_3_OP_F_Val.Visible = False
                             LBL_DIG_3_OP_F_Val2.Visible = False
                             TB_DIG_3_OP_F_Val2.Visible = False
-                            If count.SelectedIndex > 0 Then
+                            If comparison_list.SelectedIndex > 0 Then
                                 TB_DIG_3_OP_F_Val.Enabled = True
                             Else
                                 TB_DIG_3_OP_F_Val.Enabled = False
                             End If
                         Else
-                            count.enabled = False
+                            comparison_list.enabled = False
                             TB_DIG_3_OP_F_Val.Enabled = False
                         End If
 
                     Else
-                        case_selection_for_update_not_supported(" settings byte 1  : " + case_details.update_case_number.ToString + " : max value = " + Str(count.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
+                        case_selection_for_update_not_supported(" settings byte 1  : " + case_details.update_case_number.ToString + " : max value = " + Str(comparison_list.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
                     End If
                 End If
-                If temp_value_2 = False And RB_DIG_3_DIS_EN.Checked = False Then
+                If output_forced = False And RB_DIG_3_DIS_EN.Checked = False Then
                     GB_DIG_3_OP_F.Enabled = True
                 Else
                     GB_DIG_3_OP_F.Enabled = False
@@ -651,27 +649,27 @@ Partial Public Class Mainform
                 TB_DIG_4_Off_Delay.Text = fulltrim(Math.Round(setting_data_array(0) / 10, 1).ToString("F1"))
             Case util_bit_setting_description.Digital_op_ch_4_Mode
                 ' Channel 4 uses bits 18 and 21, with the same logic as channel 1.
-                temp_value_1 = test_if_bit_in_number_word_is_true(operants, 18)
-                temp_value_2 = test_if_bit_in_number_word_is_true(operants, 21)
-                hardware_unit = CBOX_Digital_4_L
-                count = CBOX_Digital_4_R
-                If setting_data_array(0) > (hardware_unit.Items.Count - 1) Then
-                    setting_data_array(0) = (hardware_unit.Items.Count - 1)
+                output_enabled = test_if_bit_in_number_word_is_true(general_settings_bits, util_bit_setting_description.Output_4_processing_enabled)
+                output_forced = test_if_bit_in_number_word_is_true(general_settings_bits, util_bit_setting_description.Output_4_forced)
+                function_list = CBOX_Digital_4_L
+                comparison_list = CBOX_Digital_4_R
+                If setting_data_array(0) > (function_list.Items.Count - 1) Then
+                    setting_data_array(0) = (function_list.Items.Count - 1)
                 End If
-                If setting_data_array(1) > (count.Items.Count - 1) Then
-                    setting_data_array(1) = (count.Items.Count - 1)
+                If setting_data_array(1) > (comparison_list.Items.Count - 1) Then
+                    setting_data_array(1) = (comparison_list.Items.Count - 1)
                 End If
                 If setting_data_array(0) = 0 Or setting_data_array(0) = 15 Or setting_data_array(0) = 16 Or setting_data_array(0) = 17 Then
                     '' these settings reguire no aditonal setting of the frequency.
                     If setting_data_array(0) = 0 Then
-                        hardware_unit.SelectedIndex = CInt(setting_data_array(0))
-                        count.SelectedIndex = 0
+                        function_list.SelectedIndex = CInt(setting_data_array(0))
+                        comparison_list.SelectedIndex = 0
                         TB_DIG_4_OP_F_Val.Text = ""
                         TB_DIG_4_OP_F_Val.Enabled = False
                     End If
                     If setting_data_array(0) = 15 Then
-                        hardware_unit.SelectedIndex = CInt(setting_data_array(0))
-                        count.SelectedIndex = 5
+                        function_list.SelectedIndex = CInt(setting_data_array(0))
+                        comparison_list.SelectedIndex = 5
                         TB_DIG_4_OP_F_Val.Text = "1"
                         TB_DIG_4_OP_F_Val.Enabled = False
                         TB_DIG_4_OP_F_Val.Visible = False
@@ -681,7 +679,7 @@ Partial Public Class Mainform
                         CBOX_Digital_4_R.Visible = False
                     End If
                     If setting_data_array(0) = 16 Then
-                        hardware_unit.SelectedIndex = 16
+                        function_list.SelectedIndex = 16
                         TB_DIG_4_OP_F_Val.Visible = False
                         TB_DIG_4_OP_F_Val.Enabled = False
                         TB_DIG_4_OP_F_Val1.Visible = True
@@ -698,7 +696,7 @@ Partial Public Class Mainform
                     End If
                     If setting_data_array(0) = 17 Then
                         '' these settings reguire no aditonal setting of the frequency.
-                        hardware_unit.SelectedIndex = 17
+                        function_list.SelectedIndex = 17
                         TB_DIG_4_OP_F_Val.Visible = False
                         TB_DIG_4_OP_F_Val.Enabled = False
                         TB_DIG_4_OP_F_Val1.Visible = False
@@ -713,51 +711,51 @@ Partial Public Class Mainform
                     ' handlers can run before this method has finished updating the form.
                     Application.DoEvents()
                 Else
-                    count.Visible = True ' hidden by modes 15 to 17
-                    If setting_data_array(0) <= hardware_unit.Items.Count Then
+                    comparison_list.Visible = True ' hidden by modes 15 to 17
+                    If setting_data_array(0) <= function_list.Items.Count Then
 
                         ' this is out for read in modbus control settings is implemented
-                        If temp_value_1 = True And temp_value_2 = False Then
-                            hardware_unit.enabled = True
+                        If output_enabled = True And output_forced = False Then
+                            function_list.enabled = True
 
                         Else
-                            hardware_unit.enabled = False
+                            function_list.enabled = False
                         End If
-                        If Not hardware_unit.SelectedIndex = CInt(setting_data_array(0)) Then
-                            hardware_unit.SelectedIndex = CInt(setting_data_array(0))
+                        If Not function_list.SelectedIndex = CInt(setting_data_array(0)) Then
+                            function_list.SelectedIndex = CInt(setting_data_array(0))
 
                         End If
                     Else
-                        case_selection_for_update_not_supported(" settings byte 0  : " + case_details.update_case_number.ToString + " : max value = " + Str(hardware_unit.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
+                        case_selection_for_update_not_supported(" settings byte 0  : " + case_details.update_case_number.ToString + " : max value = " + Str(function_list.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
                     End If
-                    If setting_data_array(1) <= count.Items.Count Then
-                        If Not count.SelectedIndex = CInt(setting_data_array(1)) Then
-                            count.SelectedIndex = CInt(setting_data_array(1))
+                    If setting_data_array(1) <= comparison_list.Items.Count Then
+                        If Not comparison_list.SelectedIndex = CInt(setting_data_array(1)) Then
+                            comparison_list.SelectedIndex = CInt(setting_data_array(1))
                         End If
-                        If hardware_unit.SelectedIndex > 0 And hardware_unit.SelectedIndex < 15 And temp_value_1 = True And temp_value_2 = False Then
-                            count.enabled = True
+                        If function_list.SelectedIndex > 0 And function_list.SelectedIndex < 15 And output_enabled = True And output_forced = False Then
+                            comparison_list.enabled = True
 
-                            count.SelectedIndex = CInt(setting_data_array(1))
+                            comparison_list.SelectedIndex = CInt(setting_data_array(1))
                             TB_DIG_4_OP_F_Val.Visible = True
                             TB_DIG_4_OP_F_Val1.Visible = False
                             TB_DIG_4_OP_F_Val1.Enabled = False
                             LBL_DIG_4_OP_F_Val.Visible = False
                             LBL_DIG_4_OP_F_Val2.Visible = False
                             TB_DIG_4_OP_F_Val2.Visible = False
-                            If count.SelectedIndex > 0 Then
+                            If comparison_list.SelectedIndex > 0 Then
                                 TB_DIG_4_OP_F_Val.Enabled = True
                             Else
                                 TB_DIG_4_OP_F_Val.Enabled = False
                             End If
                         Else
-                            count.enabled = False
+                            comparison_list.enabled = False
                             TB_DIG_4_OP_F_Val.Enabled = False
                         End If
                     Else
-                        case_selection_for_update_not_supported(" settings byte 1  : " + case_details.update_case_number.ToString + " : max value = " + Str(count.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
+                        case_selection_for_update_not_supported(" settings byte 1  : " + case_details.update_case_number.ToString + " : max value = " + Str(comparison_list.Items.Count) + " ", byte_packet_to_string_h(setting_data_array))
                     End If
                 End If
-                If temp_value_2 = False And RB_DIG_4_DIS_EN.Checked = False Then
+                If output_forced = False And RB_DIG_4_DIS_EN.Checked = False Then
                     GB_DIG_4_OP_F.Enabled = True
                 Else
                     GB_DIG_4_OP_F.Enabled = False
@@ -779,7 +777,7 @@ Partial Public Class Mainform
                     Dim update_in_progress_before As Boolean = general_setup_button_pressed_update_in_progress
                     general_setup_button_pressed_update_in_progress = True ' the buttons follow the read-back, no write
                     Select Case setting_data_array(0)
-                        Case 1
+                        Case scan_type.parralel
                             RB_par_scan.Checked = True
                             write_variable_to_background_work_data_pump_read_light_curtain(backgroundworker_varables_types_for_light_curtain.beam_scan_mode, scan_type.parralel)
                             background_work_data_pump_read_light_curtain.beam_scan_mode = backgroundworker_varables_for_light_curtain_class.scan_type.parralel
@@ -789,7 +787,7 @@ Partial Public Class Mainform
                             If Not background_work_data_pump_read_light_curtain.first_scan Then
                                 background_work_data_pump_read_light_curtain.blanking_data_updated = True
                             End If
-                        Case 2
+                        Case scan_type.cross_beam
                             RB_cross_scan.Checked = True
                             write_variable_to_background_work_data_pump_read_light_curtain(backgroundworker_varables_types_for_light_curtain.beam_scan_mode, scan_type.cross_beam)
                             background_work_data_pump_read_light_curtain.beam_scan_mode = backgroundworker_varables_for_light_curtain_class.scan_type.cross_beam
@@ -816,12 +814,11 @@ Partial Public Class Mainform
             Case util_bit_setting_description.Minimum_Coherent_area_size
                 ' The value is capped at the number of beams only, with no lower bound. For
                 ' example, 01 00 is 256, and on a 128-beam curtain it shows as 128.
-                inter_array_address = setting_data_array(0) * 256 + setting_data_array(1)
-                If inter_array_address > background_work_data_pump_read_light_curtain.number_of_beam_on_light_curtain Then
-                    inter_array_address = background_work_data_pump_read_light_curtain.number_of_beam_on_light_curtain
+                minimum_coherent_area_beams = setting_data_array(0) * 256 + setting_data_array(1)
+                If minimum_coherent_area_beams > background_work_data_pump_read_light_curtain.number_of_beam_on_light_curtain Then
+                    minimum_coherent_area_beams = background_work_data_pump_read_light_curtain.number_of_beam_on_light_curtain
                 End If
-                array = fulltrim(Str(inter_array_address))
-                TB_MSCA.Text = array
+                TB_MSCA.Text = fulltrim(Str(minimum_coherent_area_beams))
 
             Case util_bit_setting_description.General_settings
                 ' General settings are decoded elsewhere, which also needs the previous block

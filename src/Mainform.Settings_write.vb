@@ -36,7 +36,7 @@ Partial Public Class Mainform
 #Region "Single Bit Functions"
 
     ' This is the bit by bit set and clear bit function. This works on the 'All light curtail settings' and therefore needs to be blocked by the main thread/form for interactions with the modbus.
-    Private Function modbus_update_light_curtain_settings_bit_value(ByVal light_curtain_settings_to_update As util_Modbus_read_data_structure, ByVal function_to_update As util_bit_setting_description, ByVal new_bit_value As Boolean) As UInt64
+    Private Function general_settings_with_bit_value(ByVal light_curtain_settings_to_update As util_Modbus_read_data_structure, ByVal function_to_update As util_bit_setting_description, ByVal new_bit_value As Boolean) As UInt64
         Dim general_settings As UInt64 = 0
         Dim byte_index_from_settings_base_address = light_curtain_settings_processed.general_settings.byte_index_from_settings_base_address
         Dim Bit_trace As Boolean = False
@@ -74,10 +74,10 @@ Partial Public Class Mainform
         If new_bit_value Then
             ' This only computes the new 64-bit value from the passed buffer. Nothing is sent to
             ' the curtain, and the buffer's data_array is left unchanged.
-            general_settings = String_functions.SetBit_bit_in_UInt64(Convert.ToUInt64(general_settings), CByte(function_to_update))
+            general_settings = String_functions.SetBit_bit_in_UInt64(general_settings, CByte(function_to_update))
 
         Else
-            general_settings = String_functions.Clear_bit_in_UINT64(Convert.ToUInt64(general_settings), CByte(function_to_update))
+            general_settings = String_functions.Clear_bit_in_UINT64(general_settings, CByte(function_to_update))
         End If
 
         ' finished 
@@ -139,9 +139,9 @@ Partial Public Class Mainform
                 If functions_to_update(i).new_bit_value Then
                     ' The enum's numeric value is used as the bit number. CByte throws
                     ' OverflowException for values above 255.
-                    general_settings = String_functions.SetBit_bit_in_UInt64(Convert.ToUInt64(general_settings), CByte(functions_to_update(i).function_to_update))
+                    general_settings = String_functions.SetBit_bit_in_UInt64(general_settings, CByte(functions_to_update(i).function_to_update))
                 Else
-                    general_settings = String_functions.Clear_bit_in_UINT64(Convert.ToUInt64(general_settings), CByte(functions_to_update(i).function_to_update))
+                    general_settings = String_functions.Clear_bit_in_UINT64(general_settings, CByte(functions_to_update(i).function_to_update))
                 End If
 
             End If
@@ -218,7 +218,7 @@ Partial Public Class Mainform
             ' Only the eight setting bytes are written, starting at
             ' Modbus_table_address_for_curtain_settings_bits. The count 8 matches the array
             ' length, just as the single-register write passes 2 for two bytes.
-            res = modbus_write(rs485_address_as_byte, modbus_function_type.Write_Holding_16d, CUShort(Modbus_table_address_for_curtain_settings_bits), 8, register_data_array)
+            res = modbus_write(rs485_address_as_byte, modbus_function_type.Write_Holding_16d, Modbus_table_address_for_curtain_settings_bits, 8, register_data_array)
 
         End SyncLock
     End Sub
@@ -247,7 +247,7 @@ Partial Public Class Mainform
     '  Command to MUTING and MASKING beam sequence (max 16 beams) - by e.g 1 bytes of  - (mask and mute sequence start beam) , 1 byte of bean sequence length and 1 function bits to sit muting and masking mode.
     '  Command to SET MUTE mode and MASK mode address and bit location  ,  functional bits are mute and mask in code .
     Private Sub write_blanking_array(ByVal blanking_string As String)
-        Dim data_pump_read_light_curtain As util_Modbus_read_data_structure
+        Dim parsed_blanking As util_Modbus_read_data_structure
         Dim write_trace_enabled As Boolean = False
         ' The byte count follows the number of beams held in the background worker variables. If
         ' that number is stale, the wrong number of bytes is sent.
@@ -262,8 +262,8 @@ Partial Public Class Mainform
             MsgBox(zalbefen_langauge.comms_text_10a + vbLf + zalbefen_langauge.comms_text_10b)
             Exit Sub
         End If
-        data_pump_read_light_curtain = str_to_blanking_array(blanking_string)
-        If Not data_pump_read_light_curtain.Modbus_read_data_successful Then Exit Sub ' a wrong format (its message shown) is not sent
+        parsed_blanking = str_to_blanking_array(blanking_string)
+        If Not parsed_blanking.Modbus_read_data_successful Then Exit Sub ' a wrong format (its message shown) is not sent
 
 
         ' pull out the first x bytes - where x is the number of bytes used for the assigned number of beams detected by the light curtain.
@@ -273,7 +273,7 @@ Partial Public Class Mainform
         ' byte_count must not exceed the length of the parsed data_array. A byte_count of 0 leaves
         ' write_array empty. Each byte passes through byte_to_sequential_lookup before it is sent.
         For counter As Integer = 0 To (byte_count - 1)
-            write_array(counter) = String_functions.byte_to_sequential_lookup(data_pump_read_light_curtain.data_array(counter))
+            write_array(counter) = String_functions.byte_to_sequential_lookup(parsed_blanking.data_array(counter))
         Next counter
 
         ' write out sequence x byte in to the light curtain - the x is variable and signifint to the complier that hte method is not fixed.
@@ -296,13 +296,12 @@ Partial Public Class Mainform
         Dim res As modbus_comms_output
         Dim byte_counter As Integer = 0
         Dim bean_counter As Integer = 0
-        Dim write_modbus_regster_address As UInt16 = Modbus_table_address
 
         ' The limit is strict. At most 242 bytes go out in one write; 243 or more shows a message
         ' and sends nothing.
         If number_of_bytes < 243 Then
             SyncLock UserPort1.SelectedPort
-                res = modbus_write(rs485_address_as_byte, modbus_function_type.Write_Holding_16d, write_modbus_regster_address, number_of_bytes, blanking_data)
+                res = modbus_write(rs485_address_as_byte, modbus_function_type.Write_Holding_16d, Modbus_table_address, number_of_bytes, blanking_data)
             End SyncLock
 
         Else
@@ -335,7 +334,6 @@ Partial Public Class Mainform
         ' opens the results debug template
         Debug_results_form.Show()
 
-        Dim read_data_pump As util_Modbus_read_data_structure = light_curtain_settings
         Dim byte_counter As Integer = 0
         Dim op_str As String = vbLf + "light_curtain_settings_buffer_update_debug_output" + vbLf + " RS485 address : 2 bytes in hex per line" + vbLf + vbLf
 
@@ -344,7 +342,7 @@ Partial Public Class Mainform
         '------------------------------------------------------------------------------------
         op_str = op_str + " Byte count : 0x" + String_functions.Hex_2digit_block(Hex(byte_counter)) + " * "
         ' output byte 1 to byte 0 on the first loop
-        For byte_counter = 0 To read_data_pump.data_array.Length - 2
+        For byte_counter = 0 To light_curtain_settings.data_array.Length - 2
             ' A new line starts before every even byte from byte 2 on. Bytes 0 and 1 share the
             ' first line, then 2 and 3, and so on. The check byte_counter > 1 stops a break before
             ' byte 0.
@@ -352,7 +350,7 @@ Partial Public Class Mainform
                 op_str = op_str + vbLf
                 op_str = op_str + " Byte count : 0x" + String_functions.Hex_2digit_block(Hex(byte_counter)) + " * "
             End If
-            op_str = op_str + " : " + String_functions.Hex_2digit_block(Hex(read_data_pump.data_array(byte_counter)))
+            op_str = op_str + " : " + String_functions.Hex_2digit_block(Hex(light_curtain_settings.data_array(byte_counter)))
         Next byte_counter
 
         debug_output_pushed(Color.Brown, op_str)
@@ -481,39 +479,39 @@ Partial Public Class Mainform
     Private Function util_get_settings_bits(ByVal current_setting As util_Modbus_read_data_structure) As UInt64
         ' The eight setting bytes begin at this index in data_array, so the buffer must hold at
         ' least start + 8 bytes.
-        Dim start_register_address As Integer = CInt(light_curtain_settings_processed.general_settings.byte_index_from_settings_base_address)
+        Dim start_byte_index As Integer = CInt(light_curtain_settings_processed.general_settings.byte_index_from_settings_base_address)
         Dim byte_counter As Integer = 0
         Dim byte_counter_in_uint64_read As Integer = 0
         ' An upper bound of 8 gives nine elements. Only elements 0 to 7 are filled and decoded.
-        Dim setting_bits_option_1(8) As Byte
+        Dim settings_bytes(8) As Byte
         Dim trace_enable = False
         Dim trace_str As String = ""
 
-        For byte_counter = start_register_address To start_register_address + 7
-            setting_bits_option_1(byte_counter_in_uint64_read) = current_setting.data_array(byte_counter)
+        For byte_counter = start_byte_index To start_byte_index + 7
+            settings_bytes(byte_counter_in_uint64_read) = current_setting.data_array(byte_counter)
             If trace_enable Then
-                trace_str = trace_str + " " + String_functions.fulltrim(String_functions.Hex_2digit_block(Hex(setting_bits_option_1(byte_counter_in_uint64_read))))
+                trace_str = trace_str + " " + String_functions.fulltrim(String_functions.Hex_2digit_block(Hex(settings_bytes(byte_counter_in_uint64_read))))
             End If
 
             byte_counter_in_uint64_read = byte_counter_in_uint64_read + 1
 
         Next byte_counter
 
-        Dim todecode_option1 As New UInt64
-        todecode_option1 = 0
+        Dim settings_word As New UInt64
+        settings_word = 0
 
         ' The decode is big-endian and exact, as in the write path. Example: bytes 00 00 00 00 00
         ' 00 01 2C give 300.
-        todecode_option1 = CULng(setting_bits_option_1(0) * (256 ^ 7))
-        todecode_option1 = todecode_option1 + CULng(setting_bits_option_1(1) * (256 ^ 6))
-        todecode_option1 = todecode_option1 + CULng(setting_bits_option_1(2) * (256 ^ 5))
-        todecode_option1 = todecode_option1 + CULng(setting_bits_option_1(3) * (256 ^ 4))
-        todecode_option1 = todecode_option1 + CULng(setting_bits_option_1(4) * (256 ^ 3))
-        todecode_option1 = todecode_option1 + CULng(setting_bits_option_1(5) * (256 ^ 2))
-        todecode_option1 = todecode_option1 + CULng(setting_bits_option_1(6) * (256 ^ 1))
-        todecode_option1 = todecode_option1 + CULng(setting_bits_option_1(7))
+        settings_word = CULng(settings_bytes(0) * (256 ^ 7))
+        settings_word = settings_word + CULng(settings_bytes(1) * (256 ^ 6))
+        settings_word = settings_word + CULng(settings_bytes(2) * (256 ^ 5))
+        settings_word = settings_word + CULng(settings_bytes(3) * (256 ^ 4))
+        settings_word = settings_word + CULng(settings_bytes(4) * (256 ^ 3))
+        settings_word = settings_word + CULng(settings_bytes(5) * (256 ^ 2))
+        settings_word = settings_word + CULng(settings_bytes(6) * (256 ^ 1))
+        settings_word = settings_word + CULng(settings_bytes(7))
 
-        Return todecode_option1
+        Return settings_word
 
     End Function
 

@@ -20,7 +20,7 @@ End Enum
 
 ''' <summary>
 ''' Members 0 to 63 are bit numbers (0 = least significant) of the 64-bit general settings word
-''' (registers 21-24, big-endian): modbus_update_light_curtain_settings_bit_value sets or clears
+''' (registers 21-24, big-endian): general_settings_with_bit_value sets or clears
 ''' bit CByte(member). Members from 64 up are case codes of the other settings, in the order
 ''' Mainform.Settings_map.vb lists them; they are never used as bit numbers. The output and analogue bits
 ''' are the ones Mainform.Settings_display.vb tests (3/6, 8/11, 13/16, 18/21 and 24/26).
