@@ -11,7 +11,7 @@ Partial Public Class Mainform
     ''' rate left the method early.
     ''' </summary>
     Private Sub language_update_display_using_xml(ByVal xlm_settings(,) As String)
-        Dim txt As String
+        Dim generated_hash_digest As String
         ' Row 0 is treated as data, not as a header.
         Dim i As Integer = 0
         Dim j As Integer = 0
@@ -23,13 +23,12 @@ Partial Public Class Mainform
         ' This flag is set by a failed file-name check, an unapproved language or a short key. The
         ' loop tests it only at the bottom, so the row that set it is finished first.
         Dim emergency_error_exit_due_to_error As Boolean = False
-        Dim sfhast As String = ""
-        Dim slhast As String = ""
+        Dim string_for_file_hash As String = ""
+        Dim string_for_language_hash As String = ""
 
-        Dim temp_int As Integer = 0
-        Dim vi_error_catch As Control.ControlCollection = Nothing
+        Dim language_menu_position As Integer = 0
 
-        Dim cc As String
+        Dim hash_report_text As String
 
         ' The counter starts at 1 before any row is handled, so the reported count is one higher
         ' than the rows counted. Example: 120 counted rows are reported as 121.
@@ -50,7 +49,7 @@ Partial Public Class Mainform
                     ' through emergency_error_exit_due_to_error instead of being skipped. A
                     ' Nothing key throws on .Length and ends the load through the Catch below.
                     If xlm_settings(i, 0).Length > 5 Then
-                        ' With the check disabled, sfhast and slhast stay empty, and the debug
+                        ' With the check disabled, string_for_file_hash and string_for_language_hash stay empty, and the debug
                         ' report skips both hash sections because of their length tests.
                         If language_xml_setting_hash_check_enable = True Then
                             ' The two hash rows are left out because a hash cannot cover the row
@@ -66,7 +65,7 @@ Partial Public Class Mainform
                                 ' xml_number_of_supported_languages + 1 columns, or this throws
                                 ' and the Catch ends the load.
                                 For j = 0 To xml_number_of_supported_languages
-                                    sfhast &= xlm_settings(i, j)
+                                    string_for_file_hash &= xlm_settings(i, j)
                                 Next
 
                                 ' Only rows from index 11 onward feed the language hash, so rows 0
@@ -75,7 +74,7 @@ Partial Public Class Mainform
                                 ' as it stood before this row was handled. Rows read before the
                                 ' selected_language row contribute column 1.
                                 If i > 10 Then
-                                    slhast &= xlm_settings(i, index_selected_language)
+                                    string_for_language_hash &= xlm_settings(i, index_selected_language)
                                 End If
                             End If
                         End If
@@ -92,9 +91,9 @@ Partial Public Class Mainform
                                 zalbefen_langauge.system_variables.Default_mod_bus_address = xlm_settings(i, 1)
                                 ' CByte throws on text that is not a number or lies outside the
                                 ' Byte range, which ends the load through the Catch. Within range,
-                                ' only values from 1 up to one below WS_EX_TOOLWINDOW are taken; 0
+                                ' only values from 1 up to 127 are taken; 0
                                 ' is refused.
-                                If (CByte(zalbefen_langauge.system_variables.Default_mod_bus_address) < WS_EX_TOOLWINDOW) And (CByte(zalbefen_langauge.system_variables.Default_mod_bus_address) > 0) Then
+                                If (CByte(zalbefen_langauge.system_variables.Default_mod_bus_address) < 128) And (CByte(zalbefen_langauge.system_variables.Default_mod_bus_address) > 0) Then
                                     rs485_address_as_byte = CByte(zalbefen_langauge.system_variables.Default_mod_bus_address)
                                     Application.DoEvents()
                                 End If
@@ -171,7 +170,7 @@ Partial Public Class Mainform
                                 Application.DoEvents()
                             Case Is = "zalbefen_langauge.system_variables.file_security_hash"
                                 ' The expected file hash comes from column 1, is excluded from
-                                ' both hashes and is compared against sfhast after the loop.
+                                ' both hashes and is compared against string_for_file_hash after the loop.
                                 zalbefen_langauge.system_variables.file_security_hash = xlm_settings(i, 1)
                                 xlm_record_read_in += 1
                             Case Is = "zalbefen_langauge.system_variables.selected_language"
@@ -251,7 +250,7 @@ Partial Public Class Mainform
                                 ' Clear all previous Lanaguage selection
                                 j = 0
                                 ' Clearing first lets a reload rebuild the menu without duplicate
-                                ' entries. temp_int is set to 0 only at its declaration, so the
+                                ' entries. language_menu_position is set to 0 only at its declaration, so the
                                 ' position mapping below assumes this row appears once per call.
                                 LanguageToolStripMenuItem.DropDownItems.Clear()
                                 ' loop to check if language
@@ -266,16 +265,16 @@ Partial Public Class Mainform
                                         ' maps each menu position to its column. Example: flags
                                         ' Yes, No, yes, Yes in columns 1 to 4 give menu positions
                                         ' 0, 1, 2 mapped to columns 1, 3, 4.
-                                        zalbefen_langauge.lanaguage_active_ready_for_use_index(temp_int) = j
+                                        zalbefen_langauge.lanaguage_active_ready_for_use_index(language_menu_position) = j
                                         LanguageToolStripMenuItem.DropDownItems.Add(zalbefen_langauge.lanaguage(j))
-                                        ' This bolds the item just added, at position temp_int. It
+                                        ' This bolds the item just added, at position language_menu_position. It
                                         ' matches the chosen language only if the
                                         ' selected_language row came before this row; otherwise
                                         ' the default index 1 is compared.
                                         If j = index_selected_language Then
-                                            LanguageToolStripMenuItem.DropDownItems(temp_int).Font = set_font_size_bold(corrected_font_size(8.25!))
+                                            LanguageToolStripMenuItem.DropDownItems(language_menu_position).Font = set_font_size_bold(corrected_font_size(8.25!))
                                         End If
-                                        temp_int += 1
+                                        language_menu_position += 1
 
                                     End If
                                 Next
@@ -1796,7 +1795,7 @@ Partial Public Class Mainform
 
         End Try
 
-        cc = ""
+        hash_report_text = ""
 
         ' This runs even after a failed load and uses whatever index was reached. If the
         ' selected_language row was never handled, the default of 1 names the first language.
@@ -1809,60 +1808,60 @@ Partial Public Class Mainform
                 RTB_status.Clear()
             Catch
             End Try
-            cc &= "EEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEE" & vbLf
-            cc &= "string_for_file_hash.Length : " & Str(sfhast.Length) & vbLf
-            cc &= "string_for_lannguage_hash.Length : " & Str(slhast.Length) & vbLf
-            cc &= "Number of xml records read in successfully : " & Str(xlm_record_read_in) & vbLf
+            hash_report_text &= "EEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEE" & vbLf
+            hash_report_text &= "string_for_file_hash.Length : " & Str(string_for_file_hash.Length) & vbLf
+            hash_report_text &= "string_for_lannguage_hash.Length : " & Str(string_for_language_hash.Length) & vbLf
+            hash_report_text &= "Number of xml records read in successfully : " & Str(xlm_record_read_in) & vbLf
             ' This shows i - 1. After a normal finish with a count of 100, i is 99 and 98 is
             ' shown, the index of the last row handled.
-            cc &= "Number of xml record lines read : " & Str(i - 1) & vbLf
+            hash_report_text &= "Number of xml record lines read : " & Str(i - 1) & vbLf
             ' Each report section runs only when more than five characters were gathered, so with
             ' hash checking disabled both sections are skipped.
-            If sfhast.Length > 5 Then
+            If string_for_file_hash.Length > 5 Then
                 '#####################
                 '   File hash here
                 '#####################
-                txt = ""
-                cc &= vbLf & "Hash for whole file :   "
+                generated_hash_digest = ""
+                hash_report_text &= vbLf & "Hash for whole file :   "
                 Application.DoEvents()
                 ' The digest text is produced only for the report, so it can be compared with or
                 ' copied into the XML. Approval is decided by approve_hash, which is given the raw
                 ' concatenated string and the expected hash.
-                txt = GenerateHashDigest_mashed(sfhast, True)
-                If approve_hash(sfhast, zalbefen_langauge.system_variables.file_security_hash, "Whole file HASH check ") Then
-                    cc &= "Hash Aproved" & vbLf & vbLf
+                generated_hash_digest = GenerateHashDigest_mashed(string_for_file_hash, True)
+                If approve_hash(string_for_file_hash, zalbefen_langauge.system_variables.file_security_hash, "Whole file HASH check ") Then
+                    hash_report_text &= "Hash Aproved" & vbLf & vbLf
                 Else
-                    cc &= "Hash Failed" & vbLf & vbLf
-                    cc &= "Update File hash in XML file !!" & vbLf & vbLf
+                    hash_report_text &= "Hash Failed" & vbLf & vbLf
+                    hash_report_text &= "Update File hash in XML file !!" & vbLf & vbLf
                 End If
-                cc &= "Generated HASH for file : " & vbLf & vbLf & txt & vbLf & vbLf
-                cc &= vbLf & vbLf & "XML file zalbefen_langauge.system_variables.file_security_hash : " & vbLf & zalbefen_langauge.system_variables.file_security_hash & vbLf & vbLf
+                hash_report_text &= "Generated HASH for file : " & vbLf & vbLf & generated_hash_digest & vbLf & vbLf
+                hash_report_text &= vbLf & vbLf & "XML file zalbefen_langauge.system_variables.file_security_hash : " & vbLf & zalbefen_langauge.system_variables.file_security_hash & vbLf & vbLf
             End If
 
-            cc &= "------------------------------------------------------------------------------------" & vbLf
+            hash_report_text &= "------------------------------------------------------------------------------------" & vbLf
 
             ' This section names the selected language, so the digest shown is the one expected in
             ' that language's column of the language_security_hash row.
-            If slhast.Length > 5 Then
+            If string_for_language_hash.Length > 5 Then
                 '###########################
                 ' Language coulomn hash here
                 '###########################
-                cc &= vbLf & "Hash for selected language  : " & zalbefen_langauge.lanaguage(index_selected_language) & " : "
-                txt = GenerateHashDigest_mashed(slhast, True)
-                If approve_hash(slhast, zalbefen_langauge.language_security_hash, "Language column HASH check") Then
-                    cc &= "Hash Aproved" & vbLf & vbLf
+                hash_report_text &= vbLf & "Hash for selected language  : " & zalbefen_langauge.lanaguage(index_selected_language) & " : "
+                generated_hash_digest = GenerateHashDigest_mashed(string_for_language_hash, True)
+                If approve_hash(string_for_language_hash, zalbefen_langauge.language_security_hash, "Language column HASH check") Then
+                    hash_report_text &= "Hash Aproved" & vbLf & vbLf
                 Else
-                    cc &= "Hash Failed" & vbLf & vbLf
-                    cc &= "Update HASH for language " & zalbefen_langauge.lanaguage(index_selected_language) & " in  XML file !!" & vbLf & vbLf
+                    hash_report_text &= "Hash Failed" & vbLf & vbLf
+                    hash_report_text &= "Update HASH for language " & zalbefen_langauge.lanaguage(index_selected_language) & " in  XML file !!" & vbLf & vbLf
                 End If
-                cc &= "Generated HASH for language " & zalbefen_langauge.lanaguage(index_selected_language) & " : " & vbLf & txt & vbLf & vbLf
-                cc &= vbLf & vbLf & "XML zalbefen_langauge.language_security_hash : " & vbLf & zalbefen_langauge.language_security_hash & vbLf & vbLf
+                hash_report_text &= "Generated HASH for language " & zalbefen_langauge.lanaguage(index_selected_language) & " : " & vbLf & generated_hash_digest & vbLf & vbLf
+                hash_report_text &= vbLf & vbLf & "XML zalbefen_langauge.language_security_hash : " & vbLf & zalbefen_langauge.language_security_hash & vbLf & vbLf
             End If
 
-            cc &= "EEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEE" & vbLf
+            hash_report_text &= "EEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEEE" & vbLf
         Else
-            cc &= "Number of xml records read in successfully : " & Str(xlm_record_read_in)
-            cc &= "Number of xml record lines read : " & Str(i - 1)
+            hash_report_text &= "Number of xml records read in successfully : " & Str(xlm_record_read_in)
+            hash_report_text &= "Number of xml record lines read : " & Str(i - 1)
         End If
 
         ' VB And evaluates both operands, so approve_hash runs for the file and for the language
@@ -1870,7 +1869,7 @@ Partial Public Class Mainform
         ' is off. In debug mode the load carries on and the result appears only in the status
         ' report.
         If stop_program_if_there_is_a_security_hash_file_error = True Then
-            If Not (approve_hash(sfhast, zalbefen_langauge.system_variables.file_security_hash, "Whole file HASH check ") And approve_hash(slhast, zalbefen_langauge.language_security_hash, "Language column HASH check")) Then
+            If Not (approve_hash(string_for_file_hash, zalbefen_langauge.system_variables.file_security_hash, "Whole file HASH check ") And approve_hash(string_for_language_hash, zalbefen_langauge.language_security_hash, "Language column HASH check")) Then
                 If language_Debug_hash_files_results_to_show_status_window = False Then
                     MsgBox(vbLf & " Zalbefen Space Scan terminal settings file can not be read " & vbLf & "Error : Exception raised while processing settings file " & vbLf & " Closing down application " & vbLf)
                     Call close_down_application_safely_subroutine()
@@ -1881,7 +1880,7 @@ Partial Public Class Mainform
         ' The report is appended after the checks, so it shows the whole outcome in one block. The
         ' status box was cleared earlier in this same debug branch.
         If language_Debug_hash_files_results_to_show_status_window = True Then
-            RTB_status.AppendText(cc)
+            RTB_status.AppendText(hash_report_text)
         End If
 
     End Sub

@@ -68,11 +68,11 @@ Partial Public Class Mainform
         initialise_start_values_at_boot_up()
 
         'if there is a language save request the update teh no of supported launguages and load that up
-        If CInt(My.Settings.xml_language_setting_index) > 0 And CInt(My.Settings.xml_language_setting_index) < (xml_number_of_supported_languages + 1) Then
+        If My.Settings.xml_language_setting_index > 0 And My.Settings.xml_language_setting_index < (xml_number_of_supported_languages + 1) Then
             ' Only indices from 1 up to xml_number_of_supported_languages are taken, and 0,
             ' negatives or larger values leave xml_written_language_to_use unchanged. With 3
             ' supported languages a saved 3 is used and a saved 4 is ignored.
-            xml_written_language_to_use = CInt(My.Settings.xml_language_setting_index)
+            xml_written_language_to_use = My.Settings.xml_language_setting_index
         End If
         '1)starts the launguage class
         zalbefen_langauge = New langauge_zalbefen_class(xml_number_of_supported_languages) 'set the number of lanaguage to load into the sub on form load
@@ -120,11 +120,11 @@ Partial Public Class Mainform
         set_graphics_display_colours_at_boot_up()
         System.Windows.Forms.Application.DoEvents() ' allow the form to setle down
         '*****************************************************
-        current_master_thread_id = Thread.CurrentThread 'identify the current thread running this processes
+        master_ui_thread = Thread.CurrentThread 'identify the current thread running this processes
         ' In .NET Framework a thread's Name can be set only once, and a second assignment on the
         ' same thread throws InvalidOperationException, so this must run only once per UI thread.
         ' TimeString adds the time of day at load to the name.
-        current_master_thread_id.Name = "Master UI thread " & TimeString ' Assign a name to 
+        master_ui_thread.Name = "Master UI thread " & TimeString ' Assign a name to 
 
 
         '7) both  and Start run ing main loop
@@ -423,7 +423,6 @@ Partial Public Class Mainform
             Me.Invoke(AccessFormMarshalDelegate1, parameters)
         Catch excepState As Exception
             ' exception occured
-            Dim imp_temp2 As Exception = excepState                        ' make a copy of the exception
 
 
             Exit Sub

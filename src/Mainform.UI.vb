@@ -305,13 +305,13 @@ Partial Public Class Mainform
     Private Function file_IO_Save_get_save_filename_to_use() As String
         file_IO_Save_get_save_filename_to_use = ""
         Try
-            Using Savefiledialog_1 As New SaveFileDialog()
-                Savefiledialog_1.Title = zalbefen_langauge.saveFileDialog1_Title
-                Savefiledialog_1.DefaultExt = "Zalbefen"
-                Savefiledialog_1.Filter = zalbefen_langauge.zalbefen_file_dialog_1 & "(*.Zalbefen)|*.Zalbefen"
-                Savefiledialog_1.OverwritePrompt = True
-                Savefiledialog_1.RestoreDirectory = True
-                If Savefiledialog_1.ShowDialog() = DialogResult.OK Then file_IO_Save_get_save_filename_to_use = Savefiledialog_1.FileName
+            Using save_file_dialog As New SaveFileDialog()
+                save_file_dialog.Title = zalbefen_langauge.saveFileDialog1_Title
+                save_file_dialog.DefaultExt = "Zalbefen"
+                save_file_dialog.Filter = zalbefen_langauge.zalbefen_file_dialog_1 & "(*.Zalbefen)|*.Zalbefen"
+                save_file_dialog.OverwritePrompt = True
+                save_file_dialog.RestoreDirectory = True
+                If save_file_dialog.ShowDialog() = DialogResult.OK Then file_IO_Save_get_save_filename_to_use = save_file_dialog.FileName
             End Using
         Catch ex As Exception
             Trace.WriteLine(ex.ToString)

@@ -476,7 +476,7 @@ Partial Public Class Mainform
     ''' hold 248 to 255, which the protocol reserves.
     ''' </summary>
     Friend rs485_address_as_byte As Byte    'is the address as set by user on screen
-    Public current_master_thread_id As Thread
+    Public master_ui_thread As Thread
     Private dont_save_to_eeprom_obsolete_version As Boolean ' if message of error fire more the 3 times the port will close to stop sending any mor emessages this wil lstop any danger to EEPROM been writen to constantly
 
 
