@@ -19,10 +19,10 @@ Partial Public Class Mainform
     ''' </summary>
     Private Function file_IO_Open_get_open_filename_to_use() As String
         Dim error_occured As Boolean
-        Dim Openfiledialog_1 As New OpenFileDialog()
+        Dim open_file_dialog As New OpenFileDialog()
         file_IO_Open_get_open_filename_to_use = ""
         Try
-            With Openfiledialog_1
+            With open_file_dialog
                 .InitialDirectory = "C:\"
                 .Title = zalbefen_langauge.openFileDialog1_Title
                 .CheckFileExists = False
@@ -107,17 +107,15 @@ Partial Public Class Mainform
         Dim pos_s As Integer = 0
         Dim value As Integer = 0
         Dim file_stream As Stream
-        Dim file_dialog_string As String = Nothing
 
         ' Same rules as the dialog version, but uses the given path and shows its own message on
         ' refusal.
-        file_dialog_string = path_and_file_name
-        If Len(text_block) > 0 And Len(file_dialog_string) > 6 Then
+        If Len(text_block) > 0 And Len(path_and_file_name) > 6 Then
             Try
-                If File.Exists(file_dialog_string) Then
-                    File.Delete(file_dialog_string)
+                If File.Exists(path_and_file_name) Then
+                    File.Delete(path_and_file_name)
                 End If
-                file_stream = File.Open(Path.Combine(folder_path, file_dialog_string), FileMode.Create, FileAccess.ReadWrite, FileShare.Read)
+                file_stream = File.Open(Path.Combine(folder_path, path_and_file_name), FileMode.Create, FileAccess.ReadWrite, FileShare.Read)
                 Try
                     For pos_s = 1 To Len(text_block)
                         value = Asc(Mid(text_block, pos_s, 1))
@@ -210,20 +208,18 @@ Partial Public Class Mainform
         Dim folder_path As String = ""
         Dim pos_s As Integer = 0
         Dim value As Integer = 0
-        Dim file_dialog_string As String = Nothing
         ' The chosen name is kept so the write routine can confirm the file still exists before
         ' each write.
         file_stream_timing_data_filename = file_IO_Save_get_save_filename_to_use()
-        file_dialog_string = file_stream_timing_data_filename
 
-        If Len(file_dialog_string) > 6 Then
+        If Len(file_stream_timing_data_filename) > 6 Then
             Try
-                If File.Exists(file_dialog_string) Then
-                    File.Delete(file_dialog_string)
+                If File.Exists(file_stream_timing_data_filename) Then
+                    File.Delete(file_stream_timing_data_filename)
                 End If
                 ' The stream stays open in the field for later writes and is not closed here on
                 ' success.
-                file_stream_timing_data = File.Open(Path.Combine(folder_path, file_dialog_string), FileMode.Create, FileAccess.ReadWrite, FileShare.Read)
+                file_stream_timing_data = File.Open(Path.Combine(folder_path, file_stream_timing_data_filename), FileMode.Create, FileAccess.ReadWrite, FileShare.Read)
                 Try
                     file_stream_timing_data_is_open = True
                 Catch ex As Exception
@@ -247,7 +243,7 @@ Partial Public Class Mainform
         ' Otherwise the text is silently dropped.
         If File.Exists(file_stream_timing_data_filename) And file_stream_timing_data_is_open Then
             ' Each record ends with a single line feed, with no carriage return.
-            text_block &= Chr(10)
+            text_block &= vbLf
             Try
                 For pos_s = 1 To Len(text_block)
                     value = Asc(Mid(text_block, pos_s, 1))
@@ -385,7 +381,7 @@ Partial Public Class Mainform
             value = CInt(thread.ThreadState)
             ' A state of 0 is Running. Any extra flag, such as Background, sends the value to a
             ' later branch instead.
-            If value = 0 Then
+            If value = ThreadState.Running Then
                 If test_status = threadstatus.Running Then thread_test_thread_status = True
                 Exit Function
             End If
