@@ -122,7 +122,7 @@ Public Class Custom_progressbar
 
         Set(ByVal Value As Integer)
             Dim old_val As Integer = val
-            Dim out_val As Integer = 0
+            Dim slot_index As Integer = 0
             Dim printstring As String = ""
             Dim printstring2 As String = ""
 
@@ -152,12 +152,12 @@ Public Class Custom_progressbar
                 ' so slots 1 to AveragingFactor form a ring.
                 set_val = 0
                 'sum the present values in the array
-                For out_val = 1 To AveragingFactor
+                For slot_index = 1 To AveragingFactor
                     ' Slots not yet written are still 0 and pull the average down: with a factor
                     ' of 4, a first value of 40 gives 10.
-                    set_val = set_val + val_array(out_val)
-                    printstring = printstring & " : " & Str(val_array(out_val))
-                    printstring2 = printstring2 & " : " & Str(out_val)
+                    set_val = set_val + val_array(slot_index)
+                    printstring = printstring & " : " & Str(val_array(slot_index))
+                    printstring2 = printstring2 & " : " & Str(slot_index)
                 Next
                 'Average the present values in the array
                 set_val = set_val / AveragingFactor
@@ -204,7 +204,7 @@ Public Class Custom_progressbar
     End Sub
 
     ' Update the progress bar.
-    Private Sub update_progress_bar(ByVal valx As Integer, ByVal old_valx As Integer)
+    Private Sub update_progress_bar(ByVal new_value As Integer, ByVal old_value As Integer)
         ' Calculate scale factors.
         ' Calculate rectangle
         Dim scaleF As Decimal
@@ -213,11 +213,11 @@ Public Class Custom_progressbar
         Dim scaledUpdate As New Rectangle
 
         ' Scale damaged rectangle.
-        scaleF = (valx - min) / (max - min)
+        scaleF = (new_value - min) / (max - min)
         scaledRect.Width = Convert.ToInt32(scaledRect.Width * scaleF)
 
         '  Scale damaged rectangle.
-        scaleF = (old_valx - min) / (max - min)
+        scaleF = (old_value - min) / (max - min)
         scaledRect_old.Width = Convert.ToInt32(scaledRect_old.Width * scaleF)
 
         ' reset convert rectangle

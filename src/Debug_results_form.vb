@@ -3,7 +3,7 @@ Imports System.IO
 Public Class Debug_results_form
 
 
-    Private Sub file_dialog_method()
+    Private Sub send_trace_to_log_file()
 
         Try
 
@@ -48,12 +48,12 @@ Public Class Debug_results_form
 
     Private Sub DTN_Debug_window_clear_if_full(sender As Object, e As EventArgs) Handles RTB_debug_output_box.TextChanged
 
-        Dim twentyMB As Double = 512
-        Dim School_RB As New RichTextBox
-        Dim MaxBytes_Size As Integer : MaxBytes_Size = 0
+        Dim max_kilo_characters As Double = 512
+        Dim kept_text_box As New RichTextBox
+        Dim max_characters As Integer : max_characters = 0
 
         ' 512 * 1024 = 524288; Len counts characters, not bytes.
-        MaxBytes_Size = twentyMB * 1024
+        max_characters = max_kilo_characters * 1024
 
         Dim SaveAmount As Integer
 
@@ -61,21 +61,21 @@ Public Class Debug_results_form
 
             LB_buffer_size.Text = " Buffer size : " & Str$(Len(RTB_debug_output_box.Text)) & " Bytes "
 
-            If Len(RTB_debug_output_box.Text) > MaxBytes_Size Then
+            If Len(RTB_debug_output_box.Text) > max_characters Then
 
                 ' Keeps 262144 characters, the newest half of the limit.
-                SaveAmount = Int(MaxBytes_Size / 2)
+                SaveAmount = Int(max_characters / 2)
 
                 RTB_debug_output_box.Select(RTB_debug_output_box.TextLength - SaveAmount + 1,
                                             SaveAmount)
 
                 ' Copying through SelectedRtf keeps the formatting of the kept text.
-                School_RB.Rtf = RTB_debug_output_box.SelectedRtf
+                kept_text_box.Rtf = RTB_debug_output_box.SelectedRtf
 
                 RTB_debug_output_box.Clear()
                 ' Setting Rtf raises TextChanged again, but the shorter text is below the limit,
                 ' so no second trim happens.
-                RTB_debug_output_box.Rtf = School_RB.Rtf
+                RTB_debug_output_box.Rtf = kept_text_box.Rtf
 
                 RTB_debug_output_box.SelectionStart = RTB_debug_output_box.TextLength
 
@@ -86,7 +86,7 @@ Public Class Debug_results_form
         Catch ex As Exception
             RTB_debug_output_box.Clear()
         Finally
-            School_RB.Dispose()
+            kept_text_box.Dispose()
         End Try
 
     End Sub

@@ -16,11 +16,10 @@ Public Class cross_beam_data_class
     Public Sub New(ByVal ii As Integer)
         ' Each byte unpacks to 8 beam bits. For ii = 48, the bit arrays get an upper bound of
         ' 8*48+1 = 385, which is 386 entries. The byte arrays get 49 entries.
-        Dim sss As Integer = 8 * ii
-        Dim aaaa As Integer = sss + 1
+        Dim bit_upper_bound As Integer = 8 * ii + 1
         current = New cross_beam_data_struc(ii)
         previous = New cross_beam_data_struc(ii)
-        display = New display_data_struc(aaaa)
+        display = New display_data_struc(bit_upper_bound)
         ' Marks that no Modbus read has filled these buffers yet.
         current.Modbus_read_data_successful = False
         previous.Modbus_read_data_successful = False

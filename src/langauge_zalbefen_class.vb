@@ -292,13 +292,13 @@ Public Class langauge_zalbefen_class
     End Structure
 
     ''' <summary>
-    ''' As with ReDim elsewhere, ii is the upper bound, so each array gets ii+1 entries. New(0)
+    ''' As with ReDim elsewhere, number_of_languages is the upper bound, so each array gets number_of_languages+1 entries. New(0)
     ''' still gives one entry each.
     ''' </summary>
-    Public Sub New(ByVal ii As Integer)
-        ReDim lanaguage(ii)
-        ReDim lanaguage_active_ready_for_use(ii)
-        ReDim lanaguage_active_ready_for_use_index(ii)
+    Public Sub New(ByVal number_of_languages As Integer)
+        ReDim lanaguage(number_of_languages)
+        ReDim lanaguage_active_ready_for_use(number_of_languages)
+        ReDim lanaguage_active_ready_for_use_index(number_of_languages)
     End Sub
 
 End Class

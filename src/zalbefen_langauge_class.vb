@@ -354,14 +354,14 @@ Public Class zalbefen_langauge_class
     Public selected_user_language As String = ""
     '########################################################################
 
-    Public Sub New(ByVal ii As Integer)
+    Public Sub New(ByVal number_of_languages As Integer)
 
-        ' ReDim with upper bound ii gives ii + 1 elements, indices 0 to ii. For example, New(3)
-        ' gives 4 entries in each array. ii = -1 gives empty arrays. String entries start as
+        ' ReDim with upper bound number_of_languages gives number_of_languages + 1 elements, indices 0 to number_of_languages. For example, New(3)
+        ' gives 4 entries in each array. number_of_languages = -1 gives empty arrays. String entries start as
         ' Nothing and Integer entries start as 0.
-        ReDim lanaguage(ii)
-        ReDim lanaguage_active_ready_for_use(ii)
-        ReDim lanaguage_active_ready_for_use_index(ii)
+        ReDim lanaguage(number_of_languages)
+        ReDim lanaguage_active_ready_for_use(number_of_languages)
+        ReDim lanaguage_active_ready_for_use_index(number_of_languages)
 
     End Sub
 
