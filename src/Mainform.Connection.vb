@@ -35,8 +35,6 @@ Partial Public Class Mainform
     End Sub
 
     Public Function get_variable_from_another_thread(ByVal variable As Object) As Object
-        Dim debug_output_color As Color
-        Dim debug_output_text As String
         Dim get_variable_return_variable As Object
         get_variable_return_variable = Nothing
 
@@ -114,8 +112,6 @@ Partial Public Class Mainform
         Dim digital_output_present_group_1_ip_mode_0 As Boolean
         Dim digital_input_present_group_2_ip_mode_1_or_0 As Boolean
         Dim analog_output_present_group_3_ip_mode_1 As Boolean
-        Dim analog_output_present_group_3_ip_mode_0 As Boolean
-        Dim analog_input_present_group_3_ip_mode_0 As Boolean
 
         analog_current_present_ip_mode_0 = test_if_bit_in_number_word_is_true(hwr, 0)
         analog_voltage_present_ip_mode_0 = test_if_bit_in_number_word_is_true(hwr, 1)
@@ -385,7 +381,6 @@ Partial Public Class Mainform
     End Sub
 
     Private Sub modbus_automatic_connection_run()
-        Dim proj_mode_analog_mode As Byte
 
         first_run_scan_complete = False
         Application.DoEvents()

@@ -165,7 +165,6 @@ Partial Public Class Mainform
         ' Define Local variables relating to the timer and time out system
         Dim sw As New Stopwatch ' define a new stopwatch wuth name sw
         Dim time_in_milliseconds As Integer = 0
-        Dim time_in_now_str As String
         Dim time_in_milliseconds_last As Long = 0
         Dim time_taken_s As Single = 0
         Dim debug_modbus_on As Boolean = False

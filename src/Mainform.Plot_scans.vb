@@ -30,12 +30,8 @@ Partial Public Class Mainform
         draw_data_plot_auto_draw_active = True
 
 
-        Dim plot_data_x_pos_start As Integer                                      'Double double precision array 
-        Dim plot_data_x_pos_rx_start As Integer                                      'Double double precision array 
-        Dim plot_data_x_pos_tx_start As Integer                                      'Double double precision array 
         Dim plot_data_x_pos_tx_stop As Integer
         Dim plot_data_x_pos_rx_stop As Integer
-        Dim plot_data_y_pos_start As Integer
 
 
         ' The plot is rotated, so the picture box height (stored as size_x_axis_physical) sets the
@@ -50,26 +46,17 @@ Partial Public Class Mainform
         Dim y_axis_line_start As Integer = display_size.y_axis_line_start
 
         Dim beam_number As Integer = 0
-        Dim beam_number_rx1 As Integer
-        Dim beam_number_rx2 As Integer
-        Dim beam_number_tx1 As Integer
-        Dim beam_number_tx2 As Integer
 
         Dim beam As Integer = 0
         Dim array_pos_rx As Integer
         Dim array_pos_tx As Integer
 
-        Dim array_pos_start As Integer
-        Dim array_pos_stop As Integer
-        Dim array_pos_step As Integer
 
         Dim next_beam_pos As Integer
 
         Dim previous_beam_pos As Integer
-        Dim array_pos As Integer
 
         Dim step_size As Double
-        Dim ww As Integer
 
 
         Dim number_of_beams As Integer = 0
@@ -341,13 +328,6 @@ Partial Public Class Mainform
     Public Sub display_inverse(ByVal inverse_display As Boolean)
         'code to invert the plot to show TX at the top 
         '      that can be toggled on mouse click
-        Dim y_axis_line_start As Integer             '    this sets up the Y axis plotting line location that stes up a rectange to plot the atcual data contained within the boarder
-        Dim y_axis_line_stop As Integer              '    this sets up the Y axis plotting line location that stes up a rectange to plot the atcual data contained within the boarder
-        Dim size_x_axis As Integer
-        Dim x_axis_offset As Integer
-        Dim x_axis_top_offset As Integer
-        Dim size_Y_axis As Integer
-        Dim y_axis_offset As Integer
 
 
         ' The two orientations differ only in x_axis_offset (25 or 30), the RX/TX label row and
@@ -497,15 +477,12 @@ Partial Public Class Mainform
 
         ' Used here only to format packets as text for the messages.
         Dim Modbus_CRC_Check As New Modbus_CRC16M
-        Dim byte_transmission_error_Detected As Boolean
 
         Dim i As Integer = 0  ' loop counter
-        Dim read_byte As Byte
         Dim byte_to_Bool_array As BitArray
         Dim bits_debug_text As String = ""
 
         Dim bit_index As Integer = 0
-        Dim total_number_of_beams As Integer
         Dim byte_array_length As Integer = 0
         '*************rectifing changed to a 16 channel at a time data transfer ******************
 

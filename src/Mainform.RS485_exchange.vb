@@ -24,7 +24,6 @@ Partial Public Class Mainform
         '   RX_time_out = True for nothing returned
         '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 
-        Dim selection As MsgBoxResult
         Dim time_out_counter As Integer = 0
         Dim i As Integer = 0
         Dim temp_RX_byte As Integer = 0
@@ -34,7 +33,6 @@ Partial Public Class Mainform
         Dim comms_stopwatch As New Stopwatch
         Dim debug_local_mode As Boolean = False
         Dim debug_text As String = ""
-        Dim selected_port_string As String
         Dim monitor_port_error_code As Boolean
         Dim exit_due_to_port_closed As Boolean
 
@@ -527,7 +525,6 @@ Partial Public Class Mainform
     ''' SerialPort raises ErrorReceived on a worker thread, not the UI thread.
     ''' </summary>
     Public Sub ErrorReceived(sender As Object, e As SerialErrorReceivedEventArgs)
-        Dim selection As MsgBoxResult
         ' could report this direct to the UI eror section
         ' The loss of comms error is not a function of a specific serial port but a generalised event
         '
