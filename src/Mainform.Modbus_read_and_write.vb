@@ -368,7 +368,6 @@ Partial Public Class Mainform
                         modbus_read_direct.CRC_approved = False
                         modbus_read_direct.error_code = 37
                         modbus_read_direct.error_ = True
-                        modbus_read_direct = modbus_read_direct
                         Exit Function
                     End If
                     If debug_crc Then

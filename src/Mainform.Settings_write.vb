@@ -438,7 +438,6 @@ Partial Public Class Mainform
         ' curtain version number filter
         '-----------------------------------
         If light_curtain_firmwareVersionNumber < case_details.fromFirmwareVersionNumber Then
-            result = result
             Exit Function
 
         End If
