@@ -218,7 +218,7 @@ Partial Public Class Mainform
         Dim y_axis_pos_int As Integer
         Dim beam_index As Integer = 0
         Dim plot_array_len As Integer
-        Dim line_pen_beam_blocked As Pen = New Pen(Color.Blue, 10)
+        Dim line_pen_beam_blocked As Pen
 
 
         plot_array_len = plot_array.Length
@@ -255,7 +255,6 @@ Partial Public Class Mainform
         ' Spacing is measured over the physical axis size, which replaces the size_x_axis value
         ' read from display_size.
         size_x_axis = size_x_axis_physical
-        line_pen_beam_blocked.Dispose()
         line_pen_beam_blocked = New Pen(pn_colour_beam_blocked, pen_resize_coef)
         Dim line_pen_beam_made As Pen = New Pen(pn_colour_beam_made, pen_resize_coef)
         Dim line_pen_blanked_beams As Pen = New Pen(pn_colour_blanked_beams, pen_resize_coef)
@@ -265,7 +264,6 @@ Partial Public Class Mainform
 
 
         'Plot
-        Dim black_pen As Pen = New Pen(Color.Black, 40)
         ' graphics_font_arial_7 must be set before the first draw, because the bold label font
         ' takes its size from it.
         Dim graphics_font_arial_7_temp_bold As Font = New Font("Microsoft Sans Serif", graphics_font_arial_7.Size, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -430,7 +428,7 @@ Partial Public Class Mainform
         Me.PICTBOX_graph_draw_area.Refresh()
 
         Graphics_draw1.Dispose()
-        line_pen_beam_blocked.Dispose() : line_pen_beam_made.Dispose() : line_pen_blanked_beams.Dispose() : black_pen.Dispose() : graphics_font_arial_7_temp_bold.Dispose()
+        line_pen_beam_blocked.Dispose() : line_pen_beam_made.Dispose() : line_pen_blanked_beams.Dispose() : graphics_font_arial_7_temp_bold.Dispose()
 
         ' Lets pending window messages, including the repaint, run before returning.
         Application.DoEvents()
