@@ -141,9 +141,8 @@ Partial Public Class Mainform
                         time_out_counter = comms_stopwatch.ElapsedMilliseconds
 
                         If ComPorts.comPortExists = True And UserPort1.SelectedPort.IsOpen = True And UserPort1.PortChanged = False Then
-                            ' The loop stops waiting once enough bytes arrived or time ran
-                            ' out. With a 100 ms timeout the
-                            ' loop ends once ElapsedMilliseconds reaches 97.
+                            ' The loop stops waiting once enough bytes arrived or time ran out.
+                            ' With a 100 ms timeout the loop ends once ElapsedMilliseconds reaches 97.
                             If UserPort1.SelectedPort.BytesToRead >= number_of_bytes_to_read _
                                     Or time_out_counter > RX_TX_time_out_in_milliseconds - 4 Then
                                 stop_waiting = True
@@ -207,8 +206,7 @@ Partial Public Class Mainform
                             ' byte contents.
                             RS485_Write_read_MODBUS.RX_time_out = False
                             RS485_Write_read_MODBUS.exit_due_to_general_error = False
-                            ' RX_buffer_upper_index keeps the same meaning, the upper index, so readers
-                            ' loop 0 To RX_buffer_upper_index to cover every byte.
+                            ' Readers loop 0 To RX_buffer_upper_index to cover every byte.
                             RS485_Write_read_MODBUS.RX_buffer_upper_index = rx_last_byte_index
                             ' Full length only when the caller asked for exactly this count. For a
                             ' 5 byte exception frame against a request expecting 9 bytes, 9 <> 4 +
@@ -652,8 +650,7 @@ Partial Public Class Mainform
                 If TX_RX_results.RX_buffer_upper_index > 0 Then
                     debug_text = debug_text & "++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++" & vbLf
                     debug_text = debug_text & "RX buffer async processed  :" + vbLf
-                    ' RX_buffer_upper_index is the upper index, so 0 To RX_buffer_upper_index prints every byte.
-                    ' 5 bytes give a size of 4 and indexes 0 to 4.
+                    ' 0 To RX_buffer_upper_index prints every byte: 5 bytes give an upper index of 4.
                     For i = 0 To TX_RX_results.RX_buffer_upper_index
                         debug_text = debug_text & Hex2digit(TX_RX_results.RX_buffer_bytes(i)) & "h "
                     Next

@@ -2,8 +2,8 @@ Partial Public Class Mainform
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Outcome of one RS485 send and receive. RX_buffer_upper_index is the upper index of RX_buffer_bytes
-    ''' (0 when nothing came back); RX_read_time_in_milliseconds is kept as the text it is given.
+    ''' Outcome of one RS485 send and receive. RX_buffer_upper_index is the last index of RX_buffer_bytes (0 when
+    ''' nothing came back); RX_read_time_in_milliseconds is kept as the text it is given.
     ''' </summary>
     Public Class RS485_SendReceiveResult
         Public RX_buffer_bytes() As Byte

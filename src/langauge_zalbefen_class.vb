@@ -292,8 +292,8 @@ Public Class langauge_zalbefen_class
     End Structure
 
     ''' <summary>
-    ''' As with ReDim elsewhere, number_of_languages is the upper bound, so each array gets number_of_languages+1 entries. New(0)
-    ''' still gives one entry each.
+    ''' As with ReDim elsewhere, number_of_languages is the upper bound, so each array gets
+    ''' number_of_languages+1 entries. New(0) still gives one entry each.
     ''' </summary>
     Public Sub New(ByVal number_of_languages As Integer)
         ReDim lanaguage(number_of_languages)

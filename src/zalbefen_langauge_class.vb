@@ -356,9 +356,9 @@ Public Class zalbefen_langauge_class
 
     Public Sub New(ByVal number_of_languages As Integer)
 
-        ' ReDim with upper bound number_of_languages gives number_of_languages + 1 elements, indices 0 to number_of_languages. For example, New(3)
-        ' gives 4 entries in each array. number_of_languages = -1 gives empty arrays. String entries start as
-        ' Nothing and Integer entries start as 0.
+        ' ReDim with upper bound number_of_languages gives number_of_languages + 1 elements, indices 0
+        ' to number_of_languages. For example, New(3) gives 4 entries in each array. -1 gives empty
+        ' arrays. String entries start as Nothing and Integer entries start as 0.
         ReDim lanaguage(number_of_languages)
         ReDim lanaguage_active_ready_for_use(number_of_languages)
         ReDim lanaguage_active_ready_for_use_index(number_of_languages)
